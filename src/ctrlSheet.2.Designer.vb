@@ -1,0 +1,63 @@
+Partial Class ctrlSheet
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents mnuCols As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents miFilter As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miFilterClear As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miColOrderReset As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miColStats As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miHide As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miUnhide As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents sepStats As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents sepFilter1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents sepCustom As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btnNew As System.Windows.Forms.ToolStripButton
+    Friend WithEvents sepCopy As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btnCopy As System.Windows.Forms.ToolStripButton
+    Friend WithEvents sepPrint As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btnUtils As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents miReload As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents sepDelete As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btnShowDeleted As System.Windows.Forms.ToolStripButton
+    Friend WithEvents sepCount As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents lblCount As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents lblSearch As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents lblMessage As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents btnView As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents miViewCurrent As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miViewDeleted As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnFormat As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents miAlign As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miAlignLeft As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miAlignCenter As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miAlignRight As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents miAlignClear As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miColors As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miColorsAltBgrnd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miColorsAltClear As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents miColorsSelBackgrnd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miColorsSelText As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents miColorsSelClear As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents miWordWrap As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents lblWordWrap As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents btnClose As System.Windows.Forms.ToolStripButton
+    Friend WithEvents sepFormat As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents sepAttach As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents miFormatText As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miUpperCase As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miLowerCase As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miProperCase As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miResave As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miCustomColor As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miDefaultColor As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnEditList As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents miEditRecord As System.Windows.Forms.ToolStripMenuItem
+
+End Class

@@ -1,0 +1,57 @@
+Partial Class ctrlSheet
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents miBatchEdit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents sepBatch As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents miCustomFilter As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miFilterEquals As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miFilterEqualsNot As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents miFilterGreater As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miFilterLessThan As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miFilterGreaterEqual As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miFilterLessThanEqual As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents miFilterContains As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miFilterContainsNot As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miColStatsSel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miBatchEditCopy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents sepFilter As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btnUnfilter As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents miFilterActive As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnAttach As System.Windows.Forms.ToolStripButton
+    Friend WithEvents sepView As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents sepImport As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents miImport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miExportAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miExportSelected As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miExportDisplayed As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnDelete As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents miDeleteCurrent As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents sepMIDelete As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents miDeleteSelected As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miDeleteDisplayed As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents sepUtils As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents sepPurge As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents miPurge As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miUndeleteAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miUndeleteSelected As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnTextSearch As System.Windows.Forms.ToolStripButton
+    Friend WithEvents miFilterInActive As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miViewOnForm As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents sepViewOnForm As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents miSSN As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miEIN As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miFormatPhoneDash As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miFormatPhoneParen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents miFormatZipCode As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents miShowAllFields As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miDeduplicate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miOrderColsList As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents statBar As System.Windows.Forms.StatusStrip
+    Friend WithEvents lblFilter As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblPath As System.Windows.Forms.ToolStripStatusLabel
+End Class

@@ -1,0 +1,3 @@
+Partial Class objTbl
+
+End Class
