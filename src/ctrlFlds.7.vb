@@ -173,7 +173,7 @@ Partial Friend Class ctrlFlds
                                     ' "x|y" and "z"; "x|y" gives "x" and "y".
                                     If Not value.Contains(spr) And value.Contains("|") Then spr = "|"
                                     Dim arValues() As String = value.Split(spr)
-                                    For Each val In arValues
+                                    For Each val As String In arValues
                                         val = val.Trim
                                         If val.Length > 0 Then
                                             If Not .Items.Contains(val) Or allowDuplicateValues = True Then .Items.Add(val)

@@ -83,37 +83,6 @@ Partial Friend Class ctrlFlds
 
 
     '*** button click events ***
-    Public Event ButtonClickBrowse As ButtonClickBrowseEventHandler
-    ''' <summary>
-    ''' RaiseEvent with no handler attached does nothing, so these buttons, menus and lists have no
-    ''' effect unless the host form subscribes.
-    ''' </summary>
-    Public Event ButtonClickCustom As ButtonClickCustomEventHandler
-    Public Event ButtonClickColor As ButtonClickColorEventHandler
-    Public Event RequestRefreshList As RequestRefreshListEventHandler
-    Public Event RequestRefreshAddEditItem As RequestRefreshAddEditItemEventHandler
-    Public Event ComboBoxValueChanged As ComboBoxValueChangedEventHandler
-    Public Event CheckBoxValueChanged As CheckBoxValueChangedEventHandler
-    Public Event ListBoxDoubleClick As ListBoxDoubleClickEventHandler
-    Public Event ListBoxItemSelected As ListBoxItemSelectedEventHandler
-    Public Event CheckedListBoxClick As CheckedListBoxClickEventHandler
-    Public Event ScannerTXTFileInfoChanged As ScannerTXTFileInfoChangedEventHandler
-    Public Event RequestOpenWebsite As RequestOpenWebsiteEventHandler
-    Public Event RequestSendEmail As RequestSendEmailEventHandler
-    Public Event DefaultValueChanged As DefaultValueChangedEventHandler
-    Public Event RequestDefaultValue As RequestDefaultValueEventHandler
-    Public Event RequestAddAttachments As RequestAddAttachmentsEventHandler
-    Public Event RequestLinkListButtonClick As RequestLinkListButtonClickEventHandler
-    Public Event RequestTableListLoadData As RequestTableListLoadDataEventHandler
-    Public Event ImageMarkerUpdated As ImageMarkerUpdatedEventHandler
-    Public Event ImageChanged As ImageChangedEventHandler
-    Public Event TextBoxLookupTypeaheadValue As TextBoxLookupTypeaheadValueEventHandler
-    Public Event TextBoxLostFocus As TextBoxLostFocusEventHandler
-    Public Event RequestRTFEdit As RequestRTFEditEventHandler
-    Public Event RequestAppSettingsAction As RequestAppSettingsActionEventHandler
-    Public Event SimpleGridReload As SimpleGridReloadEventHandler
-    Public Event SimpleGridSave As SimpleGridSaveEventHandler
-    Public Event SimpleGridEditRow As SimpleGridEditRowEventHandler
 
     ''' <summary>
     ''' Empty until set.

@@ -892,7 +892,7 @@ Friend Class ctrlRptPreview
                             ' example "Report.png" becomes "Report." plus "png".
                             tempFilePath = tempFilePath.Substring(0, tempFilePath.Length - 3) & _imageExtension
 
-                            Dim tempName As String = TempFolderName() 'this creates a new temp folder (a child of the global TempDirectory);
+                            Dim tempName As String = gFiles.TempFolderName() 'this creates a new temp folder (a child of the global TempDirectory);
                             Dim tempDirectory As String = GetTempDirectory()
                             tempDirectory &= tempName & "\"
                             If Directory.Exists(tempDirectory) = False Then Directory.CreateDirectory(tempDirectory)
@@ -948,7 +948,7 @@ Friend Class ctrlRptPreview
             If _documentName.Length > 0 Then fileName = CleanupFileName(_documentName) 'this removes extraneous charcters in the file name.
 
             'this adds a folder below the (global) tempDirectory() folder
-            tempFolder = TempFolderName()
+            tempFolder = gFiles.TempFolderName()
             tempFilePath = CreateTempDirTempFile(fileExtension, fileName, tempFolder)
             If includeDoubleBackWhacks = True Then tempFilePath = tempFilePath.Replace("\", "\\") 'this makes the file path into a usable app string;
         Catch ex As Exception
@@ -1095,7 +1095,7 @@ Friend Class ctrlRptPreview
                             If File.Exists(pdfFilePath) = True Then
                                 If pdfFilePath.ToLower <> exportFileName.ToLower Then
                                     If File.Exists(exportFileName) = True Then
-                                        Dim tempFolder As String = TempFolderName()
+                                        Dim tempFolder As String = gFiles.TempFolderName()
                                         ' Drops the four characters ".pdf" so
                                         ' CreateTempDirTempFile can build a free path in a new
                                         ' temp folder when the target name is already taken.

@@ -872,7 +872,7 @@ Partial Class ctrlSheet
                 For colIDX = 0 To .ColumnCount - 1
                     .Columns(colIDX).Visible = True
                     If Not _allColumnsVisible Then
-                        If mData.SystemFields().Contains(.Columns(colIDX).Name) Then
+                        If mData.SystemFields.Contains(.Columns(colIDX).Name) Then
                             .Columns(colIDX).Visible = False
                         End If
                     End If

@@ -55,6 +55,7 @@ Partial Friend Class ctrlSheet
 	End Function
 
 #Region "CONTROL KEY PRESS CODE (Ctrl+N = New; Ctrl+E = Edit; Ctrl+C = Copy; Delete Key = Delete)"
+	Private _controlKeyIsChecked As Integer = 0
 	Private Sub DataGridView1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataGridView1.KeyDown
 		Try
 			Select Case e.KeyCode
@@ -614,7 +615,7 @@ Partial Friend Class ctrlSheet
 
 				File.AppendAllText(txtFile, allAddr)
 				If File.Exists(txtFile) Then
-					LaunchFile(txtFile, 0, False)
+					gFiles.LaunchFile(txtFile, 0, False)
 
 					Clipboard.SetText(allAddr)
 
@@ -651,7 +652,7 @@ Partial Friend Class ctrlSheet
 				Dim eachFile As String = CreateTempDirTempFile(ext, "Email_Info", "")
 				ExportDataToSpreadsheet(emailInfo, eachFile, "Email_Info", False, False, False)
 				If File.Exists(eachFile) Then
-					LaunchFile(eachFile, 0, False)
+					gFiles.LaunchFile(eachFile, 0, False)
 				Else
 					MessageBox.Show("An unidentified error creating the spreadsheet has occurred; click 'OK' to close this dialog, then open a new Excel spreadsheet and use Ctrl+V (Paste) to paste the email addresses into a worksheet.", "Unknown Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
 				End If

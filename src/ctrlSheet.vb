@@ -11,38 +11,6 @@ Partial Class ctrlSheet
 
 #Region " Events "
 
-    ''' <summary>
-    ''' The control does not act on these requests itself; the host screen must subscribe.
-    ''' RaiseEvent with no subscriber does nothing, so a request the host does not handle is
-    ''' silently dropped.
-    ''' </summary>
-    Public Event ClosePage As ClosePageEventHandler
-    Public Event RequestEdit As RequestEditEventHandler
-    Public Event RequestLoadData As RequestLoadDataEventHandler
-    Public Event RequestPrintReports As RequestPrintReportsEventHandler
-    Public Event RequestCopyRecord As RequestCopyRecordEventHandler
-    Public Event RequestBatchEdit As RequestBatchEditEventHandler
-    Public Event RequestTextFormatting As RequestTextFormattingEventHandler
-    Public Event RequestDeduplicateTable As RequestDeduplicateTableEventHandler
-    Public Event RequestResaveTable As RequestResaveTableEventHandler
-    Public Event RequestImportData As RequestImportDataEventHandler
-    Public Event RequestExportData As RequestExportDataEventHandler
-    Public Event RequestRenumberAutoNumberField As RequestRenumberAutoNumberFieldEventHandler
-    Public Event RequestSwapAutoNumberValues As RequestSwapAutoNumberValuesEventHandler
-    Public Event RequestTextSearch As RequestTextSearchEventHandler
-    Public Event RequestOptionClicked As RequestOptionClickedEventHandler
-    Public Event RequestNewItemClicked As RequestNewItemClickedEventHandler
-    Public Event RequestNewCustomButtonClick As RequestNewCustomButtonClickEventHandler
-    Public Event RequestShowWorksheet As RequestShowWorksheetEventHandler
-    Public Event RequestShowPageView As RequestShowPageViewEventHandler
-    Public Event RequestToggleYesNo As RequestToggleYesNoEventHandler
-    Public Event RequestViewReadOnlyForm As RequestViewReadOnlyFormEventHandler
-    Public Event RequestUpdateFieldFromLookup As RequestUpdateFieldFromLookupEventHandler
-    Public Event RequestSplitEntryDelete As RequestSplitEntryDeleteEventHandler
-    Public Event RequestSplitEntryEdit As RequestSplitEntryEditEventHandler
-    Public Event RequestCustomEdit As RequestCustomEditEventHandler
-    Public Event RequestUserFilterClearTemp As RequestUserFilterClearTempEventHandler
-    Public Event RequestUserFilterUpdate As RequestUserFilterUpdateEventHandler
 
 #End Region
 

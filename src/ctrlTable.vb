@@ -18,7 +18,7 @@ Class ctrlTable
             ' An empty tableName keeps the current table object and only applies the new parent.
             If tableName.Length > 0 Then
                 'based on table name, set references
-                _objT = ReferenceToTableObject(_wasInit, tableName)
+                _objT = gBase.ReferenceToTableObject(_wasInit, tableName)
                 If (_objT Is Nothing) = True Then Exit Sub
             End If
 

@@ -3,20 +3,6 @@ Imports System.Windows.Forms.DataVisualization.Charting
 Partial Friend Class dlgChartDesigner
     Inherits baseDlg
 
-    ''' <summary>
-    ''' These settings must be filled in before SetupFontProperties, SetLegendLocation and
-    ''' SetGradientColors read them. Sizes are whole points, converted to Single by the Font
-    ''' constructor.
-    ''' </summary>
-    Dim _chartColorGradient, _fontNameX, _fontNameY, _dataFontName, _lblXYFontName, _
-        _legendTitleFontName, _legendFontName, _legendLocation As String
-
-    Dim _fontSizeX, _fontSizeY, _dataFontSize, _lblXYFontSize, _legendTitleFontSize, _
-        _legendFontSize As Integer
-
-    Dim _fontBoldX, _fontItalicX, _fontBoldY, _fontItalicY, _dataFontBold, _dataFontItalic, _
-        _lblXYFontBold, _lblXYFontItalic, _legendTitleFontBold, _legendTitleFontItalic, _
-        _legendFontBold, _legendFontItalic As Boolean
 
     Private Sub SetLegendLocation()
         Try

@@ -404,7 +404,7 @@ Partial Friend Class dlgChkListbox
     End Sub
 
     Private Sub btnColor_Click(sender As Object, e As EventArgs) Handles btnColor.Click
-        _customColor = ShowColorDialog(_customColor, True)
+        _customColor = gDialogs.ShowColorDialog(_customColor, True)
         Me.CheckedListBox1.BackColor = _customColor
     End Sub
 

@@ -14,8 +14,6 @@ Partial Friend Class dlgFeatures
     '---------------------------------------------------------------------------------------
     '
 
-    Const LENGTH_VALUES As String = "Kilometer(s)|Meter(s)|Decimeter(s)|Centimeter(s)|Millimeter(s)|Statute Mile(s)|Yard(s)|Feet|Inches"
-    Const VOLUME_VALUES As String = "Liter(s)|Milliliter(s)|Cubic Centimeter(s)|Cubic Decimeter(s)|Quart(s)|Pint(s)|Gallon(s)|Cup(s)|Cubic Feet|Fluid Ounce(s)|Cubic Inch(es)"
 
 
     Private Sub CalculateFutureValue()

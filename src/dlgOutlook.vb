@@ -589,7 +589,7 @@ Friend Class dlgOutlook
         '
         '----- Pick the background color for selected grid cells
         Dim selColor As Color = _selectionBackClr
-        selColor = ShowColorDialog(selColor, True)
+        selColor = gDialogs.ShowColorDialog(selColor, True)
         _selectionBackClr = selColor
         DataGridView1.DefaultCellStyle.SelectionBackColor = _selectionBackClr
         DataGridView1.Refresh()

@@ -66,7 +66,7 @@ Friend Class dlgReplicate
         Dim iRow As Integer = 0 ' counter
 
         Try
-            _objRep = ReferenceToTableObject(_wasInit, _tblSysRep)
+            _objRep = gBase.ReferenceToTableObject(_wasInit, _tblSysRep)
             ' When the table object cannot be found, _dtRep stays Nothing, the host-address
             ' override is skipped, and setting lookups return "False".
             If _objRep IsNot Nothing Then _dtRep = _objRep.ReadTableData(False, 0, FILTER_ACTIVE, "", False, False, False)

@@ -116,12 +116,12 @@ Friend Class dlgSecurityOpts
             'save security flag
             textFlag = "0"
             If chkSecurityEnable.Checked Then textFlag = "1"
-            SaveSystemSetting("NetBIOS", textFlag, False, "", False)
+            gBase.SaveSystemSetting("NetBIOS", textFlag, False, "", False)
 
             'save windows login flag
             textFlag = "0"
             If chkSecurityWinLogin.Checked Then textFlag = "1"
-            SaveSystemSetting("WinBIOS", textFlag, False, "", False)
+            gBase.SaveSystemSetting("WinBIOS", textFlag, False, "", False)
 
         Catch ex As Exception
             gLogs.WriteToLog(ex, True, "")

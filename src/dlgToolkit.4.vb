@@ -180,7 +180,7 @@ Partial Friend Class dlgToolkit
                         gLogs.WriteErrorLog(recs.ToString & " items exported for selected search criteria")
 
                         'launch excel file
-                        gFiles.LaunchFile(xlsFile)
+                        gFiles.LaunchFile(xlsFile, 0)
                     End If
                 End If
             End If

@@ -627,7 +627,7 @@ Friend Class fPage
             If _currentRecordKey.Length > 0 Then
                 Dim oRow As DataRow = ReadDataRow(_tableName, _currentRecordKey, "", "")
                 If oRow IsNot Nothing Then
-                    Dim pTable As objTbl = ReferenceToTableObject(False, _tableName)
+                    Dim pTable As objTbl = gBase.ReferenceToTableObject(False, _tableName)
                     If pTable IsNot Nothing Then
                         ReportsEditEmailSubjectTemplate(oRow, _tableName, pTable._fldNames, pTable._fldTypes)
                     End If
@@ -643,7 +643,7 @@ Friend Class fPage
             If _currentRecordKey.Length > 0 Then
                 Dim oRow As DataRow = ReadDataRow(_tableName, _currentRecordKey, "", "")
                 If oRow IsNot Nothing Then
-                    Dim pTable As objTbl = ReferenceToTableObject(False, _tableName)
+                    Dim pTable As objTbl = gBase.ReferenceToTableObject(False, _tableName)
                     If pTable IsNot Nothing Then
                         ReportsEditEmailFileNameTemplate(oRow, _tableName, pTable._fldNames, pTable._fldTypes)
                     End If
@@ -688,7 +688,7 @@ Friend Class fPage
         Try
             ' The colour is saved as its ARGB integer in text. For example, opaque red is saved as
             ' "-65536".
-            _backcolorDark = ShowColorDialog(oldColor, True)
+            _backcolorDark = gDialogs.ShowColorDialog(oldColor, True)
 
             gPrefs.PrefFormBackColorByTableSave(_tableName, _backcolorDark.ToArgb.ToString)
 

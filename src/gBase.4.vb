@@ -3,7 +3,7 @@ Imports System.Data.SqlClient
 Imports System.IO
 Imports baseTalvelia.gCalendar
 
-Partial Friend Module gBase
+Partial Friend NotInheritable Class gBase
 
 #Region "Public Constants"
 
@@ -13,12 +13,12 @@ Partial Friend Module gBase
 
 #End Region
 #Region "Private Functions for Notes"
-    Friend Sub SaveSystemNote(ByVal keyID As String, ByVal parentTableName As String, ByVal noteMessage As String)
+    Friend Shared Sub SaveSystemNote(ByVal keyID As String, ByVal parentTableName As String, ByVal noteMessage As String)
         Try
             Dim blnAddNew As Boolean
             Dim dRow As DataRow
             Dim intRows As Integer
-            If Not IsObjectInitialized(, _tblSysNotes) Then Exit Sub
+            If Not IsObjectInitialized(False, _tblSysNotes) Then Exit Sub
             ' An empty key saves nothing.
             If keyID.Length > 0 Then
                 'Try to get record
@@ -51,13 +51,13 @@ Partial Friend Module gBase
             WriteToLog(ex, True, "")
         End Try
     End Sub
-    Friend Sub ViewSystemNotes(ByVal parentTableName As String)
+    Friend Shared Sub ViewSystemNotes(ByVal parentTableName As String)
         Dim strSQL As String = ""
         Dim dt As DataTable = Nothing
         Dim strIDFld As String = parentTableName & "_ID"
         Dim strConn As String = CurrentConnectionString
         Try
-            If Not IsObjectInitialized(, _tblSysNotes) Then Exit Sub
+            If Not IsObjectInitialized(False, _tblSysNotes) Then Exit Sub
             If parentTableName.Length > 0 Then
                 ' The subquery pulls each note's parent "<table>_ID" by matching KeyID. The parent
                 ' table must therefore have a KeyID column and a column named after the table plus
@@ -97,10 +97,10 @@ Partial Friend Module gBase
         End Try
     End Sub
 
-    Friend Function DeleteNotesByKeys(ByVal idList As ArrayList, ByVal doHardDelete As Boolean) As Integer
+    Friend Shared Function DeleteNotesByKeys(ByVal idList As ArrayList, ByVal doHardDelete As Boolean) As Integer
         Dim intRows As Integer = 0
         Try
-            If Not IsObjectInitialized(, _tblSysNotes) Then Exit Function
+            If Not IsObjectInitialized(False, _tblSysNotes) Then Exit Function
             ' Empty ids are skipped, and only deletes that report success are counted. An
             ' exception stops the loop and returns the count reached so far. An uninitialized
             ' notes table returns 0.
@@ -117,11 +117,11 @@ Partial Friend Module gBase
         Return intRows
     End Function
 
-    Friend Sub ShowSystemNote(ByRef parentForm As Form, ByVal parentKeyID As String,
+    Friend Shared Sub ShowSystemNote(ByRef parentForm As Form, ByVal parentKeyID As String,
                               ByVal tableName As String, ByVal allowEdit As Boolean,
                               Optional ByVal openIfNotShowing As Boolean = False)
         Try
-            If Not IsObjectInitialized(, _tblSysNotes) Then Exit Sub
+            If Not IsObjectInitialized(False, _tblSysNotes) Then Exit Sub
             'get the desktop dialog
             If openIfNotShowing Then
                 If _dlgNotes Is Nothing Then
@@ -146,17 +146,17 @@ Partial Friend Module gBase
             WriteToLog(ex, True, "")
         End Try
     End Sub
-    Private Sub _dlgNotes__StickyNoteSave(parentKeyID As String, noteMessage As String, tableName As String) Handles _dlgNotes._StickyNoteSave
+    Private Shared Sub _dlgNotes__StickyNoteSave(parentKeyID As String, noteMessage As String, tableName As String) Handles _dlgNotes._StickyNoteSave
         SaveSystemNote(parentKeyID, tableName, noteMessage)
     End Sub
 
-    Private Sub _dlgNotes__StickyNotesViewAll(ByVal tableName As String) Handles _dlgNotes._StickyNotesViewAll
+    Private Shared Sub _dlgNotes__StickyNotesViewAll(ByVal tableName As String) Handles _dlgNotes._StickyNotesViewAll
         ViewSystemNotes(tableName)
     End Sub
-    Private Sub _dlgNotes__StickyNotesClose() Handles _dlgNotes._StickyNotesClose
+    Private Shared Sub _dlgNotes__StickyNotesClose() Handles _dlgNotes._StickyNotesClose
         CloseSystemNotes()
     End Sub
-    Friend Sub CloseSystemNotes()
+    Friend Shared Sub CloseSystemNotes()
         ' Resume Next lets the notes table object be closed even if closing the dialog fails.
         On Error Resume Next
         If _dlgNotes IsNot Nothing Then
@@ -165,7 +165,7 @@ Partial Friend Module gBase
             ' dialog.
             _dlgNotes = Nothing
         End If
-        If IsObjectInitialized(, _tblSysNotes) Then
+        If IsObjectInitialized(False, _tblSysNotes) Then
             CloseAppObject(_tblSysNotes)
         End If
     End Sub
@@ -176,21 +176,21 @@ Partial Friend Module gBase
     ''' <summary>
     ''' Reads False and ignores writes while the settings object is not initialized.
     ''' </summary>
-    Friend Property ListenerEnabled As Boolean
+    Friend Shared Property ListenerEnabled As Boolean
         Get
             Dim blnEnabled As Boolean = False
-            If IsObjectInitialized(, _tblSysSettings) Then
+            If IsObjectInitialized(False, _tblSysSettings) Then
                 blnEnabled = _oSysSettings.ListenerEnabled
             End If
             Return blnEnabled
         End Get
         Set(value As Boolean)
-            If IsObjectInitialized(, _tblSysSettings) Then
+            If IsObjectInitialized(False, _tblSysSettings) Then
                 _oSysSettings.ListenerEnabled = value
             End If
         End Set
     End Property
-    Friend Sub ShowListener(Optional ByVal tblFilter As String = "")
+    Friend Shared Sub ShowListener(Optional ByVal tblFilter As String = "")
         ' The saved filter covers the last three days from midnight; run on the 10th, it starts at
         ' the 7th, 00:00. The date text uses the current culture's default format.
         Dim dteStart As Date = DateAdd(DateInterval.Day, -3, Date.Today)
@@ -202,10 +202,10 @@ Partial Friend Module gBase
             WriteToLog(ex, False, "")
         End Try
     End Sub
-    Friend Sub UpdateListener(ByRef origRow As DataRow, ByRef dRow As DataRow,
+    Friend Shared Sub UpdateListener(ByRef origRow As DataRow, ByRef dRow As DataRow,
                               ByVal rowChanges As String, ByVal tableName As String,
                               ByVal recordIDField As String, ByVal isNewRecord As Boolean)
-        Dim oListen As objDesign = ReferenceToTableObject(, _tblSysListener)
+        Dim oListen As objDesign = ReferenceToTableObject(False, _tblSysListener)
         Dim action As String = "Edit"
         Dim intTextLen As Integer = 0
         Dim intValueLen As Integer = 0
@@ -286,7 +286,7 @@ Partial Friend Module gBase
     ''' Returns the chosen database, or "" when no database or path comes back, validation fails, or
     ''' an error occurs.
     ''' </summary>
-    Friend Function CreateOrOpenDatabase(ByVal isNewDatabase As Boolean, Optional showMessages As Boolean = False) As String
+    Friend Shared Function CreateOrOpenDatabase(ByVal isNewDatabase As Boolean, Optional showMessages As Boolean = False) As String
         Dim strNewConn As String = ""
         Dim strPath As String = ""
         Dim strDatabase As String = ""
@@ -317,7 +317,7 @@ Partial Friend Module gBase
         End Try
         Return strNewConn
     End Function
-    Friend Sub BackupDatabase(ByVal backupToCloud As Boolean, Optional ByVal showMessages As Boolean = False)
+    Friend Shared Sub BackupDatabase(ByVal backupToCloud As Boolean, Optional ByVal showMessages As Boolean = False)
         Dim intResults As Integer = 0
         Dim strSourcePath As String = CurrentDatabase
         Dim strDestPath As String = ""
@@ -401,7 +401,7 @@ Partial Friend Module gBase
             ShowProgressBar("")
         End Try
     End Sub
-    Friend Sub RestoreDatabase(ByVal restoreFromCloud As Boolean)
+    Friend Shared Sub RestoreDatabase(ByVal restoreFromCloud As Boolean)
         Dim intResults As Integer = 0
         Dim strDestPath As String = CurrentDatabase
         Dim blnOverwriteExisting As Boolean = False
@@ -577,7 +577,7 @@ Partial Friend Module gBase
     ''' new or the old database. Nothing restarts when no records were transferred or strNewFile is
     ''' empty.
     ''' </summary>
-    Friend Function ConvertDatabase() As Boolean
+    Friend Shared Function ConvertDatabase() As Boolean
         Dim blnSuccess As Boolean = False
         Dim strCurrFile As String = CurrentDatabase
         Dim strNewFile As String = ""
@@ -629,7 +629,7 @@ Partial Friend Module gBase
     ''' Sets one field to a new value on rows matching the key. Returns the affected row count, 0
     ''' when the table or key is empty (with no message), and -1 on error.
     ''' </summary>
-    Friend Function UpdateNavValuesByKey(ByVal tableToUpdate As String, ByVal keyFldName As String,
+    Friend Shared Function UpdateNavValuesByKey(ByVal tableToUpdate As String, ByVal keyFldName As String,
                                ByVal navFldName As String, ByVal keyValue As String, ByVal newNavValue As String, Optional ByVal showResults As Boolean = False,
                                Optional whereClause As String = "IsDeleted = 'No'") As Integer
         Dim intResults As Integer = 0
@@ -682,7 +682,7 @@ Partial Friend Module gBase
     ''' dlgPrint returns a reply code and fills args. Each code reads args by position, so the order
     ''' here must match what the dialog writes.
     ''' </summary>
-    Friend Sub PrintReports(ByRef dRow As DataRow, ByVal tableName As String, ByVal fldNames As String, ByVal fldTypes As String, ByVal fldFmts As String, ByVal labelTemplate As String,
+    Friend Shared Sub PrintReports(ByRef dRow As DataRow, ByVal tableName As String, ByVal fldNames As String, ByVal fldTypes As String, ByVal fldFmts As String, ByVal labelTemplate As String,
                                    ByVal currentFilter As String, ByVal currentSortOrder As String)
         Dim dlgPrt As New dlgPrint
         Dim args As Object() = Nothing
@@ -786,7 +786,7 @@ Partial Friend Module gBase
         End Try
     End Sub
 
-    Friend Sub RunPrintOption(ByVal tableName As String, ByVal currentKeyID As String,
+    Friend Shared Sub RunPrintOption(ByVal tableName As String, ByVal currentKeyID As String,
                       ByVal printOption As Integer, ByVal printMargins As String,
                       ByVal pgOrientation As Integer, Optional ByVal optionInfo As String = "")
         Dim dt As DataTable = Nothing
@@ -886,4 +886,4 @@ Partial Friend Module gBase
 #End Region
 
 
-End Module
+End Class

@@ -1068,7 +1068,7 @@ Friend NotInheritable Class gDataSQLite
                     For Each dRow As DataRow In thisTbl.Rows
                         If showProgressBar Then
                             currRec += 1
-                            basicInventory.mData.ShowProgressBar(tableName & ": " & currRec.ToString & " of " & countOfItems & "...")
+                            mData.ShowProgressBar(tableName & ": " & currRec.ToString & " of " & countOfItems & "...")
                         End If
 
                         Dim recordQry As SQLiteCommand = New SQLiteCommand(updateQry, SQLCon)
@@ -1125,7 +1125,7 @@ Friend NotInheritable Class gDataSQLite
             WriteToLog(ex, False, "")
 
         Finally
-            If showProgressBar Then basicInventory.mData.ShowProgressBar("")
+            If showProgressBar Then mData.ShowProgressBar("")
             fldnameAry = Nothing
             fldtypesAry = Nothing
             If SQLCon.State Then SQLCon.Close()

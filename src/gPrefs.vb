@@ -3,31 +3,6 @@ Friend NotInheritable Class gPrefs
     Private Const MAX_NSIZE As Integer = 32767
     Private Const EQDELIM As String = "="
 
-    ' *****************************************************************************************************
-    ' These API function declarations allow us to READ from and WRITE to Window's system-wide
-    ' initialization settings.
-    ' *****************************************************************************************************
-    ' Write to a string in an application's initialization file
-    Friend Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" _
-   (ByVal lpApplicationName As String, ByVal lpKeyName As String, _
-   ByVal lpString As String, ByVal lpFileName As String) As _
-   Integer
-    ' Write to a section in an application's initialization file
-    Friend Declare Function WritePrivateProfileSection Lib "kernel32" _
-  Alias "WritePrivateProfileSectionA" (ByVal lpAppName As String, _
-  ByVal lpString As String, ByVal lpFileName As String) As Integer
-    ' Returns the value of an entry from the specified application's .INI file
-    Friend Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" _
-                   (ByVal lpApplicationName As String, ByVal lpKeyName As String, _
-                   ByVal lpDefault As String, ByVal lpReturnedString As String, _
-                   ByVal nSize As Integer, ByVal lpFileName As String) As Integer
-    'Returns the key names and values for the specified section of an 
-    'application's initialization file
-    Friend Declare Function GetPrivateProfileSection Lib "kernel32" _
-     Alias "GetPrivateProfileSectionA" (ByVal lpAppName As String, _
-     ByVal lpReturnedString As String, ByVal nSize As Integer, _
-     ByVal lpFileName As String) As Integer
-
     Private Shared _sectionKey As String = "UserPrefs"
     Friend Shared _defaultBackcolor As Color = gApp.AppDefaultBackcolor
     Friend Shared _defaultViewBackcolor As Color = Color.FromArgb(-2105377)

@@ -759,7 +759,7 @@ Partial Module mData
                         If Not (dt Is Nothing) Then
                             ExportDataToSpreadsheet(dt, folderName, tableName, False, False, False)
                             ' The file is opened only if the export produced it.
-                            If File.Exists(folderName) Then LaunchFile(folderName, 0, False)
+                            If File.Exists(folderName) Then gFiles.LaunchFile(folderName, 0, False)
                             dt = Nothing
                         End If
                     End If

@@ -123,7 +123,7 @@ Partial Module mData
     Friend Property SQLRoleName() As String
         Get
             If _sqlRoleName.Length = 0 Then
-                _sqlRoleName = ReadSystemSetting("SQLRoleName", True)
+                _sqlRoleName = gBase.ReadSystemSetting("SQLRoleName", True)
                 If _sqlRoleName.Length = 0 Then _sqlRoleName = UserPrefRead(_sqlSectionKey, "SQLRoleName", True)
                 If _sqlRoleName.Length = 0 Then _sqlRoleName = SQLRoleNameDefault
             End If
@@ -132,7 +132,7 @@ Partial Module mData
         Set(ByVal Value As String)
             If Value.Length > 0 Then
                 _sqlRoleName = Value
-                SaveSystemSetting("SQLRoleName", Value, True)
+                gBase.SaveSystemSetting("SQLRoleName", Value, True)
                 UserPrefSave(_sqlSectionKey, "SQLRoleName", Value, True)
             End If
         End Set
@@ -140,7 +140,7 @@ Partial Module mData
     Friend Property SQLRolePassword() As String
         Get
             If _sqlRolePwd.Length = 0 Then
-                _sqlRolePwd = ReadSystemSetting("SQLRolePassword", True)
+                _sqlRolePwd = gBase.ReadSystemSetting("SQLRolePassword", True)
                 If _sqlRolePwd.Length = 0 Then _sqlRolePwd = UserPrefRead(_sqlSectionKey, "SQLRolePassword", True)
                 If _sqlRolePwd.Length = 0 Then _sqlRolePwd = SQLRolePasswordDefault
             End If
@@ -149,40 +149,40 @@ Partial Module mData
         Set(ByVal Value As String)
             If Value.Length > 0 Then
                 _sqlRolePwd = Value
-                SaveSystemSetting("SQLRolePassword", Value, True)
+                gBase.SaveSystemSetting("SQLRolePassword", Value, True)
                 UserPrefSave(_sqlSectionKey, "SQLRolePassword", Value, True)
             End If
         End Set
     End Property
     Friend Property SQLServerName() As String
         Get
-            Dim databaseServer As String = ReadSystemSetting("SQLServerName", True)
+            Dim databaseServer As String = gBase.ReadSystemSetting("SQLServerName", True)
             If databaseServer.Length = 0 Then databaseServer = UserPrefRead(_sqlSectionKey, "SQLServerName", True)
             Return databaseServer
         End Get
         Set(ByVal Value As String)
             If Value.Length > 0 Then
-                SaveSystemSetting("SQLServerName", Value, True)
+                gBase.SaveSystemSetting("SQLServerName", Value, True)
                 UserPrefSave(_sqlSectionKey, "SQLServerName", Value, True)
             End If
         End Set
     End Property
     Friend Property SQLServerList() As String
         Get
-            Dim databaseServerList As String = ReadSystemSetting("SQLServerList", True)
+            Dim databaseServerList As String = gBase.ReadSystemSetting("SQLServerList", True)
             If databaseServerList.Length = 0 Then databaseServerList = UserPrefRead(_sqlSectionKey, "SQLServerList", True)
             Return databaseServerList
         End Get
         Set(ByVal Value As String)
             If Value.Length > 0 Then
-                SaveSystemSetting("SQLServerList", Value, True)
+                gBase.SaveSystemSetting("SQLServerList", Value, True)
                 UserPrefSave(_sqlSectionKey, "SQLServerList", Value, True)
             End If
         End Set
     End Property
     Friend Property SQLDatabaseList() As String
         Get
-            Dim databaseList As String = ReadSystemSetting("SQLDatabaseList", True)
+            Dim databaseList As String = gBase.ReadSystemSetting("SQLDatabaseList", True)
             If databaseList.Length = 0 Then
                 databaseList = UserPrefRead(_sqlSectionKey, "SQLDatabaseList", True)
                 If databaseList.Length > 0 Then
@@ -207,7 +207,7 @@ Partial Module mData
             If Value.Length > 0 Then
                 If Value.Contains(SQL_DELIM) Then Value = Value.Substring(Value.IndexOf(SQL_DELIM) + SQL_DELIM.Length)
                 If Value.Length > 0 Then
-                    SaveSystemSetting("SQLDatabaseList", Value, True)
+                    gBase.SaveSystemSetting("SQLDatabaseList", Value, True)
                     UserPrefSave(_sqlSectionKey, "SQLDatabaseList", Value, True)
                 End If
             End If

@@ -267,7 +267,7 @@ Friend Class objContactNotes
     End Sub
 
 
-    Friend Overrides Function RunToolsOption(fieldName As String, buttonText As String, fieldValue As String, ctrlAction As Integer, Optional currentKeyID As String = "") As Boolean
+    Friend Overrides Function RunToolsOption(fieldName As String, buttonText As String, fieldValue As String, ctrlAction As Integer, currentKeyID As String) As Boolean
         Dim response As Boolean = False
         Try
             Select Case ctrlAction

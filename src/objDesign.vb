@@ -126,7 +126,7 @@ Class objDesign
                 ' they would be filled from ReadFieldList instead of through RunToolsOption with
                 ' action 300, which loads the parent table's active rows.
                 If fldCntls(i) = "cbo-refresh" Or fldCntls(i) = "cbo-refresh-" Then
-                    Me.RunToolsOption(fldName, "", "", 300)
+                    Me.RunToolsOption(fldName, "", "", 300, "")
 
                 ElseIf fldCntls(i) = "txt" Or fldCntls(i).StartsWith("txt") Then
                     TypeAheadFillList(fldName)
@@ -190,7 +190,7 @@ Class objDesign
         End Try
     End Sub
 
-    Friend Overrides Function RunToolsOption(fieldName As String, buttonText As String, fieldValue As String, ctrlAction As Integer, Optional currentKeyID As String = "") As Boolean
+    Friend Overrides Function RunToolsOption(fieldName As String, buttonText As String, fieldValue As String, ctrlAction As Integer, currentKeyID As String) As Boolean
         Dim runSystemEvents As Boolean = False
         Dim success As Boolean = False
         Dim i As Integer = 0
@@ -213,7 +213,7 @@ Class objDesign
                         ct = _childTables
                         ' Only the first of several pipe-separated child tables is color-coded.
                         If ct.Contains("|") Then ct = ct.Substring(0, ct.IndexOf("|"))
-                        Dim [tO] As objDesign = ReferenceToTableObject(promptUser, ct)
+                        Dim [tO] As objDesign = gBase.ReferenceToTableObject(promptUser, ct)
                         If [tO] IsNot Nothing Then [tO].ShowConditionalColorCodes()
                     End If
                 Case "Update Tax Rates"
@@ -394,7 +394,7 @@ Class objDesign
 
                         Case 800
 
-                            ShowColorDialog(_cFlds, fieldName, fieldValue)
+                            gBase.ShowColorDialog(_cFlds, fieldName, fieldValue)
 
                         Case 900
 
@@ -448,7 +448,7 @@ Class objDesign
         Dim rowList As New ArrayList
         ' Pipes around the list make the lookup match whole table names only, so "Type" does not
         ' match "Types".
-        Dim appTables As String = "|" & AppAllTables(True) & "|"
+        Dim appTables As String = "|" & gBase.AppAllTables(True) & "|"
         Try
 
             If fieldName.EndsWith("_ID") Then

@@ -615,7 +615,7 @@ Done:
                             End If
 
                             If dateTakenField.Length > 0 Then
-                                Dim dateTaken As String = PhotoDateTaken(mainFile1Name)
+                                Dim dateTaken As String = gImages.PhotoDateTaken(mainFile1Name)
                                 If dateTaken.Length > 0 Then
                                     If IsDate(dateTaken) Then
                                         dRow(dateTakenField) = CDate(dateTaken)

@@ -352,7 +352,7 @@ Friend Class objSysAttach
     End Function
 
     Friend Function GetNextFileNo() As Integer
-        Return NextAutoNumber()
+        Return NextAutoNumber("")
     End Function
 
     Private Sub AttachFile(ByVal fileName As String)
@@ -437,7 +437,7 @@ Friend Class objSysAttach
                         If newKeyID.Length > 0 Then
                             If openRecord = True And _pastedTextAttachKey.Length > 0 Then
 
-                                LoadNavigator(True, True, 0, , , True) 'get current table in View
+                                LoadNavigator(True, True, 0, "", "", True, True) 'get current table in View
                             Else
                                 ' A beep means the text was attached but the record was not
                                 ' opened.
@@ -462,7 +462,7 @@ Friend Class objSysAttach
                         If File.Exists(filePath) Then
                             Dim nKID As String = AddAttachmentFromSourceTable(filePath, imgName, srcKey, srcTbl, "Clipboard", "Image Pasted from Clipboard " & Date.Today.ToShortDateString)
                             If nKID.Length > 0 Then
-                                If openRecord = True And _pastedTextAttachKey.Length > 0 Then LoadNavigator(True, True, 0, , , True) 'get current table in View
+                                If openRecord = True And _pastedTextAttachKey.Length > 0 Then LoadNavigator(True, True, 0, "", "", True, True) 'get current table in View
                             End If
                         End If
                     End If
@@ -513,7 +513,7 @@ Friend Class objSysAttach
                             Dim newKeyID As String = AddAttachmentFromSourceTable(fPath, filedescr, srcKey, srcTbl, "Clipboard", "Pasted from Email " & Date.Today.ToShortDateString)
                             If newKeyID.Length > 0 Then
                                 If openRecord = True And _pastedTextAttachKey.Length > 0 Then
-                                    LoadNavigator(True, True, 0, , , True) 'get current table in View
+                                    LoadNavigator(True, True, 0, "", "", True, True) 'get current table in View
                                 Else
                                     Beep()
                                 End If
@@ -538,7 +538,7 @@ Friend Class objSysAttach
                                 Next
                                 If openRecord = True And newKeyID.Length > 0 Then
 
-                                    LoadNavigator(True, True, 0, , , True) 'get current table in View
+                                    LoadNavigator(True, True, 0, "", "", True, True) 'get current table in View
                                 Else
                                     ' Here a beep also follows when no file was attached.
                                     Beep()
@@ -675,7 +675,7 @@ Friend Class objSysAttach
                 ' A form page is opened first when none exists, then the navigator is limited to
                 ' that one key.
                 If _fEdit Is Nothing Then OpenFormPage()
-                LoadNavigator(True, True, 0, filt, , False)
+                LoadNavigator(True, True, 0, filt, "", False, True)
             End If
         Catch ex As Exception
             gLogs.WriteToLog(ex, True)
@@ -774,7 +774,7 @@ Friend Class objSysAttach
             ' skipped, and the result counts deletions that reported success.
             For Each parID As String In idList
                 If parID.Length > 0 Then
-                    If DeleteRecord(parID, , , , , True) Then rtrn += 1
+                    If DeleteRecord(parID, False, False, False, "", True) Then rtrn += 1
                 End If
             Next
         Catch ex As Exception
@@ -964,7 +964,7 @@ Friend Class objSysAttach
             If Not attRow Is Nothing Then
                 ' Any result from zero up counts as success here, as in SaveAttachmentRow, while
                 ' AddAttachmentFromSourceTable needs a positive one.
-                rtrn = SaveDataRow(attRow, isNewRecord, , True) > -1
+                rtrn = SaveDataRow(attRow, isNewRecord, False, True) > -1
             End If
         Catch ex As Exception
             rtrn = False
@@ -1018,7 +1018,7 @@ Friend Class objSysAttach
                 newRow("Parent_Table") = parentTable
                 newRow("Parent_KeyID") = parentKeyID
                 'this adds a new record. The user then goes into the form to add another record to the table and updates are made
-                Dim keyID As Integer = SaveDataRow(newRow, True,, True)
+                Dim keyID As Integer = SaveDataRow(newRow, True, False, True)
                 ' Only a positive result counts as saved here. The new key is also left in
                 ' _pastedTextAttachKey, which PasteFromClipboard tests after the call.
                 If keyID > 0 Then
@@ -1066,7 +1066,7 @@ Friend Class objSysAttach
                         popRow("Parent_Table") = ""
                         popRow("Parent_KeyID") = ""
                         popRow.EndEdit()
-                        newKeyVal = SaveDataRow(popRow, False, , True)
+                        newKeyVal = SaveDataRow(popRow, False, False, True)
                         If newKeyVal > 0 Then attachCount += 1
                     Next
                 End If
@@ -1108,7 +1108,7 @@ Friend Class objSysAttach
                                 tmp = DetachAttachmentFromDataRow(dRow, False, False, True)
                                 'get text from document. Specify textToFind as "" to get whole document.
                                 If tmp.Length > 0 Then
-                                    Dim excelTbl As DataTable = gData.ReadDataTable(tmp)
+                                    Dim excelTbl As DataTable = gData.ReadDataTable(tmp, "", "")
                                     If Not excelTbl Is Nothing Then
                                         If excelTbl.Rows.Count > 0 Then
                                             For Each excelRow As DataRow In excelTbl.Rows
@@ -1279,7 +1279,7 @@ Friend Class objSysAttach
                                             ' Only a positive result from SaveDataRow drops the
                                             ' entry from tracking. On any other result the file
                                             ' stays listed and can be reattached later.
-                                            Dim rec As Integer = SaveDataRow(popRow,,, True)
+                                            Dim rec As Integer = SaveDataRow(popRow, False, False, True)
                                             If rec > 0 Then
                                                 ' Entries are blanked instead of removed so the four
                                                 ' tracking lists keep the same index for the rest of
@@ -1416,7 +1416,7 @@ Friend Class objSysAttach
                                     End Select
                                 End If
                             End If
-                            gWait.ShowProgressBar()
+                            gWait.ShowProgressBar("")
                         End If
                     Next
                 End If
@@ -1426,7 +1426,7 @@ Friend Class objSysAttach
             ' an empty list.
             pdfList = Nothing
         Finally
-            gWait.ShowProgressBar()
+            gWait.ShowProgressBar("")
         End Try
         Return pdfList
     End Function
@@ -1565,7 +1565,7 @@ Friend Class objSysAttach
                 If File.Exists(fileName) Then
                     If openFile Then
                         Application.DoEvents()
-                        gFiles.LaunchFile(fileName)
+                        gFiles.LaunchFile(fileName, 0)
                         Dim infoReader As IO.FileInfo
                         infoReader = New IO.FileInfo(fileName)
                         ' The write time is recorded right after the file is written and launched.

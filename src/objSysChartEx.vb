@@ -454,7 +454,7 @@ Class objSysChartEx
 							Dim tblList As New ArrayList
 							Select Case fieldName
 								Case _parentNavFld
-									tblList = ReadFieldList(_parentTable, fieldName, fldFilter, "", False, False)
+									tblList = gBase.ReadFieldList(_parentTable, fieldName, fldFilter, "", False, False)
 								Case Else
 									Exit Try
 							End Select
@@ -489,7 +489,7 @@ Class objSysChartEx
 										'remove value
 										_cFlds.RemoveListValue(useTable, fieldName)
 									Else
-										Dim tblList() As String = AppAllTables(True).Split("|"c)
+										Dim tblList() As String = gBase.AppAllTables(True).Split("|"c)
 										useTable = ShowListBox(tblList, "", "Choose The Table Name", True, False, False, False)
 										' A blank choice from the picker adds nothing.
 										If useTable.Length > 0 Then
@@ -508,7 +508,7 @@ Class objSysChartEx
 						Case 750
 							'---------------------------------------
 						Case 800
-							ShowColorDialog(_cFlds, fieldName, fieldValue)
+							gBase.ShowColorDialog(_cFlds, fieldName, fieldValue)
 							'---------------------------------------
 						Case 900
 							'---------------------------------------

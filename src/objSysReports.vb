@@ -80,7 +80,7 @@ Class objSysReports
     Private _useToPrintCalendarOption As String = "<Print Calendars>"   'DO NOT CHANGE THIS SETTING
     Private _useToPrintReceipts As String = "<Print Cash Register Receipt>" ' DO NOT CHANGE THIS SETTING
     Private _lastExportFolder As String = ""
-    Private _allAppTables As String = AppAllTables(True)
+    Private _allAppTables As String = gBase.AppAllTables(True)
 
 
     Friend ReportPromptText As String = ""
@@ -246,7 +246,7 @@ Class objSysReports
                             cFlds.FillComboListBox(list, fldName, enabled, active, False)
                             list = Nothing
                         Case "Menu_Table"
-                            Dim strList As String = AppAllTables(True)
+                            Dim strList As String = gBase.AppAllTables(True)
                             strList &= "|" & _useToPrintChartOption
                             strList &= "|" & _useToPrintCalendarOption
                             ' The receipt option is offered only when some table name contains
@@ -366,7 +366,7 @@ Class objSysReports
                                     ' The button texts come from "Add;Delete" in _fldButtonsEx and
                                     ' are compared in lower case.
                                     If buttonText.ToLower = "add" Then
-                                        Dim list As ArrayList = ReadFieldList(_tblSysSecurity, "User_Name", FILTER_ACTIVE, "", False, False)
+                                        Dim list As ArrayList = gBase.ReadFieldList(_tblSysSecurity, "User_Name", FILTER_ACTIVE, "", False, False)
                                         If list.Count > 0 Then
                                             selectionList = ShowCheckListBox(list, fldList, "Choose Who Can Run This Report", False, False, False)
                                             If selectionList IsNot Nothing Then
@@ -409,7 +409,7 @@ Class objSysReports
 
                                     ' Non-numeric text makes CInt throw, so the dialog never
                                     ' opens.
-                                    Dim nColor As Color = ShowColorDialog(Color.FromArgb(CInt(hexColorValue)), True)
+                                    Dim nColor As Color = gDialogs.ShowColorDialog(Color.FromArgb(CInt(hexColorValue)), True)
                                     _cFlds.SetFieldValue(nColor.ToArgb.ToString, "Default_Color", "")
                                     _cFlds.SetFieldTextColor(nColor, "Default_Color", False)
 
@@ -597,7 +597,7 @@ Class objSysReports
     Friend Function CompanyUseDate() As String
         Dim setting As String = ""
         Try
-            setting = ReadSystemSetting("CompanyUseDate", False, False)
+            setting = gBase.ReadSystemSetting("CompanyUseDate", False, False)
         Catch ex As Exception
             WriteToLog(ex, True, "")
         End Try
@@ -607,7 +607,7 @@ Class objSysReports
     Friend Function CompanyUseDateSave(ByVal setting As String) As Boolean
         Dim success As Boolean
         Try
-            success = SaveSystemSetting("CompanyUseDate", setting, False, "", False)
+            success = gBase.SaveSystemSetting("CompanyUseDate", setting, False, "", False)
         Catch ex As Exception
             WriteToLog(ex, True, "")
         End Try
@@ -621,7 +621,7 @@ Class objSysReports
             ' Setting keys use a two-digit index: 3 gives "CompanyInfo03" and 12 gives
             ' "CompanyInfo12". 123 stays "CompanyInfo123" because PadLeft never shortens.
             idxText = itemIdx.ToString.PadLeft(2, "0"c)
-            infoText = ReadSystemSetting("CompanyInfo" & idxText, False, False)
+            infoText = gBase.ReadSystemSetting("CompanyInfo" & idxText, False, False)
         Catch ex As Exception
             WriteToLog(ex, True, "")
         End Try
@@ -633,7 +633,7 @@ Class objSysReports
         Dim idxText As String = ""
         Try
             idxText = itemIdx.ToString.PadLeft(2, "0"c)
-            success = SaveSystemSetting("CompanyInfo" & idxText, infoText, False, "", False)
+            success = gBase.SaveSystemSetting("CompanyInfo" & idxText, infoText, False, "", False)
         Catch ex As Exception
             WriteToLog(ex, True, "")
         End Try
@@ -882,7 +882,7 @@ Class objSysReports
         Dim outFile As String = ""
         Dim tmpl As Byte() = Nothing
         Dim fldName As String = "Report_Template"
-        Dim fileName As String = CleanupTableName(reportTitle, False)
+        Dim fileName As String = gText.CleanupTableName(reportTitle, False)
         Dim useSample As Boolean = True
 
         Try
@@ -940,7 +940,7 @@ Class objSysReports
                 dispIdx = dTbl.Columns("Display_Value").Ordinal 'this column contains the list of template names for use in the dialog
                 tmplPath = ShowListBox(dTbl, tmplPath, "Please choose a report template.", dispIdx, True, -1, False, False, False)
                 If tmplPath.Length > 0 Then
-                    Dim fileName As String = CleanupTableName(tmplPath, False)
+                    Dim fileName As String = gText.CleanupTableName(tmplPath, False)
                     fileName = CreateTempDirTempFile(".xml", fileName, "")
 
                     For Each row As DataRow In dTbl.Rows
@@ -1622,7 +1622,7 @@ Class objSysReports
                                 Dim tmp() As String = fldList.Split(New Char() {"|"c})
                                 tmpPath = CreateTempDirTempFile(".txt", "", "")
                                 File.WriteAllLines(tmpPath, tmp)
-                                If File.Exists(tmpPath) Then LaunchFile(tmpPath, 0, False)
+                                If File.Exists(tmpPath) Then gFiles.LaunchFile(tmpPath, 0, False)
                                 tmp = Nothing
                             End If
                         End If
@@ -1753,7 +1753,7 @@ Class objSysReports
                     Case Else
                         If showMessages Then
                             Dim msg As String = "The data source type, " & dbType & ", is not compatible for this utility."
-                            If IsMultiSourceApplication Then
+                            If gApp.IsMultiSourceApplication Then
                                 msg &= " Use Designer To import the data into a temporary table in an Access or SQL database, then redirect the report query to that data table."
                             Else
                                 msg &= " Please contact support for assistance."

@@ -174,7 +174,7 @@ Friend Class objSysSettings
             ' _optionBtnsSQL & "|-|" & _optionBtnsAdmin. With neither, only the base items remain.
             If gApp.LicenseIsEnterprise Then toolsSuffix = _optionBtnsSQL
             'select proper Admin Tools options for Login
-            If gBase.SupportAdminIsLoggedIn() Then toolsSuffix &= "|-|" & _optionBtnsAdmin
+            If gBase.SupportAdminIsLoggedIn Then toolsSuffix &= "|-|" & _optionBtnsAdmin
             _optionBtns = _optionBtnsEx & toolsSuffix
             ' The sheet menu offers exactly the same items as the form menu.
             _optionSheetBtns = _optionBtns

@@ -289,7 +289,7 @@ Friend Class objSystemRep
         End Try
 
     End Sub
-    Friend Overrides Function RunToolsOption(ByVal fieldName As String, ByVal buttonText As String, ByVal fieldValue As String, ByVal ctrlAction As Integer, Optional currentKeyID As String = "") As Boolean
+    Friend Overrides Function RunToolsOption(ByVal fieldName As String, ByVal buttonText As String, ByVal fieldValue As String, ByVal ctrlAction As Integer, ByVal currentKeyID As String) As Boolean
 
         'control any action from the controls on this form other than simple text entry
         'this procedure is called before and after the value is stored in the current record (stage below)
@@ -395,7 +395,7 @@ Friend Class objSystemRep
                     'pass through
                 Case gCONSTANTS.ctlColor ' 800 'if calling the color picket sheet
 
-                    ShowColorDialog(_cFlds, fieldName, fieldValue)
+                    gBase.ShowColorDialog(_cFlds, fieldName, fieldValue)
                     'disable if you are not using a color field in your options
                     ''pass the current color value or the color field that needs to be controlled by the color picker
 

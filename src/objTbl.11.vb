@@ -2,12 +2,6 @@ Imports System.IO
 
 Partial Friend Class objTbl
 
-    Friend _condFormattingEnabled As Boolean
-    Friend _condFmtApplyColorsToBackground As Boolean
-    Friend _condFmtLockFieldValues As Boolean
-    Friend _condFmtFieldNames As String
-    Friend _condFmtFieldValues As String
-    Friend _condFmtFieldColors As String
 
     Friend Function ReadAggregateValue(ByVal fieldName As String, ByVal filterText As String, ByVal calculationType As String) As String
 
@@ -600,7 +594,7 @@ Partial Friend Class objTbl
                         End If
 
                     Case "open"
-                        LaunchFile(gPath, 0, False)
+                        gFiles.LaunchFile(gPath, 0, False)
 
                     Case "openfile"
 
@@ -619,7 +613,7 @@ Partial Friend Class objTbl
 
                                     If runOK Then
                                         gWait.ShowProgressBar("Opening " & fPath & "...")
-                                        LaunchFile(fPath, 0, False)
+                                        gFiles.LaunchFile(fPath, 0, False)
                                         gWait.ShowProgressBar("")
                                     End If
                                 Else

@@ -1,12 +1,4 @@
 Partial Friend Class objTbl
-    Friend _navTbl As DataTable
-    Friend _linkTbl As DataTable
-    Friend _autoNumFieldType As String
-    Private _isParentTable As Boolean
-    Friend _parentKeyFld As String
-    Friend _parentNavFld As String
-    Friend _childTables As String
-    Friend WithEvents _cNav As ctrlNav
     ''' <summary>
     ''' Loads settings and data only on the first successful call. If loading fails, _isInitialized
     ''' stays False and the next call tries again. Errors are logged, not raised, so callers only

@@ -5,10 +5,8 @@ Imports System.Data.SQLite
 
 Partial Friend Class objTbl
 
-    Friend WithEvents _nEdit As fEdit
 
     'object field information
-    Friend _defaultColumnWidth2 As Integer
 
     Private Sub _fPage__RequestDeduplicateTable(ByVal filterText As String) Handles _fPage._RequestDeduplicateTable
 

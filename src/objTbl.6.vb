@@ -314,7 +314,7 @@ Partial Friend Class objTbl
                 End If
 
                 ' A child table notifies its parent once for the whole batch, not once per row.
-                If _isChildTable Then ParentChildRecordSaved(_tableName, _parentTable, _parentRecordKeyID)
+                If _isChildTable Then gBase.ParentChildRecordSaved(_tableName, _parentTable, _parentRecordKeyID)
 
             End If
 

@@ -1,7 +1,5 @@
 Partial Friend Class objTbl
 
-    Friend _parentRecordKeyID As String
-    Friend _optionSheetBtns As String
 
     ''' <summary>
     ''' When dRow is Nothing, a new record row is created first. Because dRow is ByRef, the caller

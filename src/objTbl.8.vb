@@ -11,7 +11,6 @@ Partial Friend Class objTbl
 
 #Region " Table Settings "
 
-    Friend _autoNumIncrementOnCopy As Boolean 'If yes, then when copying a record, increment auto-number in copy
 
 #End Region
 
