@@ -143,12 +143,13 @@ Partial Friend Class ctrlFlds
                 If TypeOf (myControl) Is ctrlRichText Then
                     CType(myControl, ctrlRichText).CloseControl()
                 End If
-                ' btnOpts, btnStickyNote and tsOptions are designer fields that get reused, so
-                ' they are only hidden or emptied. Every other child of Panel1 is removed and
-                ' disposed.
+                ' btnOpts, btnStickyNote, tsOptions, pnlHidden and pnlControls are designer fields
+                ' that get reused, so they are only hidden, emptied or kept. Every other child of
+                ' Panel1 is removed and disposed.
                 Select Case myControl.Name
                     Case "btnOpts", "btnStickyNote"
                         myControl.Visible = False
+                    Case "pnlHidden", "pnlControls"
                     Case "tsOptions"
                         If tsOptions IsNot Nothing Then
                             If tsOptions.Items.Count > 0 Then

@@ -228,7 +228,7 @@ Friend NotInheritable Class gMSOutlook
 
     If (InitializeOutTalker(False, True) = False) Then Return False
     Dim olApp As Object = Nothing
-    olApp = GetObject(Nothing, "Outlook.Application")
+    olApp = CreateObject("Outlook.Application")
     ' 429 means no running instance could be reached, so a new one is created.
     If (Err.Number = 429) Then olApp = CreateObject("Outlook.Application") 'ErrorNum 429
     If (olApp Is Nothing) Then
@@ -319,7 +319,7 @@ Friend NotInheritable Class gMSOutlook
     If (InitializeOutTalker(False, False) = False) Then Return Nothing
     Dim olApp As Object
     Dim leaveOpen As Boolean = False
-    olApp = GetObject(Nothing, "Outlook.Application")
+    olApp = CreateObject("Outlook.Application")
     ' leaveOpen is True only when this call started Outlook itself.
     If (Err.Number = 429) Then olApp = CreateObject("Outlook.application") : leaveOpen = True
     If (olApp Is Nothing) Then
@@ -374,7 +374,7 @@ Friend NotInheritable Class gMSOutlook
 
     If (InitializeOutTalker(False, False) = False) Then Exit Sub
     Dim leaveOpen As Boolean = False
-    Dim olApp As Object = GetObject(Nothing, "Outlook.Application")
+    Dim olApp As Object = CreateObject("Outlook.Application")
     If (Err.Number = 429) Then olApp = CreateObject("Outlook.application") : leaveOpen = True
     If (olApp Is Nothing) Then
       ShowNoConnectMessage()
@@ -615,7 +615,7 @@ Friend NotInheritable Class gMSOutlook
     Dim result As Integer = 0
     If (InitializeOutTalker(False, False) = False) Then Return Nothing
     Dim leaveOpen As Boolean = False
-    Dim olApp As Object = GetObject(Nothing, "Outlook.Application")
+    Dim olApp As Object = CreateObject("Outlook.Application")
     If (Err.Number = 429) Then olApp = CreateObject("Outlook.application") : leaveOpen = True
     If (olApp Is Nothing) Then
       ShowNoConnectMessage()
@@ -737,7 +737,7 @@ Friend NotInheritable Class gMSOutlook
 
     If (InitializeOutTalker(False, False) = True) Then
       leaveOpen = False
-      olApp = GetObject(Nothing, "Outlook.Application")
+      olApp = CreateObject("Outlook.Application")
       If (Err.Number = 429) Then olApp = CreateObject("Outlook.application") : leaveOpen = True
       If (olApp Is Nothing) Then
         ShowNoConnectMessage()
@@ -780,7 +780,7 @@ Friend NotInheritable Class gMSOutlook
 
     If (InitializeOutTalker(False, False) = True) Then
       leaveOpen = False
-      olApp = GetObject(Nothing, "Outlook.Application")
+      olApp = CreateObject("Outlook.Application")
       If (Err.Number = 429) Then olApp = CreateObject("Outlook.application") : leaveOpen = True
       If (olApp Is Nothing) Then
         ShowNoConnectMessage()
@@ -825,7 +825,7 @@ Friend NotInheritable Class gMSOutlook
     Dim msgCount As Integer = 0
 
     Dim leaveOpen As Boolean = False
-    Dim olApp As Object = GetObject(Nothing, "Outlook.Application")
+    Dim olApp As Object = CreateObject("Outlook.Application")
     ' This call is outside the Try block, so a failure to reach Outlook is raised to the caller
     ' rather than returning Nothing.
     If (olApp Is Nothing) Then Return Nothing
@@ -1411,7 +1411,7 @@ Friend NotInheritable Class gMSOutlook
     '++
 
     Dim leaveOpen As Boolean = False
-    Dim olApp As Object = GetObject(Nothing, "Outlook.Application")
+    Dim olApp As Object = CreateObject("Outlook.Application")
     ' GetObject sits outside the Try here, so if no Outlook instance can be reached the exception
     ' goes to the caller.
     If (olApp Is Nothing) Then Return Nothing
@@ -1630,7 +1630,7 @@ Friend NotInheritable Class gMSOutlook
 
     Dim result As Boolean = False
 
-    Dim olApp As Object = GetObject(Nothing, "Outlook.Application")
+    Dim olApp As Object = CreateObject("Outlook.Application")
     If (olApp Is Nothing) Then Return False
     Dim oNsp As Object = Nothing
     Dim selMail As Object = Nothing
@@ -1679,7 +1679,7 @@ Friend NotInheritable Class gMSOutlook
     '++
     Dim nCount As Integer = 0
 
-    Dim olApp As Object = GetObject(Nothing, "Outlook.Application")
+    Dim olApp As Object = CreateObject("Outlook.Application")
     If (olApp Is Nothing) Then Return 0
     Dim oNsp As Object = Nothing
     Dim selMail As Object = Nothing
@@ -1766,7 +1766,7 @@ Friend NotInheritable Class gMSOutlook
 
     Dim leaveOpen As Boolean = False
     Dim result As String = ""
-    Dim olApp As Object = GetObject(Nothing, "Outlook.Application")
+    Dim olApp As Object = CreateObject("Outlook.Application")
     If (olApp Is Nothing) Then Return Nothing
     If (Err.Number = 429) Then olApp = CreateObject("Outlook.application") : leaveOpen = True
     Dim oNsp As Object = Nothing
@@ -1827,7 +1827,7 @@ Friend NotInheritable Class gMSOutlook
   Friend Shared Function ReadAllEmailAccounts(Optional ByVal returnAsLowerCase As Boolean = False) As List(Of String)
 
     Dim leaveOpen As Boolean = False
-    Dim olApp As Object = GetObject(Nothing, "Outlook.Application")
+    Dim olApp As Object = CreateObject("Outlook.Application")
     If (olApp Is Nothing) Then Return Nothing
     If (Err.Number = 429) Then olApp = CreateObject("Outlook.application") : leaveOpen = True
     Dim emailAccounts As New List(Of String)

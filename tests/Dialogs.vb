@@ -1,0 +1,68 @@
+''' <summary>
+''' Answers the program's modal dialogs as a user would: while an action runs, a background thread
+''' looks for an open window and clicks the button with the next given text.
+''' </summary>
+Friend Module Dialogs
+    Private ReadOnly _answers As New Queue(Of String)
+    Private _watcher As Threading.Thread
+
+    ''' <summary>
+    ''' Queues answers (button texts, in order) for the dialogs that the next actions show.
+    ''' </summary>
+    Friend Sub Answer(ParamArray buttonTexts() As String)
+        SyncLock _answers
+            For Each t In buttonTexts
+                _answers.Enqueue(t)
+            Next
+        End SyncLock
+        If _watcher Is Nothing Then
+            _watcher = New Threading.Thread(AddressOf Watch) With {.IsBackground = True}
+            _watcher.Start()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' True when every queued answer has been given.
+    ''' </summary>
+    Friend ReadOnly Property AllAnswered As Boolean
+        Get
+            SyncLock _answers
+                Return _answers.Count = 0
+            End SyncLock
+        End Get
+    End Property
+
+    Private Sub Watch()
+        Do
+            Threading.Thread.Sleep(300)
+            Dim text As String
+            SyncLock _answers
+                If _answers.Count = 0 Then Continue Do
+                text = _answers.Peek()
+            End SyncLock
+            Try
+                For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                    If Not f.Visible Then Continue For
+                    Dim btn = FindButton(f, text)
+                    If btn Is Nothing Then Continue For
+                    SyncLock _answers
+                        _answers.Dequeue()
+                    End SyncLock
+                    f.BeginInvoke(New MethodInvoker(AddressOf btn.PerformClick))
+                    Exit For
+                Next
+            Catch ex As InvalidOperationException
+                ' the list of open windows changed while it was read; look again
+            End Try
+        Loop
+    End Sub
+
+    Private Function FindButton(parent As Control, text As String) As Button
+        For Each c As Control In parent.Controls.Cast(Of Control).ToArray()
+            If TypeOf c Is Button AndAlso c.Visible AndAlso c.Text.Replace("&", "") = text Then Return CType(c, Button)
+            Dim inner = FindButton(c, text)
+            If inner IsNot Nothing Then Return inner
+        Next
+        Return Nothing
+    End Function
+End Module
