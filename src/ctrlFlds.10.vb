@@ -333,7 +333,7 @@ Partial Class ctrlFlds
         End If
     End Sub
 
-    Private Sub miDefaultSet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub miDefaultSet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miDefaultSet.Click
         On Error Resume Next
         mnuDefaults.Close()
         ' This needs a prior right-click. DefaultValueUpdate clears the name afterwards, so a
@@ -344,7 +344,7 @@ Partial Class ctrlFlds
         End If
     End Sub
 
-    Private Sub miDefaultClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub miDefaultClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miDefaultClear.Click
         If _ctrlClicked.Length > 0 Then
             DefaultValueUpdate("")
         End If
@@ -361,7 +361,7 @@ Partial Class ctrlFlds
         RaiseEvent _DefaultValueChanged(fieldName, newDefaultValue)
     End Sub
 
-    Private Sub miRefreshList_Click(sender As Object, e As EventArgs)
+    Private Sub miRefreshList_Click(sender As Object, e As EventArgs) Handles miRefreshList.Click
         mnuDefaults.Close()
         Dim existCtrl As Control = FindMyControl(_ctrlClicked)
         If Not existCtrl Is Nothing Then
@@ -372,7 +372,7 @@ Partial Class ctrlFlds
         End If
     End Sub
 
-    Private Sub miSearchList_Click(sender As Object, e As EventArgs)
+    Private Sub miSearchList_Click(sender As Object, e As EventArgs) Handles miSearchList.Click
         Dim fc As ComboBox
         mnuDefaults.Close()
         Dim existCtrl As Control = FindMyControl(_ctrlClicked)

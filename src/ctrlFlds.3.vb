@@ -191,6 +191,8 @@ Partial Friend Class ctrlFlds
             autoWidth = defaultColWidth
 
             If Me.Width < autoWidth + ctrlLeft + 15 Then Me.Width = autoWidth + ctrlLeft + 15
+            ' Mono leaves the hidden Panel1 out of the anchor layout, so it is widened with the control here.
+            Panel1.Width = Me.Width - 4
             If _isTabletMode Then
                 _minCtrlWidth = Panel1.Width - ctrlLeft
             Else
@@ -268,6 +270,7 @@ Partial Friend Class ctrlFlds
                                     If defaultColWidth2 = 0 Then defaultColWidth2 = defaultColWidth
                                     autoWidth = defaultColWidth2 '******** set the second column field width
                                     If Me.Width < autoWidth + ctrlLeft + 15 Then Me.Width = autoWidth + ctrlLeft + 15
+                                    Panel1.Width = Me.Width - 4
                                     _minCtrlWidth = Panel1.Width - (ctrlLeft + 15)
                                 End If
                             End If

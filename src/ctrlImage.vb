@@ -509,7 +509,9 @@ Friend Class ctrlImage
                     .Width = _idealWidth ' 362
                     .Height = _idealHt '122
 
-                    .Image = picMeasure.Image
+                    ' Mono reads no resolution from a decoded photo and then draws nothing at its own
+                    ' size, so the box shows a copy, which has the screen's resolution.
+                    .Image = New Bitmap(picMeasure.Image)
 
                     If blnImgResizeRqd = True Then
                         .SizeMode = PictureBoxSizeMode.Zoom
@@ -609,7 +611,7 @@ Friend Class ctrlImage
                     .Width = _idealWidth ' 362
                     .Height = _idealHt '122
 
-                    .Image = picMeasure.Image
+                    .Image = New Bitmap(picMeasure.Image)
 
                     If blnImgResizeRqd = True Then
                         .SizeMode = PictureBoxSizeMode.Zoom
@@ -771,7 +773,7 @@ Friend Class ctrlImage
                         graphic.CopyFromScreen(screenLocation, Point.Empty, New Size(picImage.Width, picImage.Height))
                     End Using
 
-                    imgValue.Save(tempFile, ImageFormat.Bmp)
+                    imgValue.Save(tempFile.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Bmp)
 
                 End Using
 

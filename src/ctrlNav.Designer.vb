@@ -153,6 +153,7 @@ Partial Class ctrlNav
         Me.lstNav.Location = New System.Drawing.Point(3, 97)
         Me.lstNav.Name = "lstNav"
         Me.lstNav.Size = New System.Drawing.Size(417, 135)
+        Me.lstNav.MinimumSize = New System.Drawing.Size(0, 15)
         Me.lstNav.TabIndex = 2
         '
         'mnuUserFilter

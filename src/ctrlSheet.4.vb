@@ -336,6 +336,8 @@ Partial Friend Class ctrlSheet
             If DataGridView1 Is Nothing Then
                 DataGridView1 = New DataGridView
                 Me.Controls.Add(DataGridView1)
+                ' The grid's window is made before any binding: Mono rebinds a grid when its window is made and then drops the columns it generated.
+                Dim gridHandle As IntPtr = DataGridView1.Handle
 
                 Dim _gType As Type = DataGridView1.GetType
                 ' DoubleBuffered is not public on DataGridView, so reflection is the only way to

@@ -349,7 +349,7 @@ Partial Friend Class ctrlSheet
 			Me.ParentForm.TopMost = False
 			_preserveCurrentFilter = True
 			' Captured before the handler runs and before any reload that follows.
-			_firstDisplayedRow = DataGridView1.FirstDisplayedCell.RowIndex
+			_firstDisplayedRow = DataGridView1.FirstDisplayedScrollingRowIndex
 
 			' Exactly one action flag is True in each call. The grid reloads only when refreshGrid
 			' comes back True from the handler.

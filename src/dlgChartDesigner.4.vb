@@ -575,6 +575,7 @@ Partial Friend Class dlgChartDesigner
             ' SetupInterface.
             Bar_Column_Width.Text = "24"
             Label_Format_X.Text = "Text"
+            Label_Format_Y.Text = "Text"
             Data_Font_Format.Text = "Text"
             Pie_Style.Text = "Default"
             Pie_Label_Location.Text = "Outside"

@@ -94,10 +94,10 @@ Partial Friend Class dlgFeatures
         ' labels in ShowFeatures ("Calculators", "Converters", "Support"), or the next open falls
         ' back to the first tab.
         lastTab = Me.TabControl1.SelectedTab.Text
-        SaveSetting(_myAppName, "AllFeatures", "LastTab", lastTab)
+        Interaction.SaveSetting(_myAppName, "AllFeatures", "LastTab", lastTab)
         ' _utilType is assigned only in tabCalc_Selecting. Its value is read back by
         ' InitializeCalculators on the next open.
-        SaveSetting(_myAppName, "Financials", "LastCalculator", _utilType)
+        Interaction.SaveSetting(_myAppName, "Financials", "LastCalculator", _utilType)
     End Sub
 
     Friend Sub EnableDisableOptions()

@@ -399,7 +399,7 @@ Partial Friend Class dlgFeatures
             ' ... we are now ready to determine the number of months for payback
             '     NOTE: We also perform a sanity calc afterwards to determine
             '     the number of years for payback (total mths / 12)
-            _timeNumMonths = NPer(_timeIntRate / 12, _timeMonthlyPymt, _timeLoanAmount)
+            _timeNumMonths = NPer(_timeIntRate / 12, -_timeMonthlyPymt, _timeLoanAmount)
             If _timeNumMonths < 0 Then _timeNumMonths = _timeNumMonths * -1
             ' Mod 1 = 0 tests for a whole number: 24 shows as "24" and 30.5 as "30.50".
             If _timeNumMonths Mod 1 = 0 Then    ' remove the decimal portion

@@ -671,9 +671,9 @@ Partial Friend Class dlgFeatures
                         Case "cup(s)"
                             Select Case LCase(strTarget)
                                 Case "liter(s)", "cubic decimeter(s)"
-                                    dblResult = n * 0.0018
+                                    dblResult = n * 0.2365
                                 Case "milliliter(s)", "cubic centimeter(s)"
-                                    dblResult = n * 1.8
+                                    dblResult = n * 236.5
                                 Case "quart(s)"
                                     dblResult = n / 4
                                 Case "pint(s)"
@@ -706,11 +706,11 @@ Partial Friend Class dlgFeatures
                                 Case "gallon(s)"
                                     dblResult = n * 7.478
                                 Case "cup(s)"
-                                    dblResult = n * 239.2
+                                    dblResult = n * 119.6
                                 Case "cubic feet"
                                     dblResult = n
                                 Case "fluid ounce(s)"
-                                    dblResult = n * 1913.6
+                                    dblResult = n * 956.8
                                 Case "cubic inch(es)"
                                     ' 1728 is 12 × 12 × 12, the exact number of cubic inches in a
                                     ' cubic foot.

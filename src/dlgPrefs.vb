@@ -100,7 +100,7 @@ Friend Class dlgPrefs
                         Dim sName As String = aFullList(iPos).Replace("_", " ")
                         ' exclude system tables
                         If Not lAdmin Then
-                            If Not sExclude.Contains("|" & sName & "|") Then
+                            If Not sExclude.Contains("|" & aFullList(iPos) & "|") Then
                                 .Items.Add(sName)
                             End If
                         Else
@@ -183,7 +183,7 @@ Friend Class dlgPrefs
                         sTbl = aFullList(iPos).Replace("_", " ")
                         ' exclude system tables
                         If Not lAdmin Then
-                            If Not sExclude.Contains("|" & sTbl & "|") Then
+                            If Not sExclude.Contains("|" & aFullList(iPos) & "|") Then
                                 .Items.Add(sTbl)
                             End If
                         Else

@@ -115,15 +115,15 @@ Partial Friend Class dlgPrint
         'Combines the lines from the text boxes and returns the newline separated template string.
         Dim rs As String = ""
         Try
-            ' The lines are joined with CrLf and there is no separator after the fifth line, so
-            ' empty trailing boxes still add their separators.
+            ' The lines are joined with CrLf; the breaks left by empty trailing boxes are trimmed,
+            ' so five empty boxes give "".
             rs = Me.txtLbl0.Text & vbNewLine
             rs = rs & Me.txtLbl1.Text & vbNewLine
             rs = rs & Me.txtLbl2.Text & vbNewLine
             rs = rs & Me.txtLbl3.Text & vbNewLine
             rs = rs & Me.txtLbl4.Text
 
-            rs = rs.TrimEnd(ControlChars.Cr)
+            rs = rs.TrimEnd(ControlChars.Cr, ControlChars.Lf)
         Catch ex As Exception
             gLogs.WriteToLog(ex, False, "")
         End Try
@@ -290,7 +290,7 @@ Partial Friend Class dlgPrint
             ' literal.
             Dim safeTable As String = Me._tableName.Replace("'", "''")
             wStr = "Table_Menus Like '%" & safeTable & "%' OR Table_Menus = '" & safeTable & "' AND " & mData.FILTER_ACTIVE
-            opt = gBase.ReadFieldList(gBase._tblSysChartEx, "System_ChartEx_ID", wStr, "", False, False)
+            opt = gBase.ReadFieldList(gBase._tblSysChartEx, "Chart_Name", wStr, "", False, False)
 
             With lstCharts
                 .Items.Clear()
@@ -423,6 +423,13 @@ Partial Friend Class dlgPrint
         Dim s As String = ""
 
         Try
+            ' The field lists of the two combos: date fields, and every non-system field as subject.
+            For i As Integer = 0 To _flds.GetUpperBound(0)
+                If _sysFlds.Contains("|" & _flds(i) & "|") Then Continue For
+                If _typs(i) = mData.FLDTYPE_DATE Then _datFldList.Add(_flds(i))
+                _cboCalFldList.Add(_flds(i))
+            Next
+
             'Setup the screen according to the user defined preferences.
             s = gPrefs.UserPrefRead(Me._tableName, "CalendarOrientation", False)
             If s = "1" Then

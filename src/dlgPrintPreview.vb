@@ -90,6 +90,8 @@ Friend Class dlgPrintPreview
             ' names; if a lookup finds nothing, the next property set throws, and the rest of the
             ' setup is skipped after logging.
             myToolbar = CType(Me.Controls("ToolStrip1"), ToolStrip)
+            ' Mono's PrintPreviewDialog has a ToolBar of its own instead, and keeps its own buttons.
+            If myToolbar Is Nothing Then Exit Try
             myToolbar.Font = New Font("Arial", myFontSize, FontStyle.Regular)
 
             btnXtra = CType(myToolbar.Items("onepageToolStripButton"), ToolStripButton)

@@ -1332,6 +1332,9 @@ Friend Class dlgQryPrompt
 
         Try
             numFields = 0
+            ' A retry after an invalid entry starts again from the query as it was prompted.
+            _qAry = _thisQuery.Split(" "c)
+            _userSelections = ""
             For numQItem = 0 To _qAry.GetUpperBound(0)
                 curFld = _qAry(numQItem).Trim
                 curFld = curFld.Replace(";", "")

@@ -121,6 +121,8 @@ Friend Class dlgReportBatch
 		End If
 	End Sub
 	Private Sub btnFields_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnFields.Click
+		If _dlgList Is Nothing OrElse _dlgList.IsDisposed Then _dlgList = New dlgFloater
+		_dlgList.ShowFloaterListBox(Me, New ArrayList(_fieldList), "", "Double-click a Field Name", Nothing, True, True, False, False, False)
 	End Sub
 	Private Sub btnRptFolder_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRptFolder.Click
 		Dim currFolder As String = txtReportFolder.Text

@@ -54,7 +54,7 @@ Friend Class dlgScriptMgr
         Try
             Dim myName As String = ""
             Dim myFld As String = ""
-            If mData.ShowQueryBuilder(myScript, myName, dbType, myFld, FLD_KEYID, CurrentConnectionString, "", True) Then
+            If mData.ShowQueryBuilder(myScript, myName, dbType, myFld, (FLD_KEYID), CurrentConnectionString, "", True) Then
                 txtScript.Text = myScript
             End If
 
@@ -186,9 +186,9 @@ Friend Class dlgScriptMgr
                             End If
                         End If
                     Else
-                        ' The count from this call is shown as what the statement affects; the
-                        ' same call runs again only if the user confirms.
-                        numRecs = gData.ExecuteUpdateQuery(_currentConn, qry, False, True)
+                        ' This test run is rolled back; its count is shown as what the statement
+                        ' affects, and the statement runs for real only if the user confirms.
+                        numRecs = gData.ExecuteUpdateQuery(_currentConn, qry, True, True)
                     End If
                     ' A negative count signals a failed statement.
                     If numRecs < 0 Then

@@ -252,7 +252,7 @@ Partial Friend Class dlgSetup
     ''' in pnlLists.
     ''' </summary>
     Private Sub InventorysAddItem(sender As Object, e As EventArgs) Handles btnCurrent_Status.Click, btnItem_Unit.Click, btnItem_Category.Click _
-        , btnItem_Condition.Click
+        , btnItem_Condition.Click, btnLocation_Name.Click, btnLocation_Group.Click
 
         Dim btn As Button = CType(sender, Button)
         Dim ctlName As String = btn.Name.Replace("btn", "")

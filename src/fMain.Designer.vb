@@ -365,6 +365,7 @@ Partial Class fMain
         Me.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
         Me.Name = "fMain"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "basicInventory"

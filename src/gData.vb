@@ -1299,7 +1299,7 @@ GetOut:
         '   Update matching records based on the unique key
         '   CANCEL
 
-        If gDataOLEDB.TableExists(dbConn, tableName) Then
+        If dbConn.Length > 0 AndAlso gDataOLEDB.TableExists(dbConn, tableName) Then
           ' NOTE: When called from custom code, this will be set, e.g., updating scenario data will have "update" set as the override variable
           If overrideReplaceOption.Length > 0 Then
             replaceOpt = overrideReplaceOption

@@ -22,8 +22,9 @@ Friend NotInheritable Class gDataAccess
             ' The file must already exist unless the caller is creating it.
             If System.IO.File.Exists(databaseName) Or isNewDatabase = True Then
                 ' .mdb files always use the Jet 4.0 provider; any other extension needs the ACE
-                ' provider to be found.
-                If databaseName.ToLower.EndsWith(".mdb") Then
+                ' provider to be found. Mono has no Jet (its OleDb objects end the process from their
+                ' finalizer), so there an .mdb file needs the ACE provider too.
+                If databaseName.ToLower.EndsWith(".mdb") And Type.GetType("Mono.Runtime") Is Nothing Then
                     newConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;" & "Data Source=" & databaseName & ";"
                     If accessPassword.Length > 0 Then newConnectionString &= "Jet OLEDB:Database Password=" & accessPassword & ";"
                 Else

@@ -731,7 +731,7 @@ Friend NotInheritable Class gDataBDF
                 Dim allFolders() As String = Directory.GetDirectories(databaseConnStr)
                 If allFolders IsNot Nothing Then
                     For Each dirPath As String In allFolders
-                        dirPath = dirPath.Substring(dirPath.LastIndexOf("\") + 1)
+                        dirPath = Path.GetFileName(dirPath)
                         success.Add(dirPath)
                     Next
                     allFolders = Nothing

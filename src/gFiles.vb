@@ -251,7 +251,7 @@ Friend NotInheritable Class gFiles
             Else
                 ' A full path keeps only its base name, so fileExt supplies the extension. For
                 ' example, "C:\x\pic.png" with ".jpg" gives "<temp>\pic.jpg".
-                If fileName.Contains(":\") Then
+                If Path.IsPathRooted(fileName) Then
                     fileName = Path.GetFileNameWithoutExtension(fileName)
                 End If
             End If
@@ -451,6 +451,9 @@ Friend NotInheritable Class gFiles
                 ' The "Print" verb needs shell execute, which is the .NET Framework default for
                 ' ProcessStartInfo.
                 fOpen.StartInfo.Verb = "Print"
+                ' Mono has no shell verbs, so there the file goes to the CUPS print command (which takes
+                ' the system's separator).
+                If Type.GetType("Mono.Runtime") IsNot Nothing Then fOpen.StartInfo = New ProcessStartInfo("lp", """" & filePath.Replace("\"c, Path.DirectorySeparatorChar) & """") With {.UseShellExecute = False}
             End If
 
             fOpen.Start()
@@ -476,6 +479,8 @@ Friend NotInheritable Class gFiles
             '        or it is LEFT OPEN after printing is done (i.e. won't do JPEG printing cleanly)
             If intOption = 1 Then
                 'Print only
+                ' lp has no window to close; closing it on Mono would end it before the job is queued.
+                If fOpen.StartInfo.FileName = "lp" Then fOpen.WaitForExit()
                 If Not fOpen.HasExited Then
                     fOpen.WaitForInputIdle()
                     fOpen.CloseMainWindow()
@@ -562,9 +567,10 @@ Friend NotInheritable Class gFiles
 
             If newFormat IsNot Nothing Then
                 ' Image.FromFile holds the source file open until Dispose, so the image is
-                ' released right after saving.
-                Dim currentImage As Image = Image.FromFile(fileName)
-                currentImage.Save(newFilename, newFormat)
+                ' released right after saving. GDI+ takes the paths as they are (no MONO_IOMAP), so
+                ' the program's backslashes become the system's separator.
+                Dim currentImage As Image = Image.FromFile(fileName.Replace("\"c, Path.DirectorySeparatorChar))
+                currentImage.Save(newFilename.Replace("\"c, Path.DirectorySeparatorChar), newFormat)
                 currentImage.Dispose()
                 currentImage = Nothing
                 success = File.Exists(newFilename)
@@ -915,7 +921,7 @@ Friend NotInheritable Class gFiles
                                 ' files.
                                 If Not dirName.EndsWith(".dat") Then 'NEVER DELETE .DAT FILES
                                     If Not dirName.EndsWith(".bmp") Then
-                                        File.Delete(dirName)
+                                        File.Delete(dirChildren(tPos))
                                     End If
                                 End If
                             End If
@@ -1214,6 +1220,8 @@ Friend NotInheritable Class gFiles
             End If
             ' An earlier SystemInfo.txt is deleted so AppendAllText starts a new file.
             If File.Exists(fileName) Then File.Delete(fileName)
+            ' Unlike Windows, a Linux home need not have its desktop folder yet.
+            Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.Desktop))
             Dim sysInfo As String = ReadSystemInfo(showMessages, readApplicationList)
             ' An error text is also non-empty, so it is written and opened like a normal report.
             If sysInfo.Length > 0 Then

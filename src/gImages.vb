@@ -81,7 +81,7 @@ Friend NotInheritable Class gImages
         Dim datePictureWasTaken As String = ""
         ' This is outside the Try, so a missing or unreadable file throws to the caller instead of
         ' returning "".
-        Dim thisPhoto As Image = Image.FromFile(imageFile)
+        Dim thisPhoto As Image = Image.FromFile(imageFile.Replace("\"c, Path.DirectorySeparatorChar))
         Try
             For Each propItem As PropertyItem In thisPhoto.PropertyItems
                 Select Case propItem.Id
@@ -268,7 +268,7 @@ cleanup:
                 ' AutoSize makes the control's Width and Height equal the image's pixel size, so
                 ' the check below compares real dimensions.
                 .SizeMode = PictureBoxSizeMode.AutoSize
-                .ImageLocation = fileName
+                .ImageLocation = fileName.Replace("\"c, Path.DirectorySeparatorChar)
                 .Load()
                 If .Image IsNot Nothing Then
                     ' Resizing only shrinks. A zero bound, as ImageResizeValues gives for an
@@ -337,11 +337,11 @@ cleanup:
             If imageFileName.Length = 0 Then imageFileName = gFiles.CreateTempDirTempFile(".bmp", "", "")
             ' The file format follows the source image's RawFormat, not the extension of
             ' imageFileName.
-            newImage.Save(imageFileName, origImage.RawFormat)
+            newImage.Save(imageFileName.Replace("\"c, Path.DirectorySeparatorChar), origImage.RawFormat)
             Dim tmpPictureBox As PictureBox = New PictureBox()
             ' The returned image is loaded back from the saved file, so it does not depend on
             ' newImage, which is disposed below.
-            tmpPictureBox.ImageLocation = imageFileName
+            tmpPictureBox.ImageLocation = imageFileName.Replace("\"c, Path.DirectorySeparatorChar)
             tmpPictureBox.Load()
             theImage = tmpPictureBox.Image
             gUtils.WaitASec(1)

@@ -154,6 +154,7 @@ Friend NotInheritable Class gLicense
                 '3. Start setting up a trial version...
                 regValue = CreateUpdateDateKey("", numOfDays)
                 RegistryChanged = True
+                IsEvalVersion = True
                 ResultsMessage = "You have " & numOfDays.ToString & " days remaining for evaluating " & _
                       appNameToUse & ". " & productMsg & Environment.NewLine & _
                       "Or, if you've already purchased " & appNameToUse & ", " & _

@@ -199,7 +199,10 @@ Friend Class gPrintCalendar
                 ' Width comes from the default printer's printable height less its margins, split
                 ' over seven columns, less 2. For example, 900 left after margins gives CInt(900 /
                 ' 7 - 2) = 127.
-                cellWidth = CInt(printSettings.DefaultPageSettings.PrintableArea.Height - printSettings.DefaultPageSettings.Margins.Top - printSettings.DefaultPageSettings.Margins.Bottom)
+                ' Mono leaves PrintableArea empty; the paper height stands in for it there.
+                Dim printableHeight As Single = printSettings.DefaultPageSettings.PrintableArea.Height
+                If printableHeight = 0 Then printableHeight = printSettings.DefaultPageSettings.PaperSize.Height
+                cellWidth = CInt(printableHeight - printSettings.DefaultPageSettings.Margins.Top - printSettings.DefaultPageSettings.Margins.Bottom)
                 cellWidth = CInt(cellWidth / 7 - 2)
                 For d = 0 To .ColumnCount - 1
                     .Columns(d).Width = cellWidth

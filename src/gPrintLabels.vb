@@ -568,6 +568,8 @@ Friend Class gPrintLabels
                 .Columns.Clear()
                 .RowHeadersVisible = False
                 .ColumnHeadersVisible = False
+                ' No new-record row: every grid row is a row of label slots.
+                .AllowUserToAddRows = False
                 .RowCount = useAry.GetUpperBound(0) + 1
                 .ColumnCount = useAry.GetUpperBound(1) + 1
 

@@ -466,7 +466,7 @@ Friend Class gResource
                                 With tableObj
                                     Dim fldUpper As Integer = fldList.GetUpperBound(0)
                                     For colPos = 0 To fldUpper
-                                        If fldList(colPos) <> _keyFld Then  'Preserve the Default ID...
+                                        If fldList(colPos) <> _keyFld Or isNewRow Then  'Preserve the Default ID...
                                             If dtData.Columns.Contains(fldList(colPos)) Then
                                                 currRow(fldList(colPos)) = dtData.Rows(row).Item(fldList(colPos))
                                             End If

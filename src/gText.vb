@@ -2249,15 +2249,18 @@ Friend NotInheritable Class gText
         Dim newWidth As Single = 0
 
         Try
+            ' Mono leaves PrintableArea empty; the paper size stands in for it there.
+            Dim area As RectangleF = pSetup.PrintableArea
+            If area.IsEmpty Then area = New RectangleF(0, 0, pSetup.PaperSize.Width, pSetup.PaperSize.Height)
             'portrait 8.5 in. wide; API reports size in 1/100th
             'landscape 11 in. wide
             If pageOrientation = "0" Then
                 ' PageSettings reports sizes in hundredths of an inch for the default printer.
                 ' Portrait uses the printable width less the left and right margins; landscape
                 ' uses the printable height less the top and bottom margins.
-                newWidth = (pSetup.PrintableArea.Width - pSetup.Margins.Left - pSetup.Margins.Right) / 100
+                newWidth = (area.Width - pSetup.Margins.Left - pSetup.Margins.Right) / 100
             Else
-                newWidth = (pSetup.PrintableArea.Height - pSetup.Margins.Top - pSetup.Margins.Bottom) / 100
+                newWidth = (area.Height - pSetup.Margins.Top - pSetup.Margins.Bottom) / 100
             End If
 
             ' Only font sizes that round to 8, 9 or 10 are known (14.5, 13 and 12 characters per

@@ -293,7 +293,7 @@ Friend NotInheritable Class gUtils
         Dim propItem As System.Drawing.Imaging.PropertyItem
         Dim dateTakenText As String = ""
         ' Load a picture from disk.
-        pic = System.Drawing.Image.FromFile(imageFile)
+        pic = System.Drawing.Image.FromFile(imageFile.Replace("\"c, IO.Path.DirectorySeparatorChar))
 
         Try
             ' Get information about date taken [property item 36867, "Date taken"]

@@ -707,7 +707,7 @@ Partial Module mData
                 Dim keyField As String = FLD_KEYID
                 Dim queryDesc As String = ""
                 queryText = ShowTextEditor("", True, New Font("Consolas", 10, FontStyle.Regular), Color.MediumBlue.ToArgb, "Paste Query Text", False, False, False, 32767)
-                ShowQueryBuilder(queryText, dataPath, queryDesc, keyField, conStr, "", True, True)
+                ShowQueryBuilder(queryText, "", dataPath, queryDesc, keyField, conStr, "", True)
                 If queryText.Length > 0 Then queryText = ShowTextEditor(queryText, True, New Font("Consolas", 10, FontStyle.Regular), Color.MediumBlue.ToArgb, "New Query Text", False, False, False, 32767)
             End If
         Catch ex As Exception

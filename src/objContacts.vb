@@ -1685,7 +1685,7 @@ Friend Class objContacts
     ''' current filter. When none are found, a message is shown instead.
     ''' </summary>
     Private Sub OpenEmailer()
-        Dim curFilter As String = _cNav.CurrentFilterText
+        Dim curFilter As String = If(_cNav IsNot Nothing, _cNav.CurrentFilterText, _sheet.CurrentFilter)
         Dim emailList As ArrayList = New ArrayList
         Dim nameList As ArrayList = New ArrayList
         Dim keyList As ArrayList = New ArrayList

@@ -526,7 +526,7 @@ Done:
                 If subFolders IsNot Nothing Then
                     If subFolders.Length > 0 Then
                         locationGroup = fldrPath.TrimEnd("\")
-                        locationGroup = locationGroup.Substring(locationGroup.LastIndexOf("\") + 1)
+                        locationGroup = IO.Path.GetFileName(locationGroup)
                         For j = 0 To subFolders.GetUpperBound(0)
                             Dim folderPath As String = subFolders(j)
                             folderPath = CheckSeparator(folderPath)
@@ -599,12 +599,12 @@ Done:
                             groupTitle = System.IO.Path.GetFileNameWithoutExtension(mainFile1Name)
                             If locationName.Length = 0 Then
                                 locationGroup = fldrPath.TrimEnd("\")
-                                locationGroup = locationGroup.Substring(locationGroup.LastIndexOf("\") + 1)
+                                locationGroup = IO.Path.GetFileName(locationGroup)
                                 newFile1 = ""
                             Else
                                 locationGroup = locationName
                                 newFile1 = fldrPath.TrimEnd("\")
-                                newFile1 = newFile1.Substring(newFile1.LastIndexOf("\") + 1)
+                                newFile1 = IO.Path.GetFileName(newFile1)
                             End If
 
                             If doResize Then
@@ -673,7 +673,7 @@ Done:
         Try
 
             If ownerKeyID.Length > 0 Then ' We are looking at a KeyID needed to build the relational filter!
-                Dim marksList As DataTable = gBase.ReadTableData(_tblInventoryItems, False, 0, _parentKeyFld & " = '" & ownerKeyID.Replace("'", "''") & "'", "", False, False)
+                Dim marksList As DataTable = gBase.ReadTableData(_tblInventoryItems, False, 0, _parentKeyFld & " = '" & ownerKeyID.Replace("'", "''") & "' AND IsDeleted = 'No'", "", False, False)
 
                 If marksList IsNot Nothing Then
                     If marksList.Rows.Count > 0 Then

@@ -16,7 +16,7 @@ Friend Class objSalesTaxRates
         Try
             _tableName = gApp._tblSalesTaxRates
             _fldNames = "KeyID|IsActive|IsDeleted|IsEdited|Editor|EditDate|Entity_Name|Entity_Abbreviation|Sales_Tax_Rate_1|Sales_Tax_Rate_2|Sales_Tax_Rates_ID"
-            _fldLabels = "System Key|Record Is Active|Marked For Deletion|Is Edited|Last Editor|Last Edited On|State Name|Abbreviation|State Tax Rate|Local Tax Rate|Sales Tax Rates ID"
+            _fldLabels = "System Key|Record Is Active|Marked For Deletion|Is Edited|Last Editor|Last Edited On|State Name|Abbreviation|State / Local Tax Rate||Sales Tax Rates ID"
             _fldTypes = "VARCHAR|VARCHAR|VARCHAR|VARCHAR|VARCHAR|NUMERIC|VARCHAR|VARCHAR|NUMERIC|NUMERIC|VARCHAR"
             _fldLengths = "100|4|4|4|50|0|100|10|0|0|255"
             _fldFormats = "sys|sys|sys|sys|sys|sys|||p4|p4|"

@@ -210,14 +210,14 @@ Friend Class objSysSecurity
 
     ''' <summary>
     ''' Keeps the cached security table in step with a saved row by copying all of its values onto
-    ''' the cached row with the same key. A new record whose key is not yet cached is not added
-    ''' here. When no cache exists, the whole table is loaded instead.
+    ''' the cached row with the same key. For a new record, or when no cache exists, the whole table
+    ''' is loaded instead.
     ''' </summary>
     Friend Overrides Sub RecordSaved(ByRef dRow As DataRow, isNewRecord As Boolean)
         Dim keyID As String = ""
         Try
             If dRow IsNot Nothing Then
-                If _secTbl IsNot Nothing Then
+                If _secTbl IsNot Nothing And Not isNewRecord Then
                     keyID = dRow(_keyFld).ToString
                     For Each dr As DataRow In _secTbl.Rows
                         If dr(_keyFld).ToString = keyID Then

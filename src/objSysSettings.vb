@@ -271,7 +271,7 @@ Friend Class objSysSettings
                     Dim queryResult As String
                     Dim fltr As String = ""
                     Dim tableName As String = ""
-                    queryResult = mData.ShowQueryBuilder(fltr, mData.CurrentDatabaseType, tableName, mData.FLD_KEYID, mData.CurrentConnectionString, "", True, True)
+                    queryResult = mData.ShowQueryBuilder(fltr, "", mData.CurrentDatabaseType, tableName, (mData.FLD_KEYID), mData.CurrentConnectionString, "", True)
                 Case "System Listener (Auditor)"
                     Call gBase.ShowListener("")
                 Case "Enable/Disable Security Logins"

@@ -132,7 +132,7 @@ Partial Friend Class objTbl
 					If recs > 0 Then
 						' do a child delete
 						If _isParentTable Then
-							ChildDeleteUndeleteRecords(selectedKey, setIsDeletedTo, purgeRecord)
+							ChildDeleteUndeleteRecords(selectedKey, setIsDeletedTo, purgeRecord Or (rowIsAlreadyFlagged And Not unDeleteRecord))
 						End If
 
 						RowDeletedOrUndeleted(selectedRow, setIsDeletedTo, purgeRecord)

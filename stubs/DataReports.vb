@@ -392,7 +392,7 @@ Namespace Global.DataReports
 
         Friend Sub SavePdf(fileName As String, pdfTitle As String, embedFonts As Boolean)
             If GlobalFontSettings.FontResolver Is Nothing Then GlobalFontSettings.FontResolver = New DejaVuFontResolver
-            Dim options As New XPdfFontOptions(If(embedFonts, PdfFontEmbedding.EmbedCompleteFontFile, PdfFontEmbedding.TryComputeSubset))
+            Dim options As New XPdfFontOptions(PdfFontEmbedding.TryComputeSubset)
             Dim brush As New XSolidBrush(XColor.FromArgb(TextColor.ToArgb))
             Using pdf As New PdfDocument
                 pdf.Info.Title = pdfTitle

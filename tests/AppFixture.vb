@@ -6,7 +6,7 @@ Public Class AppFixture
     Friend ReadOnly Opened As Boolean
 
     Public Sub New()
-        Dialogs.Answer("No", "OK")
+        Dialogs.Answer("No")
         Opened = gBase.ApplicationOpen()
     End Sub
 End Class

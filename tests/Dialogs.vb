@@ -59,7 +59,7 @@ Friend Module Dialogs
 
     Private Function FindButton(parent As Control, text As String) As Button
         For Each c As Control In parent.Controls.Cast(Of Control).ToArray()
-            If TypeOf c Is Button AndAlso c.Visible AndAlso c.Text.Replace("&", "") = text Then Return CType(c, Button)
+            If TypeOf c Is Button AndAlso c.Visible AndAlso c.Text.Replace("&", "").Trim() = text.Trim() Then Return CType(c, Button)
             Dim inner = FindButton(c, text)
             If inner IsNot Nothing Then Return inner
         Next
