@@ -63,8 +63,8 @@ Partial Friend Class dlgCalendar
         If WindowState = FormWindowState.Normal Then
             ' Only a normal window size is saved, so a minimized or maximized size is never
             ' restored.
-            SaveSetting(_myAppTitle, _mySection, _myKey & " Height", CStr(Me.Height))
-            SaveSetting(_myAppTitle, _mySection, _myKey & " Width", CStr(Me.Width))
+            Interaction.SaveSetting(_myAppTitle, _mySection, _myKey & " Height", CStr(Me.Height))
+            Interaction.SaveSetting(_myAppTitle, _mySection, _myKey & " Width", CStr(Me.Width))
         End If
     End Sub
     '--------------------------------------------------------------------------------------------------------------------------------

@@ -31,7 +31,7 @@ Partial Friend Class dlgFeatures
             ' Tab indexes 1 to 3 must stay in the same order as the captions matched here. Any
             ' other saved caption, including the default "General", opens tab 0.
             Select Case lastTab
-                Case "Calculators"
+                Case "Financial Calculators"
                     Me.TabControl1.SelectTab(1)
                 Case "Converters"
                     Me.TabControl1.SelectTab(2)
@@ -91,8 +91,8 @@ Partial Friend Class dlgFeatures
         On Error Resume Next
         Dim lastTab As String
         ' The saved value is the tab's caption, not its index. It must keep matching the Case
-        ' labels in ShowFeatures ("Calculators", "Converters", "Support"), or the next open falls
-        ' back to the first tab.
+        ' labels in ShowFeatures ("Financial Calculators", "Converters", "Support"), or the next
+        ' open falls back to the first tab.
         lastTab = Me.TabControl1.SelectedTab.Text
         Interaction.SaveSetting(_myAppName, "AllFeatures", "LastTab", lastTab)
         ' _utilType is assigned only in tabCalc_Selecting. Its value is read back by

@@ -267,10 +267,10 @@ Friend Class dlgFloater
             ' Each mode uses its own section (FloaterText, FloaterRTF, FloaterImage,
             ' FloaterListbox) under the same key, so each kind of floater remembers its own
             ' bounds.
-            SaveSetting(_myAppTitle, _mySection, _myKey & " Top", Me.Top)
-            SaveSetting(_myAppTitle, _mySection, _myKey & " Left", Me.Left)
-            SaveSetting(_myAppTitle, _mySection, _myKey & " Height", Me.Height)
-            SaveSetting(_myAppTitle, _mySection, _myKey & " Width", Me.Width)
+            Interaction.SaveSetting(_myAppTitle, _mySection, _myKey & " Top", Me.Top)
+            Interaction.SaveSetting(_myAppTitle, _mySection, _myKey & " Left", Me.Left)
+            Interaction.SaveSetting(_myAppTitle, _mySection, _myKey & " Height", Me.Height)
+            Interaction.SaveSetting(_myAppTitle, _mySection, _myKey & " Width", Me.Width)
         End If
         ' Image.FromFile keeps the source file locked until the image is disposed. Disposing it
         ' here releases the file when the window closes.

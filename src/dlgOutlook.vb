@@ -268,26 +268,26 @@ Friend Class dlgOutlook
         Try
             ' This is written as the ARGB integer that ReadSettings reads back with FromArgb.
             mySetting = _selectionBackClr.ToArgb().ToString
-            SaveSetting(_myApp, _sectionKey, "SelectionBackColor", mySetting)
+            Interaction.SaveSetting(_myApp, _sectionKey, "SelectionBackColor", mySetting)
             '
             '----- Save email chain
             mySetting = "0"
             If chkFullMsg.Checked Then mySetting = "1"
-            SaveSetting(_myApp, _sectionKey, "IncludeEmailChain", mySetting)
+            Interaction.SaveSetting(_myApp, _sectionKey, "IncludeEmailChain", mySetting)
             '
             mySetting = cboImportance.Text
-            SaveSetting(_myApp, _sectionKey, "Importance", mySetting)
+            Interaction.SaveSetting(_myApp, _sectionKey, "Importance", mySetting)
             mySetting = cboStatus.Text
-            SaveSetting(_myApp, _sectionKey, "Status", mySetting)
+            Interaction.SaveSetting(_myApp, _sectionKey, "Status", mySetting)
             mySetting = cboOps.Text
-            SaveSetting(_myApp, _sectionKey, "Operators", mySetting)
+            Interaction.SaveSetting(_myApp, _sectionKey, "Operators", mySetting)
 
             ' The parts must stay in the same order that ReadSettings splits them in.
             mySetting = Me.Top.ToString & "|" & _
                 Me.Left.ToString & "|" & _
                 Me.Height.ToString & "|" & _
                 Me.Width.ToString
-            SaveSetting(_myApp, _sectionKey, "Location", mySetting)
+            Interaction.SaveSetting(_myApp, _sectionKey, "Location", mySetting)
 
         Catch ex As Exception
             WriteErrorLog(ex.Message, ex.ToString, False)
@@ -643,7 +643,7 @@ Friend Class dlgOutlook
                 LoadDataIntoGrid()
                 ' The search text is remembered only after a search has run, and it prefills the
                 ' next prompt.
-                SaveSetting(_myApp, _sectionKey, "LastSearchTextGrid", searchText)
+                Interaction.SaveSetting(_myApp, _sectionKey, "LastSearchTextGrid", searchText)
             End If
 
         Catch ex As Exception
@@ -673,7 +673,7 @@ Friend Class dlgOutlook
         If _currentRow > -1 Then
             With DataGridView1
                 _defaultRowHt = .Rows(_currentRow).Height
-                SaveSetting(_myApp, _sectionKey,
+                Interaction.SaveSetting(_myApp, _sectionKey,
                             "RowHeightCustom", _defaultRowHt.ToString)
                 ResetRowHeight(_defaultRowHt)
             End With
@@ -754,7 +754,7 @@ Friend Class dlgOutlook
         '----- Save column settings
         If _isLoaded Then
             Dim colName As String = e.Column.Name
-            SaveSetting(_myApp, _sectionKey, "Width-" & colName, e.Column.Width.ToString)
+            Interaction.SaveSetting(_myApp, _sectionKey, "Width-" & colName, e.Column.Width.ToString)
 
         End If
 

@@ -11,7 +11,20 @@ Public Class AppFixture
     End Sub
 End Class
 
-<CollectionDefinition("App")>
+<CollectionDefinition("App"), ClearAnswers>
 Public Class AppCollection
     Implements ICollectionFixture(Of AppFixture)
+End Class
+
+''' <summary>
+''' Each test starts with no answers left over from a test before it that failed.
+''' </summary>
+<AttributeUsage(AttributeTargets.Class)>
+Public Class ClearAnswersAttribute
+    Inherits Sdk.BeforeAfterTestAttribute
+
+    Public Overrides Sub Before(methodUnderTest As Reflection.MethodInfo)
+        Dialogs.Clear()
+        Steps.Clear()
+    End Sub
 End Class

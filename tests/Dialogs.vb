@@ -21,6 +21,12 @@ Friend Module Dialogs
         End If
     End Sub
 
+    Friend Sub Clear()
+        SyncLock _answers
+            _answers.Clear()
+        End SyncLock
+    End Sub
+
     ''' <summary>
     ''' True when every queued answer has been given.
     ''' </summary>
@@ -33,15 +39,17 @@ Friend Module Dialogs
     End Property
 
     Private Sub Watch()
+        Dim seen As New Dictionary(Of Form, Date)
         Do
             Threading.Thread.Sleep(300)
+            CloseForgotten(seen)
             Dim text As String
             SyncLock _answers
                 If _answers.Count = 0 Then Continue Do
                 text = _answers.Peek()
             End SyncLock
             Try
-                For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                For Each f As Form In Application.OpenForms.Cast(Of Form).Reverse().ToArray()
                     If Not f.Visible Then Continue For
                     Dim btn = FindButton(f, text)
                     If btn Is Nothing Then Continue For
@@ -55,6 +63,28 @@ Friend Module Dialogs
                 ' the list of open windows changed while it was read; look again
             End Try
         Loop
+    End Sub
+
+    ''' <summary>
+    ''' A modal window that no answer closes within two minutes fails its test instead of stopping
+    ''' the run: it is closed, and its caption is written to the log.
+    ''' </summary>
+    Private Sub CloseForgotten(seen As Dictionary(Of Form, Date))
+        Try
+            Dim open = Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible AndAlso f.Modal).ToArray()
+            For Each f In seen.Keys.Except(open).ToArray()
+                seen.Remove(f)
+            Next
+            For Each f In open
+                If Not seen.ContainsKey(f) Then seen(f) = Date.Now
+                If Date.Now - seen(f) < TimeSpan.FromMinutes(2) Then Continue For
+                Console.WriteLine("Closed a dialog that no test answered: " & f.Text)
+                seen(f) = Date.Now
+                f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+            Next
+        Catch ex As InvalidOperationException
+            ' the list of open windows changed while it was read; look again
+        End Try
     End Sub
 
     Private Function FindButton(parent As Control, text As String) As Button

@@ -1,5 +1,6 @@
 Imports System.Data.SQLite
 Imports System.IO
+Imports System.IO.Compression
 
 ''' <summary>
 ''' Export, import and e-mail (jobs J20-J22), run the way the program's menus run them: the dialogs
@@ -55,7 +56,7 @@ Public Class ExchangeTests
 
     Private Function Click(text As String, entry As String) As Form
         Try
-            For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            For Each f As Form In Application.OpenForms.Cast(Of Form).Reverse().ToArray()
                 If Not f.Visible Then Continue For
                 Dim target As Object = Find(f, text)
                 If target Is Nothing Then Continue For
@@ -311,5 +312,24 @@ Public Class ExchangeTests
             File.Delete(inbox)
             tbl._fPage.Close()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub WordAttachmentIsPrintedToPdfBesideTheReport()
+        Dim tbl = OpenContacts()
+        Dim key As String = ContactRows(AddContacts(tbl, "Pia|Quan|1")).Rows(0)("KeyID").ToString
+        Dim doc As String = _dir & "Terms.docx"
+        Using zip As New ZipArchive(File.Create(doc), ZipArchiveMode.Create), w As New StreamWriter(zip.CreateEntry("word/document.xml").Open())
+            w.Write("<w:document xmlns:w=""http://schemas.openxmlformats.org/wordprocessingml/2006/main""><w:body><w:p><w:r><w:t>Pay within 30 days</w:t></w:r></w:p></w:body></w:document>")
+        End Using
+        gBase.AddAttachmentFromSourceTable(doc, "Terms", key, "Contacts", "Contacts Documents")
+        Dim outDir As String = _dir & "out/"
+        Directory.CreateDirectory(outDir)
+        Dim pdfs = gBase.DetachAttachmentsConvertToPDF(gBase.ReadTableData("System_Attachments", False, 0, "SourceKeyID = '" & key & "'", "", False, False), outDir)
+        Assert.Equal(outDir & "Terms.pdf", pdfs.Single())
+        Using pdf = PdfSharp.Pdf.IO.PdfReader.Open(pdfs(0), PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
+            Assert.Equal(1, pdf.PageCount)
+        End Using
+        tbl._fPage.Close()
     End Sub
 End Class
