@@ -88,8 +88,9 @@ Namespace Global.DataReports.Viewer
             If showPrintDialog Then Print() Else _document.Print()
         End Sub
 
+        ''' <summary>The stand-in always embeds the subset of the font that the pages use.</summary>
         Public Sub ExportDocumentAsPDF(embedFonts As Boolean)
-            _document.SavePdf(pdfFilename, pdfTitle, embedFonts)
+            _document.SavePdf(pdfFilename, pdfTitle)
             RaiseEvent PDFFileCreatedForEmail(Me, EventArgs.Empty)
         End Sub
 

@@ -390,7 +390,7 @@ Namespace Global.DataReports
             End Using
         End Function
 
-        Friend Sub SavePdf(fileName As String, pdfTitle As String, embedFonts As Boolean)
+        Friend Sub SavePdf(fileName As String, pdfTitle As String)
             If GlobalFontSettings.FontResolver Is Nothing Then GlobalFontSettings.FontResolver = New DejaVuFontResolver
             Dim options As New XPdfFontOptions(PdfFontEmbedding.TryComputeSubset)
             Dim brush As New XSolidBrush(XColor.FromArgb(TextColor.ToArgb))

@@ -10,27 +10,6 @@ Public Class AdminTests
     End Sub
 
     ''' <summary>
-    ''' Runs the action on the next visible form of type T (a modal dialog the next call shows).
-    ''' </summary>
-    Private Shared Sub OnDialog(Of T As Form)(act As Action(Of T))
-        Dim th As New Threading.Thread(
-            Sub()
-                For i As Integer = 1 To 150
-                    Threading.Thread.Sleep(200)
-                    Try
-                        Dim f As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible AndAlso x.IsHandleCreated)
-                        If f IsNot Nothing Then
-                            f.BeginInvoke(act, f)
-                            Return
-                        End If
-                    Catch ex As InvalidOperationException
-                    End Try
-                Next
-            End Sub) With {.IsBackground = True}
-        th.Start()
-    End Sub
-
-    ''' <summary>
     ''' Runs each step on the next visible window with the step's title, one window after the other.
     ''' </summary>
     Private Shared Sub OnWindows(ParamArray steps() As Tuple(Of String, Action(Of Form)))
@@ -98,7 +77,7 @@ Public Class AdminTests
     End Sub
 
     Private Shared Sub CheckAndOK(item As String)
-        OnDialog(Of dlgChkListbox)(
+        OnForm(Of dlgChkListbox)(
             Sub(d)
                 d.CheckedListBox1.SetItemChecked(d.CheckedListBox1.Items.IndexOf(item), True)
                 d.btnOK.PerformClick()
@@ -106,7 +85,7 @@ Public Class AdminTests
     End Sub
 
     Private Shared Sub LogIn(name As String, ParamArray passwords() As String)
-        OnDialog(Of dlgSecurity)(
+        OnForm(Of dlgSecurity)(
             Sub(d)
                 d.txtName.Text = name
                 For Each pwd In passwords
@@ -120,7 +99,7 @@ Public Class AdminTests
     Public Sub PreferencesAreWrittenToTheIniFileAndReadBack()
         Dim oldSize As String = gPrefs.PrefImageResize, oldSheets As String = gPrefs.PrefOpenAsWorksheets
         Try
-            OnDialog(Of dlgPrefs)(
+            OnForm(Of dlgPrefs)(
                 Sub(d)
                     d.cboImageSize.Text = "800 x 600"
                     d.chkReqFldsBold.Checked = False
@@ -134,7 +113,7 @@ Public Class AdminTests
             Assert.Contains("PrefOpenAsWorksheets=Contacts", ini)
 
             Dim seen As String = ""
-            OnDialog(Of dlgPrefs)(
+            OnForm(Of dlgPrefs)(
                 Sub(d)
                     seen = d.cboImageSize.Text & "|" & d.chkReqFldsBold.Checked & "|" & d.chkTbls.CheckedItems.Contains("Contacts")
                     d.btnOK.PerformClick()
@@ -161,7 +140,7 @@ Public Class AdminTests
             Assert.True(tbl._cFlds.btnOpts.Visible)
             Assert.False(tbl._cFlds.tsOptions.Visible)
 
-            OnDialog(Of dlgAppSettings)(
+            OnForm(Of dlgAppSettings)(
                 Sub(d)
                     d.ListBox1.Items.Add("Attic")
                     d.ListBox1.Items.Add("Garage")
@@ -186,7 +165,7 @@ Public Class AdminTests
         gBase.SysSaveCustomSetting(gBase.LKUP_FILLIST, gApp._tblContacts, "Country", "", New ArrayList({"Finland", "Sweden"}))
         gBase.OpenNextPage(gBase._tblSysLkups)
         Dim tbl As objTbl = gBase.ReferenceToTableObject(True, gBase._tblSysLkups)
-        OnDialog(Of dlgNavColors)(
+        OnForm(Of dlgNavColors)(
             Sub(d)
                 d.ComboBox1.Text = "Yes"
                 d.TextBox1.ForeColor = Color.Red
@@ -196,7 +175,7 @@ Public Class AdminTests
         Assert.Equal("Yes", gPrefs.UserPrefRead(gBase._tblSysLkups, "ColorFieldValues"))
         Assert.Equal(Color.Red.ToArgb.ToString, gPrefs.UserPrefRead(gBase._tblSysLkups, "ColorDisplayValues"))
 
-        OnDialog(Of dlgChkListbox)(
+        OnForm(Of dlgChkListbox)(
             Sub(d)
                 d.CheckedListBox1.SetItemChecked(0, True)
                 d.btnOK.PerformClick()
@@ -210,7 +189,7 @@ Public Class AdminTests
     Public Sub SetupWizardSavesCompanyAndValueLists()
         Dialogs.Answer("OK")
         OnWindows(Tuple.Create("Add List Value", Press("OK", "Kitchen")), Tuple.Create("Add List Value", Press("OK", "Cellar")))
-        OnDialog(Of dlgSetup)(
+        OnForm(Of dlgSetup)(
             Sub(d)
                 d.txtCompanyName.Text = "Wizard Oy"
                 d.btnSaveContact.PerformClick()
@@ -297,7 +276,7 @@ Public Class AdminTests
         Dim features As New dlgFeatures
         features.ShowFeatures()
         Try
-            OnDialog(Of dlgSecurityOpts)(
+            OnForm(Of dlgSecurityOpts)(
                 Sub(d)
                     d.chkSecurityEnable.Checked = True
                     d.btnOK.PerformClick()
@@ -316,7 +295,7 @@ Public Class AdminTests
             Assert.False(gBase.UserAccessByTable(False, False, False, gApp._tblContacts))
             Assert.True(gBase.UserAccessByTable(False, False, False, gApp._tblInventory))
             Dim offered As String = ""
-            OnDialog(Of dlgPrefs)(
+            OnForm(Of dlgPrefs)(
                 Sub(d)
                     offered = String.Join("|", d.chkTbls.Items.Cast(Of String))
                     d.btnOK.PerformClick()
@@ -325,7 +304,7 @@ Public Class AdminTests
             Assert.Contains("Inventory", offered)
             Assert.DoesNotContain("System Security", offered)
 
-            OnDialog(Of dlgChgPwd)(
+            OnForm(Of dlgChgPwd)(
                 Sub(d)
                     d.txtPwd1.Text = "anna0"
                     d.txtPwd2.Text = "anna2"

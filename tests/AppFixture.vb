@@ -28,3 +28,24 @@ Public Class ClearAnswersAttribute
         Steps.Clear()
     End Sub
 End Class
+
+''' <summary>
+''' What the tests of pages share: a page opened as its button opens it, and the controls of a window.
+''' </summary>
+Friend Module Pages
+    Friend Function Page(tableName As String) As objTbl
+        gBase.OpenNextPage(tableName)
+        Application.DoEvents()
+        Dim wasInitialized As Boolean
+        Return If(gApp.ReferenceToTableObject(tableName), gBase.ReferenceToTableObject(wasInitialized, tableName))
+    End Function
+
+    Friend Iterator Function AllControls(parent As Control) As IEnumerable(Of Control)
+        For Each c As Control In parent.Controls
+            Yield c
+            For Each inner In AllControls(c)
+                Yield inner
+            Next
+        Next
+    End Function
+End Module

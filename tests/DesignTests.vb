@@ -17,53 +17,9 @@ Public Class DesignTests
     End Sub
 
 #Region "Helpers"
-    Private Shared Function Page(tableName As String) As objTbl
-        gBase.OpenNextPage(tableName)
-        Application.DoEvents()
-        Dim w As Boolean
-        Return If(gApp.ReferenceToTableObject(tableName), gBase.ReferenceToTableObject(w, tableName))
-    End Function
-
-    Private Shared Iterator Function AllControls(parent As Control) As IEnumerable(Of Control)
-        For Each c As Control In parent.Controls
-            Yield c
-            For Each inner In AllControls(c)
-                Yield inner
-            Next
-        Next
-    End Function
-
     Private Shared Function Tool(f As Form, name As String) As ToolStripItem
         Return AllControls(f).OfType(Of ToolStrip).SelectMany(Function(ts) ts.Items.Cast(Of ToolStripItem)).First(Function(i) i.Name = name)
     End Function
-
-    ''' <summary>
-    ''' Once a window that matches opens, runs act on it as the user would; a failing act closes the
-    ''' window, so the test fails instead of waiting.
-    ''' </summary>
-    Private Shared Sub OnForm(match As Func(Of Form, Boolean), act As Action(Of Form))
-        Dim watch As New Threading.Thread(
-            Sub()
-                For i = 1 To 200
-                    Threading.Thread.Sleep(300)
-                    Try
-                        Dim f = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso match(x))
-                        If f Is Nothing Then Continue For
-                        f.BeginInvoke(New MethodInvoker(Sub()
-                                                            Try
-                                                                act(f)
-                                                            Catch ex As Exception
-                                                                Console.WriteLine(ex.ToString)
-                                                                f.Close()
-                                                            End Try
-                                                        End Sub))
-                        Exit Sub
-                    Catch ex As InvalidOperationException
-                    End Try
-                Next
-            End Sub) With {.IsBackground = True}
-        watch.Start()
-    End Sub
 
     ''' <summary>
     ''' Types text into the text or file-name box of the window titled title and clicks button.

@@ -38,6 +38,42 @@ Friend Module Dialogs
         End Get
     End Property
 
+    ''' <summary>
+    ''' Once a visible window that matches opens, runs act on it on the window's thread, as the user's
+    ''' hand on it; an act that fails closes the window, so the test goes on to its checks.
+    ''' </summary>
+    Friend Sub OnForm(match As Func(Of Form, Boolean), act As Action(Of Form))
+        Dim watch As New Threading.Thread(
+            Sub()
+                For i = 1 To 300
+                    Threading.Thread.Sleep(200)
+                    Try
+                        Dim f = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso x.IsHandleCreated AndAlso match(x))
+                        If f Is Nothing Then Continue For
+                        f.BeginInvoke(New MethodInvoker(Sub()
+                                                            Try
+                                                                act(f)
+                                                            Catch ex As Exception
+                                                                Console.WriteLine(ex.ToString)
+                                                                f.Close()
+                                                            End Try
+                                                        End Sub))
+                        Exit Sub
+                    Catch ex As InvalidOperationException
+                        ' the list of open windows changed while it was read; look again
+                    End Try
+                Next
+            End Sub) With {.IsBackground = True}
+        watch.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Runs act on the next visible window of type T (a modal dialog that the next call shows).
+    ''' </summary>
+    Friend Sub OnForm(Of T As Form)(act As Action(Of T))
+        OnForm(Function(f) TypeOf f Is T, Sub(f) act(CType(f, T)))
+    End Sub
+
     Private Sub Watch()
         Dim seen As New Dictionary(Of Form, Date)
         Do

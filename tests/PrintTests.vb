@@ -26,13 +26,6 @@ Public Class PrintTests
         End If
     End Sub
 
-    Private Shared Function Page(tableName As String) As objTbl
-        Dim wasInitialized As Boolean
-        gBase.OpenNextPage(tableName)
-        Application.DoEvents()
-        Return If(gApp.ReferenceToTableObject(tableName), gBase.ReferenceToTableObject(wasInitialized, tableName))
-    End Function
-
     ''' <summary>Adds a contact on the Contacts page (New, fields, Save) and returns its key.</summary>
     Private Shared Function AddContact(first As String, city As String, Optional birthday As String = "") As String
         Dim c As objTbl = Page("Contacts")
@@ -71,17 +64,10 @@ Public Class PrintTests
     ''' <summary>The rows of the report preview window the last report opened; the window is closed.</summary>
     Private Shared Function PreviewRowsAndClose() As List(Of String())
         Dim dlg As dlgRptPreview = Application.OpenForms.OfType(Of dlgRptPreview)().Last()
-        Dim viewer As PrintViewer = FindControls(dlg).OfType(Of PrintViewer)().First()
+        Dim viewer As PrintViewer = AllControls(dlg).OfType(Of PrintViewer)().First()
         Dim rows As List(Of String()) = viewer.Document.Rows
         dlg.btnClose.PerformClick() : Application.DoEvents()
         Return rows
-    End Function
-
-    Private Shared Iterator Function FindControls(parent As Control) As IEnumerable(Of Control)
-        For Each c As Control In parent.Controls
-            Yield c
-            For Each inner In FindControls(c) : Yield inner : Next
-        Next
     End Function
 
     ''' <summary>
@@ -90,33 +76,19 @@ Public Class PrintTests
     ''' </summary>
     Private Shared Function CaptureNextPreview() As Func(Of String(,))
         Dim cells As String(,) = Nothing
-        Dim watcher As New Threading.Thread(
-            Sub()
-                For i As Integer = 1 To 400
-                    Threading.Thread.Sleep(150)
-                    Dim f As dlgPrintPreview = Nothing
-                    Try
-                        f = Application.OpenForms.OfType(Of dlgPrintPreview)().FirstOrDefault(Function(x) x.Visible)
-                    Catch ex As InvalidOperationException
-                    End Try
-                    If f Is Nothing Then Continue For
-                    f.BeginInvoke(New MethodInvoker(
-                        Sub()
-                            Dim grid As DataGridView = If(TypeOf f.Document Is cPrintLabels, CType(f.Document, cPrintLabels).DataGridView,
-                                                          If(TypeOf f.Document Is cPrintCalendar, CType(f.Document, cPrintCalendar).DataGridView, New DataGridView))
-                            Dim got(grid.RowCount - 1, grid.ColumnCount - 1) As String
-                            For r As Integer = 0 To grid.RowCount - 1
-                                For c As Integer = 0 To grid.ColumnCount - 1
-                                    got(r, c) = If(grid.Rows(r).Cells(c).Value Is Nothing, Nothing, grid.Rows(r).Cells(c).Value.ToString)
-                                Next
-                            Next
-                            cells = got
-                            f.Close()
-                        End Sub))
-                    Exit For
+        OnForm(Of dlgPrintPreview)(
+            Sub(f)
+                Dim grid As DataGridView = If(TypeOf f.Document Is cPrintLabels, CType(f.Document, cPrintLabels).DataGridView,
+                                              If(TypeOf f.Document Is cPrintCalendar, CType(f.Document, cPrintCalendar).DataGridView, New DataGridView))
+                Dim got(grid.RowCount - 1, grid.ColumnCount - 1) As String
+                For r As Integer = 0 To grid.RowCount - 1
+                    For c As Integer = 0 To grid.ColumnCount - 1
+                        got(r, c) = If(grid.Rows(r).Cells(c).Value Is Nothing, Nothing, grid.Rows(r).Cells(c).Value.ToString)
+                    Next
                 Next
-            End Sub) With {.IsBackground = True}
-        watcher.Start()
+                cells = got
+                f.Close()
+            End Sub)
         Return Function() cells
     End Function
 

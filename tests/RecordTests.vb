@@ -4,10 +4,8 @@
 ''' </summary>
 <Collection("App")>
 Public Class RecordTests
-    Implements IDisposable
 
     Private ReadOnly _app As AppFixture
-    Private ReadOnly _timers As New List(Of Timer)
 
     Public Sub New(app As AppFixture)
         _app = app
@@ -85,7 +83,7 @@ Public Class RecordTests
 
         Dim child = gApp.ReferenceToTableObject("Inventory_Items")
         child._sheet.SelectRowByKey(items.First(Function(r) r("Marker_No").ToString = "1")("KeyID").ToString, True)
-        OnDialog(Of fEdit)(Sub(d)
+        OnForm(Of fEdit)(Sub(d)
                                child._cFlds.SetFieldValue("Lamp", "Item_Description", "")
                                child._cFlds.SetFieldValue("2", "Item_Quantity", "")
                                child._cFlds.SetFieldValue("45.50", "Item_Value", "")
@@ -142,7 +140,7 @@ Public Class RecordTests
         Dim inv = Page("Inventory")
         gPrefs.UserPrefSave("ImportImages-Inventory", "LastPath", folder, False)
         Dialogs.Answer("OK")
-        OnDialog(Of dlgListbox)(Sub(d)
+        OnForm(Of dlgListbox)(Sub(d)
                                     d.ListBox1.SelectedItem = owner
                                     d.btnOK.PerformClick()
                                 End Sub)
@@ -161,7 +159,7 @@ Public Class RecordTests
         c._cNav.SelectNavigatorItem(key, True)
         Dim notes = gApp.ReferenceToTableObject("Contact_Notes")
         Dialogs.Answer("OK")
-        OnDialog(Of fEdit)(Sub(d)
+        OnForm(Of fEdit)(Sub(d)
                                notes._cFlds.SetFieldValue("Called about the lamp", "Contact_Subject", "")
                                d.btnOK.PerformClick()
                                notes._cFlds.SetFieldValue("Ann", "Person_Name", "")
@@ -198,8 +196,8 @@ Public Class RecordTests
         gPrefs.UserPrefSave("LocatorSettings", "LocatorZip", "02108", False)
         gPrefs.UserPrefSave("LocatorSettings", "LocatorDistance", "50", False)
         Dim result As String = ""
-        OnDialog(Of dlgZipSearch)(Sub(d) d.btnOK.PerformClick())
-        OnDialog(Of dlgMemoEditor)(Sub(d)
+        OnForm(Of dlgZipSearch)(Sub(d) d.btnOK.PerformClick())
+        OnForm(Of dlgMemoEditor)(Sub(d)
                                        result = d.TextBox1.Text
                                        d.btnCancel.PerformClick()
                                    End Sub)
@@ -248,7 +246,7 @@ Public Class RecordTests
         Assert.Equal("Call on Monday", Row("System_Notes", second)("Note_Message"))
 
         Dim all As String = ""
-        OnDialog(Of dlgMemoEditor)(Sub(d)
+        OnForm(Of dlgMemoEditor)(Sub(d)
                                        all = d.TextBox1.Text
                                        d.btnCancel.PerformClick()
                                    End Sub)
@@ -313,17 +311,6 @@ Public Class RecordTests
             Invoke(tbl._cNav, {tbl._cNav.cboNav, EventArgs.Empty})
     End Sub
 
-    ''' <summary>Acts on the next shown dialog of this kind (the program's own windows, whose buttons are tool-strip items).</summary>
-    Private Sub OnDialog(Of T As Form)(act As Action(Of T))
-        Dim tm As New Timer With {.Interval = 200}
-        AddHandler tm.Tick, Sub()
-                                Dim d = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
-                                If d IsNot Nothing Then tm.Stop() : act(d)
-                            End Sub
-        _timers.Add(tm)
-        tm.Start()
-    End Sub
-
     ''' <summary>A small JPEG photo whose EXIF says when it was taken ("yyyy:MM:dd HH:mm:ss").</summary>
     Private Shared Function PhotoJpeg(dateTaken As String) As Byte()
         Dim jpg As Byte()
@@ -342,10 +329,4 @@ Public Class RecordTests
             Return ms.ToArray()
         End Using
     End Function
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        For Each tm In _timers
-            tm.Stop()
-        Next
-    End Sub
 End Class

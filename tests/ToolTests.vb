@@ -13,35 +13,6 @@ Public Class ToolTests
         _app = app
     End Sub
 
-    ''' <summary>
-    ''' Runs act on the UI once the program shows a form of type T, as the user's hand on it.
-    ''' </summary>
-    Private Shared Sub OnForm(Of T As Form)(act As Action(Of T))
-        Dim th As New Threading.Thread(
-            Sub()
-                For i = 1 To 150
-                    Threading.Thread.Sleep(200)
-                    Try
-                        Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
-                        If f IsNot Nothing Then
-                            f.BeginInvoke(New MethodInvoker(
-                                Sub()
-                                    Try
-                                        act(f)
-                                    Catch ex As Exception
-                                        ' a step that fails closes the window, so the test goes on to its checks
-                                        f.Close()
-                                    End Try
-                                End Sub))
-                            Exit For
-                        End If
-                    Catch ex As InvalidOperationException
-                    End Try
-                Next
-            End Sub) With {.IsBackground = True}
-        th.Start()
-    End Sub
-
     Private Shared Function Sql(query As String) As Object
         Using conn As New SQLiteConnection(mData.CurrentConnectionString)
             conn.Open()
