@@ -1058,6 +1058,7 @@ Friend Class ctrlImage
                 .BorderStyle = BorderStyle.FixedSingle
                 .Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Bold)
                 .TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+                .UseCompatibleTextRendering = True
                 .AutoSize = True
                 .Text = lblIdx.ToString
                 ' The name equals the number so Controls.Find can locate the marker by its number
