@@ -3,6 +3,7 @@ Friend Class dlgPrintPreview
 
     Private WithEvents dlgPrint As New PrintDialog
     Private WithEvents myToolbar As ToolStrip
+    Private WithEvents monoToolbar As ToolBar
     Private WithEvents btnZoom As ToolStripSplitButton
     Private WithEvents btnXtra As ToolStripButton
     Private WithEvents btnClose As ToolStripButton
@@ -91,7 +92,10 @@ Friend Class dlgPrintPreview
             ' setup is skipped after logging.
             myToolbar = CType(Me.Controls("ToolStrip1"), ToolStrip)
             ' Mono's PrintPreviewDialog has a ToolBar of its own instead, and keeps its own buttons.
-            If myToolbar Is Nothing Then Exit Try
+            If myToolbar Is Nothing Then
+                monoToolbar = Me.Controls.OfType(Of ToolBar).FirstOrDefault
+                Exit Try
+            End If
             myToolbar.Font = New Font("Arial", myFontSize, FontStyle.Regular)
 
             btnXtra = CType(myToolbar.Items("onepageToolStripButton"), ToolStripButton)
@@ -246,6 +250,18 @@ Friend Class dlgPrintPreview
 
             End With
 
+        Catch ex As Exception
+            Call gLogs.WriteToLog(ex, True, "")
+        End Try
+    End Sub
+
+    Private Sub monoToolbar_ButtonClick(ByVal sender As Object, ByVal e As ToolBarButtonClickEventArgs) Handles monoToolbar.ButtonClick
+        Try
+            ' Mono's Print button (Tag 0) prints nothing itself; it prints the Document, as the framework's does,
+            ' through a printer controller in place of the preview's.
+            If Not Equals(e.Button.Tag, 0) Then Exit Sub
+            Me.Document.PrintController = New Drawing.Printing.StandardPrintController
+            Me.Document.Print()
         Catch ex As Exception
             Call gLogs.WriteToLog(ex, True, "")
         End Try

@@ -234,4 +234,27 @@ Public Class PrintTests
         Assert.Contains(lines, Function(l) l.StartsWith("City Name:") AndAlso l.EndsWith("Omaha"))
         Assert.Contains(lines, Function(l) l.Length > 40 AndAlso l.Trim("-"c) = "")
     End Sub
+
+    <Fact>
+    Public Sub FieldValueReportPrintsFromItsPreview()
+        Dim key As String = AddContact("Hal" & Tag, "Utica")
+        ' CUPS' PDF printer writes to ~/PDF of the printing user, in the home folder that the system gives it
+        Dim home As String = IO.File.ReadAllLines("/etc/passwd").Select(Function(l) l.Split(":"c)).First(Function(f) f(0) = Environment.UserName)(5)
+        Dim folder As String = IO.Path.Combine(home, "PDF"), since As Date = Date.Now.AddSeconds(-1)
+        OnForm(Of dlgPrintPreview)(
+            Sub(f)
+                ' the preview toolbar's Print button, as a click raises it
+                Dim bar As ToolBar = f.Controls.OfType(Of ToolBar)().First()
+                GetType(ToolBar).GetMethod("OnButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(bar, {New ToolBarButtonClickEventArgs(bar.Buttons(0))})
+                f.Close()
+            End Sub)
+        gBase.RunPrintOption("Contacts", key, 180, "50|50|50|50", 0, "")
+        Dim printed As IO.FileInfo = Nothing
+        For i As Integer = 1 To 60
+            If IO.Directory.Exists(folder) Then printed = New IO.DirectoryInfo(folder).GetFiles("*.pdf").FirstOrDefault(Function(p) p.LastWriteTime >= since)
+            If printed IsNot Nothing Then Exit For
+            Threading.Thread.Sleep(500)
+        Next
+        Assert.NotNull(printed)
+    End Sub
 End Class
