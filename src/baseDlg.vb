@@ -101,6 +101,7 @@ Friend Class baseDlg
                 ' left to right only.
                 Dim brush = New System.Drawing.Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(Me.Width, 0), _backcolorDark, _backcolorLight)
                 g.FillRectangle(brush, Me.ClientRectangle)
+                brush.Dispose()
             End If
         End If
     End Sub
