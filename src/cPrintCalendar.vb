@@ -240,6 +240,7 @@ Friend Class cPrintCalendar
         Dim saveGridFont As Font = _gridFont
 
         ' Rebuilt on every page from the grid font's family at a fixed 10 pt bold.
+        If _columnFont IsNot Nothing Then CType(_columnFont, Font).Dispose()
         _columnFont = New System.Drawing.Font(_gridFont.FontFamily.Name, 10, FontStyle.Bold)
 
         If _dataGridView.DefaultCellStyle.WrapMode = DataGridViewTriState.True Then
@@ -354,7 +355,7 @@ Friend Class cPrintCalendar
                 _defaultTextHeight = _gridFont.Height * _yScale * 1.2
 
                 'GET TITLE HEIGHT FOR PAGE PLACEMENT
-                If _reportTitle.Length > 0 Then
+                If _isPrintingNewPage OrElse _reportTitle.Length > 0 Then
                     _titleHeight = (_titleFont.height * _yScale) * 1.5 + _defaultTextHeight
                 Else
                     _titleHeight = 0
@@ -439,6 +440,7 @@ Friend Class cPrintCalendar
                         printRect = New Rectangle(CInt(XPosition), CInt(topMargin), CInt(_colWidths(columnNumber) * _xScale), CInt(titleHt))
                         regionToOutput = New Region(printRect)
                         e.Graphics.Clip = regionToOutput
+                        regionToOutput.Dispose()
                         ' GDI+ draws a rectangle's right and bottom edges one pixel beyond its
                         ' width and height. Shrinking the last cell keeps that border inside the
                         ' clip region.
@@ -555,6 +557,7 @@ Friend Class cPrintCalendar
                             printRect = New Rectangle(CInt(XPosition), CInt(topMargin), CInt(_colWidths(columnNumber) * _xScale), CInt(_rowHeight))
                             regionToOutput = New Region(printRect)
                             e.Graphics.Clip = regionToOutput
+                            regionToOutput.Dispose()
                             If columnNumber = _columnTo Or columnNumber = _dataGridView.Columns.Count - 1 Then
                                 printRect.Width -= 1
                             End If
@@ -647,10 +650,12 @@ Friend Class cPrintCalendar
                         End Select
                         regionToOutput = New Region(printRect)
                         e.Graphics.Clip = regionToOutput
+                        regionToOutput.Dispose()
                         colAdjust = AdjustAlignment(prtText, printRect.Width, e.Graphics, horizAlign, footerFont)
                         e.Graphics.DrawString(prtText, footerFont, Brushes.Black, CSng(XPosition + colAdjust), CSng(topMargin))
                     End If
                 Next
+                footerFont.Dispose()
             End If
         Catch exp As Exception
             WriteErrorLog(_myName & "PrintPage Failed" & vbCrLf & exp.Message & vbCrLf & exp.ToString, "", True)
@@ -715,17 +720,17 @@ Friend Class cPrintCalendar
         Dim finalRowHeight As Double = singleRowHeight
         Try
             Dim chrCtr As Integer = 0
-            ' Existing "#" characters are escaped as "@@" so "#" can stand for a line break as a
-            ' single character. The escape is undone on return.
-            Dim tempPrintString As String = PrintString.Replace("#", "@@")
-            tempPrintString = tempPrintString.Replace(Environment.NewLine, "#")
+            ' Each line break is reduced to a single vbLf character so it can be found as a
+            ' single character.
+            Dim tempPrintString As String = PrintString
+            tempPrintString = tempPrintString.Replace(Environment.NewLine, vbLf)
             formattedStrLen = GraphicObject.MeasureString(tempPrintString, PrintFont).Width
             ' Text that already fits on one measured line is returned unchanged, and the height
             ' stays at one row.
             If formattedStrLen > PrintWidth Then
                 For chrCtr = 0 To tempPrintString.Length - 1
                     singleChar = tempPrintString.Substring(chrCtr, 1)
-                    If singleChar = "#" Then
+                    If singleChar = vbLf Then
                         If leftString.Length > 0 And Not leftString.EndsWith(Environment.NewLine) Then
                             leftString = leftString & Environment.NewLine
                         End If
@@ -746,8 +751,8 @@ Friend Class cPrintCalendar
                                 'ADD THE LAST WORD TO A NEW LINE
                                 Dim lastSpaceLocA As Integer = rightString.LastIndexOf(" ")
                                 Dim lastWord As String = rightString.Substring(0, lastSpaceLocA)
-                                rightString = rightString.Replace(lastWord, "").Trim
-                                If Not leftString.EndsWith(Environment.NewLine) Then
+                                rightString = rightString.Substring(lastSpaceLocA).Trim
+                                If leftString.Length > 0 And Not leftString.EndsWith(Environment.NewLine) Then
                                     leftString = leftString & Environment.NewLine & lastWord
                                 Else
                                     If leftString.Length > 0 Then
@@ -758,7 +763,7 @@ Friend Class cPrintCalendar
                                 End If
                                 retVal += singleRowHeight
                             Else
-                                If Not leftString.EndsWith(Environment.NewLine) Then
+                                If leftString.Length > 0 And Not leftString.EndsWith(Environment.NewLine) Then
                                     leftString = leftString & Environment.NewLine & rightString
                                 Else
                                     If leftString.Length > 0 Then
@@ -782,7 +787,7 @@ Friend Class cPrintCalendar
                 leftString = PrintString
             End If
             'RETURN FORMATTED STRING TO BE PRINTED
-            PrintString = leftString.Replace("@@", "#")
+            PrintString = leftString
             'RETURN THE MAX ROW HEIGHT
             finalRowHeight = retVal
         Catch exp As Exception
