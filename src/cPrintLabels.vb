@@ -248,11 +248,11 @@ Friend Class cPrintLabels
                     ' Control remains on the page.
                     textRgn = New Region(PrintRect)
                     e.Graphics.Clip = textRgn
+                    textRgn.Dispose()
                     ' Figure out where the text starts to print to give us the ability to wrtie text with differenet alignments in the box
-                    dblNextCellText = AdjustAlignment(drRow.Cells(intColIncr).Value.ToString, PrintRect.Width, e.Graphics, HorizontalAlignment.Left, _gridFont)
-                    ' A cell whose Value is Nothing throws here, and the Catch then skips the rest
-                    ' of this page.
-                    e.Graphics.DrawString(drRow.Cells(intColIncr).Value.ToString, _gridFont, disposableBrush, (tempWidth) + dblNextCellText, dblNextYMargin)
+                    dblNextCellText = AdjustAlignment(Convert.ToString(drRow.Cells(intColIncr).Value), PrintRect.Width, e.Graphics, HorizontalAlignment.Left, _gridFont)
+                    ' A cell whose Value is Nothing prints as an empty label.
+                    e.Graphics.DrawString(Convert.ToString(drRow.Cells(intColIncr).Value), _gridFont, disposableBrush, (tempWidth) + dblNextCellText, dblNextYMargin)
                     ' Move on to the next grid x position
                     dblNextXMargin = tempWidth + _colWidth
                 Next
@@ -268,6 +268,7 @@ Friend Class cPrintLabels
         Catch EX As Exception
             WriteErrorLog(_myName & "PrintPage:" & ControlChars.NewLine & EX.Message & ControlChars.NewLine & EX.ToString, True, False)
         End Try
+        disposableBrush.Dispose()
     End Sub
     Private Function AdjustAlignment(ByVal PrintString As String, ByVal PrintWidth As Integer, _
             ByVal GraphicObject As Graphics, ByVal HorizAlignment As HorizontalAlignment, ByVal PrintFont As Font) As Double
