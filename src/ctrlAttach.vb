@@ -134,7 +134,7 @@ Friend Class ctrlAttach
 
                     If sTemp.Length > 0 Then
 
-                        ReadAttachmentsByParentKey(sTemp, False)
+                        ReattachAttachmentByKeyID(sTemp, False, False)
                     End If
                 Next
             End If
