@@ -130,12 +130,14 @@ Friend Class ctrlCustomOpts
         Catch ex As Exception
             gLogs.WriteToLog(ex, True, "")
         Finally
+            Panel1.ResumeLayout()
             Panel1.Refresh()
         End Try
     End Sub
 
     Private _nextTop As Integer = 0
     Private _nextTab As Integer = 0
+    Private _templateIdx As Integer = -1
     ''' <summary>
     ''' Builds one row per shown field. System fields, fields whose default visibility is empty and
     ''' fields whose custom label is empty get no row.
@@ -145,6 +147,7 @@ Friend Class ctrlCustomOpts
         ' startTop counts shown fields from -1, so the first one fills the designer template row
         ' and only later ones get new rows.
         Dim startTop As Integer = -1
+        _templateIdx = -1
         Try
             _nextTop = Textbox0.Top + Textbox0.Height + 4
             _nextTab = 0
@@ -159,6 +162,7 @@ Friend Class ctrlCustomOpts
                                 AddControlRow(eIdx)
                             Else
                                 'use previously added controls
+                                _templateIdx = eIdx
                                 Label0.Text = _fldLabelsDef(eIdx)
                                 Textbox0.Text = _customLabels(eIdx)
                                 Checkbox0.Checked = _customVisible(eIdx).Length > 0
@@ -274,6 +278,7 @@ Friend Class ctrlCustomOpts
                 If Not _sysFlds.Contains(_fldNames(eIdx)) Then
                     Dim ctrlName As String = _fldNames(eIdx) & "_TXT"
                     Dim ctrl As Control = Panel1.Controls(ctrlName)
+                    If eIdx = _templateIdx Then ctrl = Textbox0
                     If ctrl IsNot Nothing Then
                         Dim txt As String = ctrl.Text
                         ' An empty textbox keeps the previous label, so a blank label is never
@@ -287,6 +292,7 @@ Friend Class ctrlCustomOpts
                     Dim selected As String = ""
                     ctrlName = _fldNames(eIdx) & "_CHK"
                     ctrl = Panel1.Controls(ctrlName)
+                    If eIdx = _templateIdx Then ctrl = Checkbox0
                     ' Without a checkbox the stored visibility is left as it was.
                     If ctrl IsNot Nothing Then
                         Dim chk As CheckBox = ctrl
@@ -336,6 +342,7 @@ Friend Class ctrlCustomOpts
                     Dim ctrlName As String = _fldNames(eIdx) & "_CHK"
 
                     Dim ctrl As Control = Panel1.Controls(ctrlName)
+                    If eIdx = _templateIdx Then ctrl = Checkbox0
                     If ctrl IsNot Nothing Then
                         Dim chk As CheckBox = ctrl
                         If chk IsNot Nothing Then
@@ -366,6 +373,7 @@ Friend Class ctrlCustomOpts
                     Dim ctrlName As String = _fldNames(eIdx) & "_TXT"
 
                     Dim ctrl As Control = Panel1.Controls(ctrlName)
+                    If eIdx = _templateIdx Then ctrl = Textbox0
                     If ctrl IsNot Nothing Then ctrl.Text = _fldLabelsDef(eIdx)
                 Next eIdx
                 Textbox0.Select()
@@ -375,11 +383,11 @@ Friend Class ctrlCustomOpts
         End Try
     End Sub
 
-    Private Sub TextUpdated(sender As Object, e As EventArgs)
+    Private Sub TextUpdated(sender As Object, e As EventArgs) Handles Textbox0.TextChanged
         SetChangedStatus(True)
     End Sub
 
-    Private Sub CheckboxUpdated(sender As Object, e As EventArgs)
+    Private Sub CheckboxUpdated(sender As Object, e As EventArgs) Handles Checkbox0.CheckedChanged
         SetChangedStatus(True)
     End Sub
 
@@ -411,11 +419,13 @@ Friend Class ctrlCustomOpts
                     If Not _sysFlds.Contains(_fldNames(eIdx)) Then
                         Dim ctrlName As String = _fldNames(eIdx) & "_TXT"
                         Dim ctrl As Control = Panel1.Controls(ctrlName)
+                        If eIdx = _templateIdx Then ctrl = Textbox0
                         If ctrl IsNot Nothing Then ctrl.Text = _customLabels(eIdx)
 
                         Dim selected As String = ""
                         ctrlName = _fldNames(eIdx) & "_CHK"
                         ctrl = Panel1.Controls(ctrlName)
+                        If eIdx = _templateIdx Then ctrl = Checkbox0
                         If ctrl IsNot Nothing Then
                             Dim chk As CheckBox = ctrl
                             If chk.Enabled Then chk.Checked = _customVisible(eIdx).Length > 0
