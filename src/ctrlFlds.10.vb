@@ -61,9 +61,9 @@ Partial Class ctrlFlds
                     .ForeColor = Color.Red
                     .Font = New Font(Me.Font.Name, Me.Font.Size, FontStyle.Bold)
                 End If
-                ' This assignment always runs, so it sets the final font, including for alert
-                ' labels, and only the red colour from above remains.
-                If _requiredFieldsBold And _requiredFields.Contains(fldName) Then
+                ' This assignment always runs, so it sets the final font, and alert labels keep
+                ' the bold font along with the red colour from above.
+                If isAlertLabel Or (_requiredFieldsBold And _requiredFields.Contains(fldName)) Then
                     .Font = New Font(Me.Font.Name, Me.Font.Size, FontStyle.Bold)
                 Else
                     .Font = New Font(Me.Font.Name, Me.Font.Size, FontStyle.Regular)
