@@ -291,7 +291,7 @@ Partial Friend Class ctrlFlds
                             ctrlLeft = maxLabelWidth0
                             maxLabelWidth = maxLabelWidth0
                             If _restartColumn1Field = fNames(i) Or i > restartColumn Then   '********* we also need to calculate the autofill column to handle a long grid for Clinical Studies when you have a 2nd column of fields below the top 50% - ie customer: company, address..
-                                If fLabels(i).Length = 0 And fLabels(restartColumn).Length = 0 Then
+                                If restartColumn > -1 AndAlso fLabels(i).Length = 0 AndAlso fLabels(restartColumn).Length = 0 Then
                                     ctrlLeft = lblLeft
                                     ' The width covers both columns. With defaultColWidth 300,
                                     ' labelsOnly 116 and defaultColWidth2 250 it is 682. When both
@@ -318,7 +318,7 @@ Partial Friend Class ctrlFlds
                             Else
                                 ' The section header takes the wider of this field's and the next
                                 ' field's fraction. With autoWidth 400, 0.5 and 0.75 give 300.
-                                If CDbl(fWidths(i + 1)) > CDbl(fWidths(i)) Then
+                                If i < fWidths.GetUpperBound(0) AndAlso IsNumeric(fWidths(i + 1)) AndAlso CDbl(fWidths(i + 1)) > CDbl(fWidths(i)) Then
                                     secWidth = autoWidth * fWidths(i + 1)                               '**** we need to check width for a shared column spaee - ie 50% because the next field is blank
                                 Else
                                     secWidth = autoWidth * fWidths(i)
@@ -453,7 +453,7 @@ Partial Friend Class ctrlFlds
                         '********************* This needs to make adjustments when you are in a set of three fields and you want to space evenly with 3 columns
                         '********************* This needs to look forward until it finds a "+" or a number and then adjust the width here
                         For j As Integer = 1 To 19
-                            If j < i Then
+                            If j <= i Then
                                 haveMult = fGroups(i - j).Replace("+", "")
                                 If IsNumeric(haveMult) Then
                                     gapAdj = True
@@ -546,7 +546,7 @@ Partial Friend Class ctrlFlds
                                     ' The extra 2 px only applies when the previous field is not a
                                     ' checkbox, the field is not in a group and it has no header,
                                     ' so runs of checkboxes stay tight.
-                                    If fControls(i - 1) <> "chktxt" And fControls(i - 1) <> "chktxt-ro" And
+                                    If (i = 0 OrElse (fControls(i - 1) <> "chktxt" And fControls(i - 1) <> "chktxt-ro")) And
                                        (haveMult = "" Or haveMult = "1") And fSections(i) = "" Then
                                         ctrlTop = ctrlTop + 2
                                     End If
