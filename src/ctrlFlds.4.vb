@@ -211,6 +211,7 @@ Partial Friend Class ctrlFlds
                             ctrl.Select()
                             ' SendKeys only queues the keystroke. It is handled after this method
                             ' returns, by whichever control then has focus.
+                            SendKeys.Send("{TAB}")
                             SendKeys.Send("+{TAB}")
                             Exit For
                         End If
@@ -602,7 +603,7 @@ Partial Friend Class ctrlFlds
                     btnText = btnText.TrimEnd("+")
                 ElseIf btnText.EndsWith("/") Then
                     menuTag = "/"
-                    btnText = buttonText(i).TrimEnd("/")
+                    btnText = btnText.TrimEnd("/")
                 End If
 
                 btnCtrl = New Button
@@ -705,7 +706,7 @@ Partial Friend Class ctrlFlds
                 cm = btn.ContextMenuStrip
                 If cm IsNot Nothing Then
                     'draw menu to the right of generating button
-                    xy = New Point(btn.Height, 0)
+                    xy = New Point(btn.Width, 0)
                     cm.Show(btn, xy)
                 End If
             End If
