@@ -25,7 +25,7 @@ Partial Friend Class ctrlFlds
 
             Dim ctrl As Control = FindMyControl(fieldName)
             If ctrl IsNot Nothing Then
-                If TypeOf (ctrl) Is ListBox Then
+                If TypeOf (ctrl) Is ListBox AndAlso Not TypeOf (ctrl) Is CheckedListBox Then
                     With CType(ctrl, ListBox)
                         selIdx = .SelectedIndex
                         If .Items.Count > 0 Then
@@ -857,7 +857,7 @@ Partial Friend Class ctrlFlds
                             Next
                             If Not tabed Then
                                 'Next record not found for same nameIdx...try increasing nameIdx
-                                nameIdx = (CType(nameIdx, Integer) + 1).ToString
+                                nameIdx = (CType(nameIdx, Integer) + 1).ToString(New String("0"c, nameIdx.Length))
                                 'Next attempt to find next line field in the
                                 '   current group of controls on the screen
                                 For j = 0 To idx - 1
@@ -879,7 +879,7 @@ Partial Friend Class ctrlFlds
                                 'Next attempt to find next line field in the
                                 '   current group of controls on the screen
                                 For j = 0 To _visFlds.Count - 1
-                                    If _visFlds(j).EndsWith("_" & "1") Then
+                                    If _visFlds(j).EndsWith("_" & "1") Or _visFlds(j).EndsWith("_" & "1".PadLeft(nameBase.Length - nameBase.LastIndexOf("_") - 1, "0"c)) Then
                                         Dim nextFldName As String = _visFlds(j).ToString
                                         Dim nextCtrl As Control = FindMyControl(nextFldName)
                                         If nextCtrl IsNot Nothing Then
