@@ -255,7 +255,7 @@ Partial Friend Class ctrlFlds
                         .Sorted = sortList
                         If Not dRows Is Nothing Then
                             For i = 0 To dRows.GetUpperBound(0)
-                                Dim fldVal As String = dRows(i)(fieldName)
+                                Dim fldVal As String = dRows(i)(fieldName).ToString
                                 fldVal = fldVal.Trim
                                 If fldVal.Length > 0 Then
                                     Dim spr As String = ";"
@@ -280,7 +280,7 @@ Partial Friend Class ctrlFlds
                         .Sorted = sortList
                         If Not dRows Is Nothing Then
                             For i = 0 To dRows.GetUpperBound(0)
-                                Dim fldVal As String = dRows(i)(fieldName)
+                                Dim fldVal As String = dRows(i)(fieldName).ToString
                                 fldVal = fldVal.Trim
                                 If fldVal.Length > 0 Then
                                     If Not .Items.Contains(fldVal) Or allowDuplicateValues = True Then .Items.Add(fldVal)
@@ -370,6 +370,7 @@ Partial Friend Class ctrlFlds
                         btnStickyNote.Top = btnOpts.Top + 4
                         btnStickyNote.Left = btnOpts.Left + btnOpts.Width + 6
                         btnStickyNote.Visible = True
+                        RemoveHandler btnStickyNote.Click, AddressOf StickyNoteButtonClick
                         AddHandler btnStickyNote.Click, AddressOf StickyNoteButtonClick
                         Opt = ""
 
