@@ -514,11 +514,12 @@ Partial Class ctrlFlds
 
                 Dim lbl As Label = Nothing
                 Dim ctrl As Control
-                ' Button placement reads this label, so this branch needs a label named "lbl" &
-                ' fldName on the panel.
+                ' Button placement reads this label, so the buttons are built only when a label
+                ' named "lbl" & fldName is on the panel.
                 ctrl = FindMyControl("lbl" & fldName)
                 If ctrl IsNot Nothing Then lbl = CType(ctrl, Label)
 
+                If lbl IsNot Nothing Then
                 newButton = New Button
                 Dim newDownButton As Button
                 Panel1.Controls.Add(newButton)
@@ -562,12 +563,14 @@ Partial Class ctrlFlds
                     .Visible = True
                 End With
                 AddHandler newDownButton.Click, AddressOf ButtonMoveItemDown
+                End If
             ElseIf addDeleteButtons Then
                 Dim lbl As Label = Nothing
                 Dim ctrl As Control
                 ctrl = FindMyControl("lbl" & fldName)
                 If ctrl IsNot Nothing Then lbl = CType(ctrl, Label)
 
+                If lbl IsNot Nothing Then
                 Dim newButton As New Button
                 Dim newButton2 As Button
 
@@ -616,6 +619,7 @@ Partial Class ctrlFlds
                 End With
 
                 AddHandler newButton2.Click, AddressOf ButtonDeleteListItem
+                End If
             Else
                 AddHandler aList.LostFocus, AddressOf ListBoxLostFocus
             End If
