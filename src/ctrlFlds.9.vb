@@ -207,7 +207,7 @@ Partial Friend Class ctrlFlds
                         .Font = New Font(.Font.Name, .Font.Size, FontStyle.Underline)
                         AddHandler tb.DoubleClick, AddressOf SendEmail
                     Case "pwd"
-
+                        .Multiline = False
                         .PasswordChar = "*"c
                         '----- create a button to un-mask the password when hold down left mouse button
                         Dim oBtn As New Button
@@ -636,7 +636,7 @@ Partial Friend Class ctrlFlds
                 sParms = lblText.Substring(lblText.LastIndexOf("-@"))
                 lblText = lblText.Replace(sParms, "")
                 ' ToLower makes the codes case-insensitive.
-                sParms = sParms.Replace("-@", "").ToLower        'e.g. Boldface [b/i/x] border [y/n] background color [w/g/y/x]
+                sParms = sParms.Replace("-@", "").ToLower.PadRight(3)        'e.g. Boldface [b/i/x] border [y/n] background color [w/g/y/x]
                 ' -@ x                                              e.g. no boldface, no border, transparent background color
 
                 '---- font style
