@@ -206,6 +206,7 @@ Friend Class ctrlImage
                     If bAry.Length > 1 Then
                         Dim memStrmSource As New MemoryStream
                         memStrmSource.Write(bAry, 0, bAry.Length)
+                        memStrmSource.Position = 0
 
                         LoadSelectedImageFromMemoryStream(memStrmSource)
                         blnClear = False
@@ -294,6 +295,7 @@ Friend Class ctrlImage
     End Sub
 
     Private Sub miCopyImage_Click(sender As Object, e As EventArgs) Handles miCopyImage.Click
+        If picImage.Image Is Nothing Then Exit Sub
         Dim imgValue As New Bitmap(picImage.Image)
 
         Try
@@ -305,6 +307,7 @@ Friend Class ctrlImage
             imgValue.Dispose()
             imgValue = Nothing
         Catch ex As Exception
+            gLogs.WriteToLog(ex, True, "")
         End Try
 
     End Sub
@@ -374,7 +377,7 @@ Friend Class ctrlImage
                     ' This saves the displayed image, which can be the capped copy rather than the
                     ' stored bytes.
                     Dim imgValue As New Bitmap(picImage.Image)
-                    imgValue.Save(destFileName)
+                    imgValue.Save(destFileName, ImageFormatForFile(destFileName))
 
                     If System.IO.File.Exists(destFileName) = True Then
                         My.Computer.Audio.PlaySystemSound(System.Media.SystemSounds.Exclamation)
@@ -390,6 +393,19 @@ Friend Class ctrlImage
         End Try
 
     End Sub
+
+    Private Function ImageFormatForFile(fileName As String) As ImageFormat
+        Select Case Path.GetExtension(fileName).ToLowerInvariant()
+            Case ".jpg", ".jpeg"
+                Return ImageFormat.Jpeg
+            Case ".bmp"
+                Return ImageFormat.Bmp
+            Case ".gif"
+                Return ImageFormat.Gif
+            Case Else
+                Return ImageFormat.Png
+        End Select
+    End Function
 
     Private Sub BrowseForImageFile()
         Dim ext As String = ""
@@ -483,9 +499,9 @@ Friend Class ctrlImage
                     ' AutoSize makes the hidden box take the image's pixel size, so its Width and
                     ' Height serve as the image dimensions below.
                     .SizeMode = PictureBoxSizeMode.AutoSize ' Allow image box to fill to physical dimensions
-                    Using ms As MemoryStream = New MemoryStream(_imageByte)
-                        .Image = Image.FromStream(ms)
-                    End Using
+                    ' The stream stays open for as long as the image reads from it.
+                    Dim ms As MemoryStream = New MemoryStream(_imageByte)
+                    .Image = Image.FromStream(ms)
 
                     ' See if image meets size requirements
                     Dim imgBitMap As System.Drawing.Image
@@ -720,7 +736,7 @@ Friend Class ctrlImage
                 Dim memStr As New MemoryStream
                 picMeasure.Image.Save(memStr, System.Drawing.Imaging.ImageFormat.Bmp)
                 ' The image is stored as BMP whatever the clipboard format was.
-                _imageByte = memStr.GetBuffer()
+                _imageByte = memStr.ToArray()
 
                 ' Clear marker info
                 If _showMarkers = True And clearMarkers = True Then
@@ -962,8 +978,8 @@ Friend Class ctrlImage
                                 If IsNumeric(data(0)) Then
                                     If CInt(data(0)) > _lblCtr Then
                                         _lblCtr = CInt(data(0))
-                                        If coll.Contains(_lblCtr) = False Then coll.Add(_lblCtr)
                                     End If
+                                    If coll.Contains(CInt(data(0))) = False Then coll.Add(CInt(data(0)))
                                 End If
                             End If
                         End If
@@ -1008,6 +1024,7 @@ Friend Class ctrlImage
 
                     If IsNumeric(ctrlLoc.Text) = True Then
                         picImage.Controls.Remove(ctrlLoc)
+                        ctrlLoc.Dispose()
 
                     End If
 
@@ -1087,7 +1104,7 @@ Friend Class ctrlImage
     Private Sub picImage_MouseUp(sender As Object, e As MouseEventArgs) Handles picImage.MouseUp
 
         Try
-            If _isInEditMode = True Then
+            If _isInEditMode = True And _showMarkers = True Then
                 If e.Button = MouseButtons.Left Then
                     Dim lblIdx As Integer = 0
 
@@ -1100,6 +1117,9 @@ Friend Class ctrlImage
                     Else
                         _ctrList.Sort()
                         lblIdx = CInt(_ctrList(0))
+                        For Each freeNo As String In _ctrList
+                            If CInt(freeNo) < lblIdx Then lblIdx = CInt(freeNo)
+                        Next
                     End If
 
                     ' The event goes out before the label exists, carrying the number the label
