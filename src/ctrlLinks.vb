@@ -74,9 +74,9 @@ Friend Class ctrlLinks
             ' added.
             If .Items.Contains(listValue) = False Then
                 .Items.Add(listValue)
-                ' Only the count label is refreshed here; button states stay as EnableButtons last
-                ' set them.
-                Me.lblCount.Text = FormatNumber(.Items.Count, 0)
+                ' Refreshes the count label and re-evaluates Delete and Jump against the new item
+                ' count.
+                EnableButtons()
             End If
 
         End With
