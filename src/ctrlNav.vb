@@ -317,14 +317,14 @@ Friend Class ctrlNav
 
             ' A Nothing table keeps the previous copy; otherwise _navTbl is a copy, so later
             ' changes to the caller's table do not reach the list. Field views and the custom view
-            ' get an empty filter here, so the reload lists every row, deleted ones included.
+            ' hide deleted rows here, as Show All does.
             Select Case cboNav.Text
                 Case SHOW_ALL
                     filterText = "IsDeleted = 'No'"
                 Case SHOW_DELETED
                     filterText = "IsDeleted = 'Yes'"
                 Case Else
-                    filterText = ""
+                    filterText = "IsDeleted = 'No'"
             End Select
 
             'Send navigator filter text and current control values...
@@ -354,7 +354,7 @@ Friend Class ctrlNav
 
         Try
             'See if we are dealing with text search...
-            If _isTextSearch Then ShowCustomFilter(customSearchText)
+            If _isTextSearch AndAlso customSearchText.Length > 0 Then ShowCustomFilter(customSearchText)
 
             _userFilter = userFilter            'Track user filter
             ShowUserFilter(_userFilter)     'Show user filter to user
@@ -478,9 +478,12 @@ Friend Class ctrlNav
 
         Catch ex As System.Exception
             gLogs.WriteToLog(ex, True, "Unable to display the requested filter: (" & filterText & ").")
-            ' Resets the combo to Show All without reloading the list.
+            lstNav.ResumeLayout()
+            lstNav.Visible = True
+            ' Resets the combo to Show All and reloads the list under that view.
             cboNav.Text = SHOW_ALL
             ClearSearchCriteria()
+            If filterText <> "IsDeleted = 'No'" Then LoadNavigatorList("IsDeleted = 'No'", "", "", _userFilter)
         End Try
     End Sub
 
@@ -810,6 +813,10 @@ Friend Class ctrlNav
                 e.DrawFocusRectangle()
             End If
         End With
+
+        backBrush.Dispose()
+        selectBrush.Dispose()
+        If drawColor IsNot Brushes.Black Then drawColor.Dispose()
     End Sub
 
     '+
@@ -948,22 +955,23 @@ Friend Class ctrlNav
                         ' Raised before LoadNavigatorList so that a handler which reloads data
                         ' synchronously replaces _navTbl before it is filtered.
                         RaiseEvent _RequestReloadData(True, True, 0, "", True)
-                        LoadNavigatorList(sFilter, "", "", "")
+                        LoadNavigatorList(sFilter, "", "", _userFilter)
                     Case SHOW_DELETED
                         lastView = True
                         sFilter = "IsDeleted = 'Yes'"
                         ' The deleted view filters the local copy only; no reload is requested.
                         ' The count sent afterwards is the number of deleted rows now listed.
-                        LoadNavigatorList(sFilter, "", "", "")
+                        LoadNavigatorList(sFilter, "", "", _userFilter)
                         RaiseEvent _DeletedViewVisible(lstNav.Items.Count)    'Send command to form to load any permanent buttons, controls...
 
                     Case Else
                         'Code filter criteria (some search term plus hide deleted)
                         sFilter = CreateFieldFilter(sFilter)
                         If sFilter.Length > 0 Then
-                            If _lastFilterText.Length > 0 Then
+                            If _lastFilterText.Length > 0 And Not _lastFilterText.Contains("IsDeleted = 'Yes'") Then
                                 ' Field filters stack: each one is ANDed onto the filter of the
-                                ' last load, so successive picks narrow the list. The Contains
+                                ' last load (unless that was the deleted view), so successive
+                                ' picks narrow the list. The Contains
                                 ' test skips a clause already present. Example: "IsDeleted = 'No'"
                                 ' plus Region East gives "IsDeleted = 'No' AND ( Region = 'East'
                                 ' )".
@@ -976,7 +984,7 @@ Friend Class ctrlNav
                             If Not sFilter.Contains("IsDeleted = 'No'") Then
                                 sFilter = sFilter & " AND IsDeleted = 'No'"
                             End If
-                            LoadNavigatorList(sFilter, "", "", "")
+                            LoadNavigatorList(sFilter, "", "", _userFilter)
                             txtSearch.Text = sFilter
                         Else
                             Exit Sub
@@ -1014,8 +1022,10 @@ Friend Class ctrlNav
                         'First, restrict the table view based on the current filter...
                         Dim dv As DataView = _navTbl.DefaultView
                         ' Setting RowFilter on DefaultView changes the shared default view of
-                        ' _navTbl, and the filter stays set after this call.
-                        dv.RowFilter = _lastFilterText
+                        ' _navTbl, and the filter stays set after this call. A field filter lists
+                        ' rows that are not deleted, so after the deleted view its values come from
+                        ' those rows.
+                        dv.RowFilter = _lastFilterText.Replace("IsDeleted = 'Yes'", "IsDeleted = 'No'")
 
                         Dim filteredTable As DataTable = dv.ToTable
                         If filteredTable IsNot Nothing Then
@@ -1041,7 +1051,7 @@ Friend Class ctrlNav
                                         If gDialogs.PromptForValueRange(minText, maxText, False) Then
                                             ' Date values are wrapped in # as the DataColumn
                                             ' expression syntax requires for date literals.
-                                            retText = searchField & " >= #" & minText & "# AND " & searchField & " <= #" & maxText & "#"
+                                            retText = searchField & " >= #" & CDate(minText).ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "# AND " & searchField & " <= #" & CDate(maxText).ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "#"
                                         Else
                                             Exit Function
                                         End If
@@ -1397,7 +1407,11 @@ Friend Class ctrlNav
                         ' Keys values for letters equal the uppercase character codes (Keys.A is
                         ' 65, giving "A"), and SearchNavigator lowercases both sides, so case does
                         ' not matter. Typing only builds the text; Enter runs the search.
-                        txtSearch.Text = txtSearch.Text & ChrW(e.KeyCode)
+                        If (e.KeyCode >= Keys.A And e.KeyCode <= Keys.Z) Or (e.KeyCode >= Keys.D0 And e.KeyCode <= Keys.D9) Or e.KeyCode = Keys.Space Then
+                            txtSearch.Text = txtSearch.Text & ChrW(e.KeyCode)
+                        ElseIf e.KeyCode >= Keys.NumPad0 And e.KeyCode <= Keys.NumPad9 Then
+                            txtSearch.Text = txtSearch.Text & ChrW(CInt(e.KeyCode) - CInt(Keys.NumPad0) + AscW("0"c))
+                        End If
                 End Select
             End If
 
@@ -1442,7 +1456,7 @@ Friend Class ctrlNav
     '|   position, then loops back to the start of the list.
     '+
     Private Sub SearchNavigator(ByVal searchText As String)
-        Dim sIndex As Integer = 0
+        Dim sIndex As Integer = -1
         Dim x As Integer = 0
         Try
             With lstNav
@@ -1456,7 +1470,7 @@ Friend Class ctrlNav
                 Dim selIndex As Integer = -1
                 ' Entries after the selection are tested first, then those before it. The selected
                 ' entry itself is never tested, so pressing Enter again moves to the next match.
-                ' With nothing selected, index 0 counts as the selection.
+                ' With nothing selected, the search starts at index 0.
                 For x = (sIndex + 1) To (.Items.Count - 1)
                     If .Items(x).ToString.ToLower.Contains(searchText) Then
                         selIndex = x
@@ -1475,12 +1489,15 @@ Friend Class ctrlNav
 
                 'Now, select the item indexd...
                 If selIndex > -1 Then
+                    .SelectedIndex = selIndex
                     'Using the current selected index value, get the _navTbl KEY that should be displayed.
                     Dim lVal As String = KeyValueBySelection(.Items(selIndex).ToString)
-                    ' The found text is turned back into a key and selected by that key.
+                    ' The found text is turned back into a key and selected by that key; the found
+                    ' index is then restored, since selecting by text picks the first duplicate.
                     SelectNavigatorItem(lVal, False)
+                    .SelectedIndex = selIndex
                     RaiseEvent _ItemSelected(lVal, "")
-                    'Note: we are NOT selecting the item in the list so the event must be raised here
+                    'Note: selecting by index raises no Click, so the event must be raised here
                 End If
             End With
         Catch ex As Exception
