@@ -317,10 +317,11 @@ Partial Class ctrlRichText
 
 
   ''' <summary>
-  ''' A ControlKey press arms the static flag and the next letter key acts on it. B, I, N, U and Z
-  ''' disarm it after acting, and any other key disarms it at once. F and H leave it armed, so
-  ''' pressing F again finds the next match. Ctrl+F only searches after the Find button has been
-  ''' used and Ctrl+H only after Replace, as set by _isUsingFind.
+  ''' A ControlKey press arms the static flag and the next letter key acts on it while Ctrl is held;
+  ''' a key pressed without Ctrl disarms it. B, I, N, U and Z disarm it after acting, and any other
+  ''' key disarms it at once. F and H leave it armed, so pressing F again finds the next match.
+  ''' Ctrl+F only searches after the Find button has been used and Ctrl+H only after Replace, as set
+  ''' by _isUsingFind.
   ''' </summary>
   Private Sub ctrlRTF_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) _
 Handles MyBase.KeyDown
@@ -328,6 +329,7 @@ Handles MyBase.KeyDown
     ' PURPOSE:  Process special key (CTRL) and change the buttons on the toolbar
 
     Static intCtrlKeyPressed As Integer
+    If Not e.Control Then intCtrlKeyPressed = 0
     Try
       Select Case e.KeyCode
         Case Keys.ControlKey
@@ -685,14 +687,15 @@ Handles cboFontSize.TextChanged
   End Sub
 
   ''' <summary>
-  ''' Same shortcut handling as ctrlRTF_KeyDown, with its own static flag, but without Ctrl+Z and
-  ''' without raising _ValueChanged.
+  ''' Same shortcut handling as ctrlRTF_KeyDown, with its own static flag that any key pressed
+  ''' without Ctrl clears, but without Ctrl+Z and without raising _ValueChanged.
   ''' </summary>
   Private Sub _richTxtCtrl_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) _
 Handles _richTxtCtrl.KeyDown
     ' PURPOSE:  Detects changes and if the user wants to search and replace test
 
     Static intCtrlKeyPressed As Integer
+    If Not e.Control Then intCtrlKeyPressed = 0
 
     Select Case e.KeyCode
       Case Keys.ControlKey
@@ -785,8 +788,8 @@ Handles btnFontApplyDefault.Click
 
     Dim dlgDataEntry As New dlgDataEntry2
 
-    ' If the search text is still empty when Replace runs, String.Replace throws; the Catch logs
-    ' it and the text is left as it was.
+    ' If the search text is still empty when Replace runs, nothing is replaced and the text is
+    ' left as it was.
     Try
 
       ' The dialog only appears when no search text is held. btnReplace clears it first so the
@@ -802,7 +805,13 @@ Handles btnFontApplyDefault.Click
 
       ' Replace the text, one string pair at a time
 
-      _richTxtCtrl.Text = _richTxtCtrl.Text.Replace(_searchText, _replaceText)
+      Dim intFoundAt As Integer = -1
+      If _searchText.Length > 0 Then intFoundAt = _richTxtCtrl.Find(_searchText, 0, RichTextBoxFinds.MatchCase)
+      Do While intFoundAt >= 0
+        _richTxtCtrl.Select(intFoundAt, _searchText.Length)
+        _richTxtCtrl.SelectedText = _replaceText
+        intFoundAt = _richTxtCtrl.Find(_searchText, intFoundAt + _replaceText.Length, RichTextBoxFinds.MatchCase)
+      Loop
 
     Catch ex As Exception
       gLogs.WriteToLog(ex, True, "")
@@ -915,8 +924,10 @@ Handles _richTxtCtrl.SelectionChanged
     Dim selectionFont As Font = _richTxtCtrl.SelectionFont
     Dim selectionFontFamily As String = selectionFont.FontFamily.Name
 
-    ' Setting the combo text raises its TextChanged, which reapplies the combos' font to the
-    ' selection through UpdateSelectionFont.
+    ' Setting the combo text raises its TextChanged; _isLoaded is cleared meanwhile so that
+    ' UpdateSelectionFont leaves the selection alone.
+    Dim wasLoaded As Boolean = _isLoaded
+    _isLoaded = False
     If cboFont.Items.Contains(selectionFontFamily) Then
       cboFont.Text = selectionFontFamily
     End If
@@ -927,6 +938,7 @@ Handles _richTxtCtrl.SelectionChanged
     If cboFontSize.Items.Contains(selectionFontSize.ToString) Then
       cboFontSize.Text = selectionFontSize.ToString
     End If
+    _isLoaded = wasLoaded
 
   End Sub
 
