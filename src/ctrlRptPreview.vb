@@ -251,6 +251,9 @@ Friend Class ctrlRptPreview
     ''' </summary>
     Friend Sub PrintReport(ByRef rptDataTable As DataTable, ByVal layoutFileName As String, ByVal fontColor As String, ByVal fontName As String, Optional ByVal reportID As String = "", Optional ByVal showPrintDialog As Boolean = True, _
                     Optional ByVal queryPromptText As String = "", Optional ByVal queryResultsText As String = "")
+        'this clears memory of any obsolete objects.
+        CloseReportObjects()
+        ClosePrintViewerControl()
         'this sets the layout report and the data for the new report that's being created.
         _layoutFile = layoutFileName
         _queryPromptText = queryPromptText
@@ -285,6 +288,9 @@ Friend Class ctrlRptPreview
     ''' </summary>
     Friend Sub SaveReportAsPDFFile(ByRef rptDataTable As DataTable, ByVal layoutFileName As String, ByVal fontColor As String, ByVal fontName As String, ByVal exportFilePath As String, ByVal addToMailbox As Boolean, _
                 Optional ByVal reportID As String = "", Optional ByVal queryPromptText As String = "", Optional ByVal queryResultsText As String = "")
+        'this clears memory of any obsolete objects.
+        CloseReportObjects()
+        ClosePrintViewerControl()
         'this sets the layout report and the data for the new report that's being created.
         _layoutFile = layoutFileName
         _exportFilePath = exportFilePath
@@ -887,10 +893,9 @@ Friend Class ctrlRptPreview
                             Dim tempFilePath As String = RenameFileName(imageFilePath)
                             If _imageExtension.Length = 0 Then _imageExtension = Path.GetExtension(imageFilePath)
                             _imageExtension = _imageExtension.Replace(".", "")
-                            ' Drops the last three characters and appends _imageExtension. This
-                            ' assumes the created file has a three-character extension, for
-                            ' example "Report.png" becomes "Report." plus "png".
-                            tempFilePath = tempFilePath.Substring(0, tempFilePath.Length - 3) & _imageExtension
+                            ' Replaces the extension with _imageExtension, whatever its length,
+                            ' for example "Report.png" becomes "Report." plus "png".
+                            tempFilePath = Path.ChangeExtension(tempFilePath, _imageExtension)
 
                             Dim tempName As String = gFiles.TempFolderName() 'this creates a new temp folder (a child of the global TempDirectory);
                             Dim tempDirectory As String = GetTempDirectory()
