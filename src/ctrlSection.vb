@@ -22,12 +22,12 @@ Friend Class ctrlSection
             _tableIndex = tableIndex
             lblTitle.Text = sectionTitle
             Me.DoubleBuffered = True
-            ShowAddButton(addButtonEnabled)
 
             ' Preferences are keyed by table name, so sections for the same table share saved
             ' settings.
             _sectionKey = "Section-" & _tableName
             _defHeight = My.Computer.Screen.WorkingArea.Height - 130
+            If _defHeight > 1000 Then _defHeight = 1000
             ' Rounds the default height down to a multiple of 50 so it matches a cboHeight entry,
             ' e.g. a working area of 1040 gives 910, then 900.
             Do While _defHeight Mod 50 > 0
@@ -35,6 +35,7 @@ Friend Class ctrlSection
             Loop
             SetupInterface()
             ReadSettings()
+            ShowAddButton(addButtonEnabled)
             ' Set last so that the SelectedIndexChanged raised while ReadSettings fills cboHeight
             ' does not resize again or raise _ControlResized.
             _isLoaded = True
