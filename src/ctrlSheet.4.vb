@@ -454,11 +454,14 @@ Partial Friend Class ctrlSheet
 
         If DataGridView1 IsNot Nothing Then
             Me.Controls.Remove(DataGridView1)
+            DataGridView1.Dispose()
             DataGridView1 = Nothing
         End If
 
         'remove the extra NewItem options added for each worksheet
-        For Each tto As ToolStripItem In btnNewOpts.DropDownItems
+        Dim newOptItems(btnNewOpts.DropDownItems.Count - 1) As ToolStripItem
+        btnNewOpts.DropDownItems.CopyTo(newOptItems, 0)
+        For Each tto As ToolStripItem In newOptItems
             Select Case tto.Name
                 Case Is = "miNewItem", Is = "sepNewItem"
 
@@ -717,10 +720,9 @@ Partial Friend Class ctrlSheet
             ' returns False.
             dvTbl = DirectCast(DataGridView1.DataSource, DataView)
             If dvTbl IsNot Nothing Then
-                ' ToTable builds a new table from only the rows the view shows now. A record
-                ' hidden by the current RowFilter is therefore not found below and is added as a
-                ' new row.
-                dtTbl = dvTbl.ToTable
+                ' Table is the table behind the view, so edits reach it directly and a record
+                ' hidden by the current RowFilter is still found below.
+                dtTbl = dvTbl.Table
             End If
 
             If dtTbl IsNot Nothing Then
@@ -800,8 +802,8 @@ Partial Friend Class ctrlSheet
                     ' AutoGenerateColumns back off stops later source changes from rebuilding the
                     ' columns.
                     .AutoGenerateColumns = True
-                    ' The grid is rebound to the copy's view. _dtTbl is not changed here, so later
-                    ' filtering of _dtTbl works on the data as it was before this update.
+                    ' The grid is rebound to the view of the updated table, so later filtering
+                    ' works on the data as it is after this update.
                     .DataSource = dvTbl
                     .AutoGenerateColumns = False
                     .ResumeLayout()
@@ -1034,6 +1036,7 @@ Partial Friend Class ctrlSheet
             Else
                 tmp &= " AND " & _filterDELNo
             End If
+            If _currentFilter.Length > 0 And _showAllRows = False Then tmp &= " AND (" & _currentFilter & ")"
 
             ' After the deleted-state clause is appended this is always true.
             If tmp.Length > 0 Then
@@ -1043,9 +1046,8 @@ Partial Friend Class ctrlSheet
                 With DataGridView1
                     If _dtTbl IsNot Nothing Then
                         Dim dvTbl As DataView = _dtTbl.DefaultView
-                        ' This replaces the view's whole RowFilter. Only the key exclusions and
-                        ' the deleted-state clause remain, so any other condition in
-                        ' _currentFilter drops out of the view.
+                        ' This replaces the view's whole RowFilter with the key exclusions, the
+                        ' deleted-state clause and the conditions of _currentFilter.
                         dvTbl.RowFilter = tmp
                         .DataSource = dvTbl
                         .Refresh()
