@@ -11,7 +11,7 @@ Partial Class ctrlSheet
         Try
             If DataGridView1 IsNot Nothing Then
                 With DataGridView1
-                    If enableWordWrap And .DefaultCellStyle.WrapMode <> DataGridViewTriState.True Then
+                    If enableWordWrap Then
                         'Turn on Word Wrap
                         .AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.AllCells
                         .DefaultCellStyle.WrapMode = DataGridViewTriState.True
@@ -33,7 +33,7 @@ Partial Class ctrlSheet
                             gPrefs.UserPrefSave(_userPrefsKey, "WordWrap", "0", False)
                             _settingWordWrap = "0"
                             miWordWrap.Checked = False
-                            lblWordWrap.Font = New Font(Me.Font.Name, Me.Font.Size, FontStyle.Bold)
+                            lblWordWrap.Font = New Font(Me.Font.Name, Me.Font.Size, FontStyle.Regular)
                             lblWordWrap.ForeColor = lblCount.ForeColor
                         End If
                     End If
@@ -155,7 +155,7 @@ Partial Class ctrlSheet
                 ' items count toward the return value. Column 0 is read as the key, whatever the
                 ' display order, and invisible rows are skipped.
                 For idx = 0 To .Rows.Count - 1
-                    If .Rows(idx).Visible Then
+                    If .Rows(idx).Visible AndAlso Not .Rows(idx).IsNewRow Then
                         If getSelectedRowsOnly Then
                             If .Rows(idx).Selected Then
                                 thisList.Add(.Rows(idx).Cells(0).Value.ToString())
@@ -315,7 +315,7 @@ Partial Class ctrlSheet
 
         _navigatorFilter = filter
         LoadData(clearFilter)
-        lblFilter.Text = "User Filter Cleared"
+        If clearFilter Then lblFilter.Text = "User Filter Cleared"
     End Sub
 
     Private Sub ReadColorSettings()
