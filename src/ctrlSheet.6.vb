@@ -297,14 +297,14 @@ Partial Friend Class ctrlSheet
                                     ' a number field -- offer a range selection
                                     filterText = PromptUserForNumberRange(colName)
 
-                                ' Compares on the short date in the current culture, dropping the
-                                ' time of day.
+                                ' Compares on the date alone, in the invariant form that # literals
+                                ' take, dropping the time of day.
                                 Case "System.Date"
                                     If colValue = "" Then
                                         filterText = colName & " IS NULL"
                                     Else
                                         ' remove time / hh:mm:ss
-                                        colValue = CDate(colValue).ToShortDateString
+                                        colValue = CDate(colValue).ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture)
                                         ' surround date value with ## for SQL
                                         filterText = colName & " = #" & colValue & "#"
                                     End If
@@ -315,6 +315,7 @@ Partial Friend Class ctrlSheet
                                         filterText = colName & " IS NULL"
                                     Else
                                         ' Exact match, so the time of day must match too.
+                                        colValue = CDate(colValue).ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
                                         filterText = colName & " = #" & colValue & "#"
                                     End If
 
@@ -495,8 +496,8 @@ Partial Friend Class ctrlSheet
                                         Case "CONTAINS",
                                              "DOES NOT CONTAIN"
                                         Case Else
-                                            ' The number is inserted as typed, e.g. "Qty >= 5".
-                                            filterText = colName & " " & calcOperator & " " & promptValue
+                                            ' The number is written in invariant form, e.g. "Qty >= 5".
+                                            filterText = colName & " " & calcOperator & " " & CDbl(promptValue).ToString(System.Globalization.CultureInfo.InvariantCulture)
                                     End Select
                                 Else
                                     MessageBox.Show(promptValue & " is not a number value.", "Invalid Number")
@@ -510,7 +511,7 @@ Partial Friend Class ctrlSheet
                             ' Dates are wrapped in # as DataColumn expressions require.
                             If IsDate(promptValue) Then
                                 ' surround date value with ## for SQL
-                                filterText = colName & " " & calcOperator & " #" & promptValue & "#"
+                                filterText = colName & " " & calcOperator & " #" & CDate(promptValue).ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "#"
                             Else
                                 MessageBox.Show(promptValue & " is not a Date value.", "Invalid Date")
                             End If
@@ -518,6 +519,7 @@ Partial Friend Class ctrlSheet
                         Case Else  ' alphas
 
                             promptValue = InputBox("Filter by " & headerOnly & " - Enter a text value", "Filter WHERE Value " & calcOperator & "...")
+                            If promptValue.Length = 0 Then Exit Sub
                             ' escape any apostraphes in the value
                             promptValue = promptValue.Replace("'", "''")
                             ' CONTAINS and DOES NOT CONTAIN use LIKE with % on both sides of the
@@ -602,7 +604,7 @@ Partial Friend Class ctrlSheet
                 End If
 
                 ' place numbers into spreadsheet filter selection
-                colValues = colName & " >= " & currentMin.ToString & " AND " & colName & " <= " & currentMax.ToString
+                colValues = colName & " >= " & currentMin.ToString(System.Globalization.CultureInfo.InvariantCulture) & " AND " & colName & " <= " & currentMax.ToString(System.Globalization.CultureInfo.InvariantCulture)
             End With
         Catch ex As Exception
             colValues = ""
