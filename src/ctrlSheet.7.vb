@@ -559,8 +559,6 @@ Partial Friend Class ctrlSheet
         ' ================================================================================
         '   ## Dataview sorts #########################################
         ' ================================================================================
-        Dim regFont As New Font(Me.Font.Name, Me.Font.Size, FontStyle.Regular)
-        Dim boldFont As New Font(Me.Font.Name, Me.Font.Size, FontStyle.Bold)
         Dim currentKeyID As String = ""
 
         ' An empty sort string does nothing, not even a scroll reset.
