@@ -433,7 +433,7 @@ Partial Friend Class ctrlSheet
 
     Private Sub btnUtils_Click(sender As Object, e As EventArgs) Handles btnUtils.Click
         Dim dataExists As Boolean = HasData()
-        Dim hasSelection As Boolean = dataExists
+        Dim hasSelection As Boolean = False
 
         Try
             If dataExists Then
@@ -632,7 +632,9 @@ Partial Friend Class ctrlSheet
         ' The grid is not reloaded here, so the message says the new index applies the next time
         ' the page opens.
         If MessageBox.Show("Do you want to refresh the Table Index on this table?", "Update Indexes?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
-            If gData.CreateTableIndex(mData.CurrentConnectionString, _tableName, _parentFieldName) Then
+            Dim indexCreated As Boolean = False
+            indexCreated = gData.CreateTableIndex(mData.CurrentConnectionString, _tableName, _parentFieldName)
+            If indexCreated Then
                 msg = "This update will take effect the next time you open this page."
                 caption = "Indexes Updated"
             Else
