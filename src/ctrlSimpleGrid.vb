@@ -194,6 +194,7 @@ Friend Class ctrlSimpleGrid
 
         If DataGridView1 IsNot Nothing Then
             Me.Controls.Remove(DataGridView1)
+            DataGridView1.Dispose()
             DataGridView1 = Nothing
         End If
     End Sub
