@@ -96,6 +96,7 @@ Class ctrlTable
             _idList = Nothing
             _navList = Nothing
             _parentKeyID = ""
+            _lastParentKeyID = ""
             _parentName = ""
             _dataFilter = ""
         Catch ex As Exception
@@ -200,17 +201,10 @@ Class ctrlTable
         Dim keyID As String = GetKeyValue(navValue)
         Dim newKey As String = _objT.AddEditRecord(keyID, False, False, True, _parentKeyID, _parentName, False, True)
         If keyID.Length > 0 Then
-            ' The list box and both parallel lists are each trimmed by one entry so the counts
-            ' stay equal.
-            lst.Items.RemoveAt(lst.SelectedIndex)
-            Dim i As Integer = 0
-            For i = _idList.Count - 1 To 0 Step -1
-                If _idList(i) = keyID Then
-                    _navList.RemoveAt(i)
-                    _idList.RemoveAt(i)
-                    Exit For
-                End If
-            Next
+            ' A delete returns "" whether or not the record was deleted, so the list is read
+            ' again and keeps an item whose record is still there.
+            _lastParentKeyID = ""
+            LoadData()
         End If
         EnableButtons()
     End Sub
