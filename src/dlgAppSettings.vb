@@ -63,8 +63,8 @@ Friend Class dlgAppSettings
                     _lastEntry = ""
                 End If
                 ' selectedEntry becomes the last value added through Add while this instance has
-                ' been in use, or "" if none was added.
-                selectedEntry = _lastEntry
+                ' been in use, or "" if none was added or it is not in the returned list.
+                If returnList IsNot Nothing AndAlso returnList.Contains(_lastEntry) Then selectedEntry = _lastEntry Else selectedEntry = ""
             End If
             LocateMeSave(Me, "")
 
@@ -108,7 +108,7 @@ Friend Class dlgAppSettings
             Me.BringToFront()
             If Me.ShowDialog = DialogResult.OK Then
                 'load whatever changes were applied
-                thisList.Clear()
+                If thisList Is Nothing Then thisList = New ArrayList Else thisList.Clear()
                 With ListBox1
                     For ndx = 0 To .Items.Count - 1
                         thisList.Add(.Items(ndx).ToString)
@@ -281,9 +281,9 @@ Friend Class dlgAppSettings
                 Next
                 pastedLines = Clipboard.GetText()
                 If pastedLines.Length > 0 Then
-                    ' Lines are split at CR and any LF is stripped next, so both CRLF and CR-only
+                    ' Lines are split at CR and at LF, so CRLF, CR-only and LF-only
                     ' line ends give one entry per line.
-                    Dim theseLines() As String = pastedLines.Split(ControlChars.Cr)
+                    Dim theseLines() As String = pastedLines.Split(New Char() {ControlChars.Cr, ControlChars.Lf})
                     For currentLine = 0 To theseLines.GetUpperBound(0)
                         ' Pasted lines are trimmed but existing items are kept as they are, so "
                         ' a" already in the list and a pasted "a" both stay.
