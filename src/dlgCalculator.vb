@@ -136,6 +136,7 @@ Friend Class dlgCalculator : Inherits baseDlg
         Try
             If _justCalcd = True Then
                 txtResults.Text = ""
+                txtKeys.Text = ""
             End If
             _justCalcd = False
             txtResults.Text = txtResults.Text & numberText
@@ -165,6 +166,7 @@ Friend Class dlgCalculator : Inherits baseDlg
                     ' tokens. The results box is cleared for the next operand.
                     txtKeys.Text = txtKeys.Text & " " & strOper & " "
                     txtResults.Text = ""
+                    _justCalcd = False
                 End If
             End If
         Catch ex As Exception
