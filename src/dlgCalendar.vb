@@ -32,7 +32,7 @@ Partial Friend Class dlgCalendar
             If ShowDialog() = DialogResult.OK Then
                 _retValue = True
                 ' Only the start of the selection is returned, never the range end. Without a
-                ' click this is the opening date.
+                ' click or the OK button this is the opening date.
                 currentDate = CStr(_lastSelection)
             End If
             gForms.LocateMeSave(Me, "")
@@ -99,6 +99,7 @@ Partial Friend Class dlgCalendar
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Try
             If ValidateInput() Then
+                _lastSelection = MonthCalendar1.SelectionStart
                 _isClosing = True
                 Me.DialogResult = System.Windows.Forms.DialogResult.OK
             End If
