@@ -145,9 +145,13 @@ Partial Friend Class dlgChartDesigner
                     If idx > 0 Then
                         currText = .Items.Item(idx).ToString
                         swapText = .Items.Item(idx - 1).ToString
+                        Dim currChecked As Boolean = .GetItemChecked(idx)
+                        Dim swapChecked As Boolean = .GetItemChecked(idx - 1)
 
                         .Items.Item(idx) = swapText
                         .Items.Item(idx - 1) = currText
+                        .SetItemChecked(idx, swapChecked)
+                        .SetItemChecked(idx - 1, currChecked)
 
                         ' The selection follows the moved item, so repeated clicks keep moving the
                         ' same entry.
@@ -158,8 +162,12 @@ Partial Friend Class dlgChartDesigner
                     If idx >= 0 AndAlso idx < .Items.Count - 1 Then
                         currText = .Items.Item(idx).ToString
                         swapText = .Items.Item(idx + 1).ToString
+                        Dim currChecked As Boolean = .GetItemChecked(idx)
+                        Dim swapChecked As Boolean = .GetItemChecked(idx + 1)
                         .Items.Item(idx) = swapText
                         .Items.Item(idx + 1) = currText
+                        .SetItemChecked(idx, swapChecked)
+                        .SetItemChecked(idx + 1, currChecked)
                         .SelectedIndex = idx + 1
                     End If
                 End If
