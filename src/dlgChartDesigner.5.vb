@@ -136,23 +136,23 @@ Partial Friend Class dlgChartDesigner
                                 Dim seriesVal As String = dataTbl.Rows(fld).Item(_seriesField1).ToString
                                 ' Quotes are doubled so the value can sit inside the quoted
                                 ' Compute filter. For example, O'Brien becomes O''Brien.
-                                seriesVal = seriesVal.Replace("'", "''")
+                                Dim seriesFilterVal As String = seriesVal.Replace("'", "''")
                                 For ptr = 0 To _valueFldList.Count - 1
                                     dataTbl.Rows(fld).Item(_valueFldList(ptr) & "_" & ptr.ToString) = seriesVal
                                     ' The aggregate runs over the filtered, sorted working table,
                                     ' one category at a time. For example, "SUM(Qty)" with the
                                     ' filter "Category = 'Tools'".
-                                    Dim aggr As Object = _dataTbl.Compute(_summaryType & "(" & _valueFldList(ptr) & ")", _seriesField1 & " = '" & seriesVal & "'")
+                                    Dim aggr As Object = _dataTbl.Compute(_summaryType & "(" & _valueFldList(ptr) & ")", _seriesField1 & " = '" & seriesFilterVal & "'")
                                     ' For any other type, such as the VARCHAR default, the value
                                     ' column is left unset.
                                     Select Case gbFldType
                                         Case mData.FLDTYPE_INT
                                             ' A non-numeric aggregate, such as DBNull when every
-                                            ' matching value is null, is stored as 1.
-                                            If (Not IsNumeric(aggr)) Then aggr = 1
+                                            ' matching value is null, is stored as 0.
+                                            If (Not IsNumeric(aggr)) Then aggr = 0
                                             dataTbl.Rows(fld).Item(_valueFldList(ptr)) = CInt(aggr)
                                         Case mData.FLDTYPE_BIGINT
-                                            If (Not IsNumeric(aggr)) Then aggr = 1
+                                            If (Not IsNumeric(aggr)) Then aggr = 0
                                             dataTbl.Rows(fld).Item(_valueFldList(ptr)) = CLng(aggr)
                                         Case mData.FLDTYPE_DATE
                                             ' A result that isn't a date falls back to today's
@@ -160,7 +160,7 @@ Partial Friend Class dlgChartDesigner
                                             If (Not IsDate(aggr)) Then aggr = Date.Today
                                             dataTbl.Rows(fld).Item(_valueFldList(ptr)) = CDate(aggr)
                                         Case mData.FLDTYPE_NUMERIC
-                                            If (Not IsNumeric(aggr)) Then aggr = 1
+                                            If (Not IsNumeric(aggr)) Then aggr = 0
                                             dataTbl.Rows(fld).Item(_valueFldList(ptr)) = CDbl(aggr)
                                     End Select
                                 Next
@@ -373,7 +373,7 @@ Partial Friend Class dlgChartDesigner
                                         If (gDialogs.PromptForValueRange(minVal, maxVal, False)) Then
                                             ' Date literals in DataView expressions must be
                                             ' wrapped in #.
-                                            fldFilter = fldName & " >= #" & minVal & "# AND " & fldName & " <= #" & maxVal & "#"
+                                            fldFilter = fldName & " >= #" & CDate(minVal).ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "# AND " & fldName & " <= #" & CDate(maxVal).ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "#"
                                         Else
                                             GoTo exitPt
                                         End If
@@ -415,7 +415,7 @@ Partial Friend Class dlgChartDesigner
                                                     If filterVal.Length > 0 Then
                                                         ' Quotes are doubled so the value can sit inside the
                                                         ' quoted literal.
-                                                        filterVal = filterVal.Replace("'", "''")
+                                                        filterVal = EscapeLikeValue(filterVal.Replace("'", "''"))
                                                         ' LIKE with % on both sides matches any row whose
                                                         ' text contains the chosen item, including a longer
                                                         ' item that contains it.
@@ -453,6 +453,18 @@ Partial Friend Class dlgChartDesigner
 ' The cancel paths jump here before fldFilter is set, so they return an empty string.
 exitPt:
         Return fldFilter
+    End Function
+
+    Private Shared Function EscapeLikeValue(ByVal value As String) As String
+        Dim sb As New System.Text.StringBuilder
+        For Each c As Char In value
+            If c = "*"c OrElse c = "%"c OrElse c = "["c OrElse c = "]"c Then
+                sb.Append("[").Append(c).Append("]")
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString
     End Function
 #End Region
 
