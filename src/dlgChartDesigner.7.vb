@@ -89,8 +89,8 @@ Partial Friend Class dlgChartDesigner
                                 Case "Line_Border_Style" : Me._lineBorderStyle = propValue
                                 Case "Pie_Style" : Me._pieDrawingStyle = propValue
                                 Case "Pie_Label_Location" : Me._pieLabelLocation = propValue
-                                Case "Pie_Horizontal_LineSize" : If propValue.Length > 0 Then If IsNumeric(propValue) Then Me._pieHorizontalLine = CInt(propValue)
-                                    Me._pieHorizontalLine = 0
+                                Case "Pie_Horizontal_LineSize"
+                                    Me._pieHorizontalLine = 0 : If propValue.Length > 0 Then If IsNumeric(propValue) Then Me._pieHorizontalLine = CInt(propValue)
                                 Case "Point_Marker_Size" : If propValue.Length > 0 Then If IsNumeric(propValue) Then Me._pointMarkerSize = CInt(propValue)
                                 Case "Point_Marker_Style" : Me._pointMarkerStyle = propValue
 
