@@ -59,7 +59,8 @@ Partial Friend Class dlgChkListbox
 
                     'build item list for ListBox
                     For idx = 0 To (dtTbl.Rows.Count - 1)
-                        If (dtTbl.Rows(idx).Item(colIdx).ToString.Length > 0) Then
+                        If (dtTbl.Rows(idx).Item(colIdx).ToString.Length > 0) OrElse _
+                           ((colIdx2 > -1) AndAlso (dtTbl.Rows(idx).Item(colIdx2).ToString.Length > 0)) Then
 
                             tmpVal = dtTbl.Rows(idx).Item(colIdx).ToString
                             If (colIdx2 > -1) Then
@@ -194,7 +195,7 @@ Partial Friend Class dlgChkListbox
 
         Dim retList As New ArrayList
         Dim idx As Integer = 0
-        ' retList is the caller's own list, so clearing it on cancel or error below empties the
+        ' retList is the caller's own list, so clearing it on error below empties the
         ' caller's selectedItems too.
         retList = selectedItems
 
@@ -271,7 +272,7 @@ Partial Friend Class dlgChkListbox
                 If (Not returnOrigListOnCancel) Then
                     ' Without returnOrigListOnCancel, cancel returns an empty list. With it, the
                     ' caller's selection comes back unchanged.
-                    retList.Clear()
+                    retList = New ArrayList
                 End If
             End If
 
