@@ -304,10 +304,12 @@ Friend Class dlgClipper
             e.Graphics.FillRectangle(myBrush, New Rectangle(selRight, 0, picImage.Width - selRight, picImage.Height))
             e.Graphics.FillRectangle(myBrush, New Rectangle(selLeft, 0, selRight - selLeft, selTop))
             e.Graphics.FillRectangle(myBrush, New Rectangle(selLeft, selBottom, selRight - selLeft, picImage.Height - selBottom))
+            myBrush.Dispose()
 
             Dim myPen As Pen = New Pen(Color.LimeGreen, 2)
             myPen.DashStyle = Drawing.Drawing2D.DashStyle.Dot
             e.Graphics.DrawRectangle(myPen, _rectSelect)
+            myPen.Dispose()
         Catch eX As Exception
             gLogs.WriteErrorLog("Error on Paint Event:" & ControlChars.CrLf & eX.Message, eX.ToString, False)
         End Try
@@ -320,6 +322,7 @@ Friend Class dlgClipper
         If selectedValue.Length > 0 Then
             ' Item texts such as "70%" become 70.
             Dim zoomPerc As Double = CType(selectedValue.Replace("%", ""), Double)
+            Dim oldImage As Image = picImage.BackgroundImage
 
             If zoomPerc = 100.0R Then
                 ' 100% puts back the shared original object itself, not a copy.
@@ -331,6 +334,7 @@ Friend Class dlgClipper
                 ' 600x400, then 30% of the same original is 360x240.
                 picImage.BackgroundImage = PictureBoxZoom(picOriginal.BackgroundImage, zoomPerc)
             End If
+            If oldImage IsNot Nothing AndAlso oldImage IsNot picOriginal.BackgroundImage Then oldImage.Dispose()
 
         End If
 
@@ -340,9 +344,11 @@ Friend Class dlgClipper
         On Error Resume Next
         ' CInt rounds half to even, so a 333-pixel side at 50% gives 166. If a side rounds to 0,
         ' the constructor fails and, under On Error Resume Next, Nothing is returned.
-        Dim bmp As New Bitmap(img, CInt(img.Width * percentge), CInt(img.Height * percentge))
+        Dim bmp As New Bitmap(CInt(img.Width * percentge), CInt(img.Height * percentge))
         Dim g As Graphics = Graphics.FromImage(bmp)
         g.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
+        g.DrawImage(img, 0, 0, bmp.Width, bmp.Height)
+        g.Dispose()
         Return bmp
     End Function
 
@@ -395,9 +401,9 @@ Friend Class dlgClipper
                             picImage.Width = originalHeight
                     End Select
 
-                    ' The turned image becomes the new original, so later zooms start from it. If
-                    ' a zoom below 100% is showing, that smaller copy becomes the original.
-                    picOriginal.BackgroundImage = .BackgroundImage
+                    ' The original is turned as well, so later zooms start from it. If a zoom
+                    ' below 100% is showing, that smaller copy is a separate object turned above.
+                    If picOriginal.BackgroundImage IsNot .BackgroundImage Then picOriginal.BackgroundImage.RotateFlip(CType(actionType, RotateFlipType))
                     picOriginal.Refresh()
                     picImage.Refresh()
                 End With
