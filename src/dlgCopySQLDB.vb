@@ -167,7 +167,7 @@ Partial Friend Class dlgCopySQLDB
     Private Sub CreateScripts()
         ' SELECT INTO creates the target table, so it must not already exist in the target
         ' database. It copies no primary key, which is why the index step follows. Example: SELECT
-        ' * INTO [NewDb].[dbo].[Orders] FROM [OldDb].[dbo].[Orders] WHERE Total > 5 AND IsDeleted
+        ' * INTO [NewDb].[dbo].[Orders] FROM [OldDb].[dbo].[Orders] WHERE (Total > 5) AND IsDeleted
         ' = 'No'.
         Dim sqlScript As String = "SELECT * INTO [<<TARGETDB>>].[dbo].[<<TABLENAME>>] FROM [<<SOURCEDB>>].[dbo].[<<TABLENAME>>]"
         Dim sqlScriptDeleted As String = ""
@@ -196,7 +196,7 @@ Partial Friend Class dlgCopySQLDB
                         sqlScriptDeleted = sqlScript.Replace("<<TABLENAME>>", itemText)
                         sqlScriptDeleted = sqlScriptDeleted.Replace("<<SOURCEDB>>", _sourceDBName)
                         sqlScriptDeleted = sqlScriptDeleted.Replace("<<TARGETDB>>", _targetDBName)
-                        If itemTextFilter.Length > 0 Then sqlScriptDeleted &= " WHERE " & itemTextFilter
+                        If itemTextFilter.Length > 0 Then sqlScriptDeleted &= " WHERE (" & itemTextFilter & ")"
                         If bAddDeleted Then
                             ' A user filter has already added WHERE, so the deleted-row condition
                             ' is joined with AND instead of opening a second WHERE.
@@ -226,14 +226,16 @@ Partial Friend Class dlgCopySQLDB
     End Sub
 
     Private Sub btnCreateIndexes_Click(sender As Object, e As EventArgs) Handles btnCreateIndexes.Click
-        CreateIndexes()
+        If ValidateInput() Then
+            CreateIndexes()
+        End If
     End Sub
 
     Private Sub CreateIndexes()
-        ' _keyFld is the value captured by the last successful ValidateInput, not whatever is in
-        ' txtKeyField now. With key KeyID and table Orders one line reads: ALTER TABLE
-        ' [NewDb].[dbo].Orders ADD CONSTRAINT KeyID_Orders_PK PRIMARY KEY CLUSTERED (KeyID).
-        Dim indexScript As String = "ALTER TABLE [<<TARGETDB>>].[dbo].<<TABLENAME>> ADD CONSTRAINT " & _keyFld & "_<<TABLENAME>>_PK PRIMARY KEY CLUSTERED (" & _keyFld & ")"
+        ' _keyFld is the txtKeyField value captured by the ValidateInput that runs just before.
+        ' With key KeyID and table Orders one line reads: ALTER TABLE
+        ' [NewDb].[dbo].[Orders] ADD CONSTRAINT [KeyID_Orders_PK] PRIMARY KEY CLUSTERED (KeyID).
+        Dim indexScript As String = "ALTER TABLE [<<TARGETDB>>].[dbo].[<<TABLENAME>>] ADD CONSTRAINT [" & _keyFld & "_<<TABLENAME>>_PK] PRIMARY KEY CLUSTERED (" & _keyFld & ")"
         Dim indexScriptFile As String = ""
         Dim cnt As Integer = 0
         ' Confirmation comes before the old index file is deleted, so answering No leaves any
@@ -282,6 +284,10 @@ Partial Friend Class dlgCopySQLDB
 
         ' The entry has the form server, SQL_DELIM, database. ArrayList.Contains compares
         ' case-sensitively, so a different casing adds a second entry.
+        If _targetDBName.Length = 0 Then
+            MessageBox.Show("Please click the 'Browse' button to define a new SQL Database.", "No Target Database", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
+        End If
         Dim dbName = String.Concat(_serverName, SQL_DELIM, _targetDBName)
         Dim arNames As ArrayList = gPrefs.PrefDatabaseList
         If arNames IsNot Nothing Then
@@ -328,7 +334,11 @@ Partial Friend Class dlgCopySQLDB
                     File.AppendAllText(filepath, itemText & vbCrLf)
                 Next
             End With
-            MessageBox.Show("The list was saved As " & filepath & ".", "List Saved", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            If File.Exists(filepath) Then
+                MessageBox.Show("The list was saved As " & filepath & ".", "List Saved", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Else
+                MessageBox.Show("No tables are checked, so no list was saved.", "List Not Saved", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            End If
         Catch ex As Exception
             gLogs.WriteToLog(ex, True, "")
         End Try
@@ -348,6 +358,7 @@ Partial Friend Class dlgCopySQLDB
                             For cnt = 0 To .Items.Count - 1
                                 .SetItemChecked(cnt, False)
                                 Dim s As String = .Items(cnt).ToString
+                                If s.Contains(" : ") Then s = s.Substring(0, s.IndexOf(":")).Trim
                                 For cnt2 = 0 To ar.GetUpperBound(0)
                                     ' Each list item is unchecked first, then checked only if a
                                     ' saved line equals its text or starts with "text : ". The
@@ -409,7 +420,7 @@ Partial Friend Class dlgCopySQLDB
                 Exit Try
             Else
                 ' This is the only place _keyFld changes after construction. CreateIndexes reads
-                ' it without validating again.
+                ' it after its caller has validated.
                 _keyFld = txtKeyField.Text
                 bRet = True
             End If
