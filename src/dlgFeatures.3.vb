@@ -329,6 +329,7 @@ Partial Friend Class dlgFeatures
                 Case Else
                     Me.tabCalc.SelectTab(0)
             End Select
+            tabCalc_Selecting(Me.tabCalc, New TabControlCancelEventArgs(Me.tabCalc.SelectedTab, Me.tabCalc.SelectedIndex, False, TabControlAction.Selecting))
 
         Catch ex As Exception
             gLogs.WriteErrorLog("InitializeCalculators" & vbCrLf & ex.Message & vbCrLf & ex.ToString, True, False)
@@ -446,8 +447,9 @@ Partial Friend Class dlgFeatures
             If textData.Length > 0 Then
                 ' A monospaced font keeps space-padded columns in the results text aligned on
                 ' paper.
-                Dim font As New Font("Courier New", 9, FontStyle.Regular)
-                PrintText(textData, font, False, reportTitle, "", 0)
+                Using font As New Font("Courier New", 9, FontStyle.Regular)
+                    PrintText(textData, font, False, reportTitle, "", 0)
+                End Using
             End If
         Catch ex As Exception
             gLogs.WriteToLog(ex, True, "")
