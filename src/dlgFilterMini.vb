@@ -83,19 +83,35 @@ Friend Class dlgFilterMini
 			If whereText.Length > 0 Then
 				Dim s As String = ""
 				' The existing text is read as "field op value", split on spaces, with the value's
-				' quotes removed, e.g. "Qty > 5" or "Name = 'Bolt A'".
+				' surrounding quotes removed, e.g. "Qty > 5" or "Name = 'Bolt A'".
 				Dim sa() As String = whereText.Split(" "c)
-				If sa.Length >= 2 Then
-					Me.cboWhereFlds.Text = sa(0)
-					Me.cboOps.Text = sa(1)
-					If sa.Length >= 3 Then
-						s = sa(2).Trim
-						If sa.Length > 3 Then
-							For x = 3 To sa.GetUpperBound(0)
+				Dim n As Integer = 1
+				Dim sFld As String = sa(0)
+				Do While sFld.Split("["c).Length > sFld.Split("]"c).Length AndAlso n <= sa.GetUpperBound(0)
+					sFld &= " " & sa(n)
+					n += 1
+				Loop
+				If sa.Length >= n + 1 Then
+					Me.cboWhereFlds.Text = sFld
+					Dim sOp As String = sa(n)
+					n += 1
+					If n <= sa.GetUpperBound(0) AndAlso Array.IndexOf(_ops.Split("|"c), sOp & " " & sa(n)) >= 0 Then
+						sOp &= " " & sa(n)
+						n += 1
+					End If
+					Me.cboOps.Text = sOp
+					If sa.Length >= n + 1 Then
+						s = sa(n).Trim
+						If sa.Length > n + 1 Then
+							For x = n + 1 To sa.GetUpperBound(0)
 								s &= " " & sa(x)
 							Next
 						End If
-						Me.txtWhere.Text = s.Replace("'", "").Trim
+						s = s.Trim
+						If s.Length >= 2 AndAlso s.StartsWith("'") AndAlso s.EndsWith("'") Then
+							s = s.Substring(1, s.Length - 2).Replace("''", "'")
+						End If
+						Me.txtWhere.Text = s
 					End If
 				End If
 				sa = Nothing
@@ -163,7 +179,7 @@ Friend Class dlgFilterMini
 				' the same order; with no match s2 stays empty and the value is handled by Case
 				' Else.
 				For x = 0 To _flds.GetUpperBound(0)
-					If _flds(x) = fld Then
+					If _flds(x) = fld OrElse _flds(x).EndsWith("]." & fld) Then
 						s2 = _typs(x)
 						Exit For
 					End If
@@ -251,7 +267,7 @@ Friend Class dlgFilterMini
 	Private Function ValidateInput() As Boolean
 		Dim bRet As Boolean = False
 		Try
-			bRet = True
+			bRet = _clearFilter OrElse Me.cboWhereFlds.Text.Length = 0 OrElse Me.CreateWhereClause.Length > 0
 		Catch ex As Exception
 			bRet = False
 			gLogs.WriteToLog(ex, False, "")
