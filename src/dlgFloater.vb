@@ -282,14 +282,15 @@ Friend Class dlgFloater
     End Sub
     ''' <summary>
     ''' filtr is Static, so it keeps its value between key presses. A ControlKey key-down arms it
-    ''' (10). The next F, B, I, N, U or S key-down runs its command and disarms it, and any other
-    ''' key disarms it.
+    ''' (10). The next F, B, I, N, U or S key-down with Ctrl still held runs its command and disarms
+    ''' it, and any other key disarms it.
     ''' </summary>
     Private Sub txtRTF_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtRTF.KeyDown
         Static filtr As Integer
         Try
             If _allowEdit Then
                 e.SuppressKeyPress = False
+                If Not e.Control Then filtr = 0
                 Select Case e.KeyCode
                     Case Keys.ControlKey
                         filtr = 10
@@ -384,6 +385,7 @@ Friend Class dlgFloater
     Private Sub ShowNormalText()
         Dim currentFont As Font = txtRTF.SelectionFont
         Try
+            If currentFont Is Nothing Then Exit Sub
             Dim newFontStyle As FontStyle = FontStyle.Regular
             txtRTF.SelectionFont = New Font(currentFont.FontFamily, currentFont.Size, newFontStyle)
         Catch ex As Exception
@@ -495,6 +497,8 @@ Friend Class dlgFloater
                 Clipboard.SetData(DataFormats.Rtf, txtRTF.Rtf)
             ElseIf picBox.Visible Then
                 Clipboard.SetImage(picBox.Image)
+            ElseIf lstData.Visible Then
+                Clipboard.SetText(ListText())
             End If
             ' The beep confirms the copy. It is skipped when copying throws, because the error
             ' jumps straight to the log.
@@ -503,6 +507,13 @@ Friend Class dlgFloater
             gLogs.WriteToLog(ex, True, "")
         End Try
     End Sub
+    Private Function ListText() As String
+        Dim sb As New System.Text.StringBuilder
+        For Each itm As Object In lstData.Items
+            sb.AppendLine(itm.ToString)
+        Next
+        Return sb.ToString
+    End Function
     Private Sub EmailData()
         Dim subj As String = ""
         Dim msgText As String = ""
@@ -511,7 +522,9 @@ Friend Class dlgFloater
             If txtData.Visible Then
                 msgText = txtData.Text
             ElseIf txtRTF.Visible Then
-                msgText = txtRTF.Rtf
+                msgText = txtRTF.Text
+            ElseIf lstData.Visible Then
+                msgText = ListText()
             ElseIf picBox.Visible Then
                 ' Only image mode attaches anything, and only when the file is present. The
                 ' subject is always empty.
