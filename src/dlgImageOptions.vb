@@ -116,6 +116,9 @@ Friend Class dlgImageOptions
                     Me.btnBrowse.Select()
                     Exit Try
                 End If
+            Else
+                ' Database storage is signalled by an empty path.
+                Me.txtDir.Text = ""
             End If
 
             success = True
