@@ -167,7 +167,7 @@ Friend Class dlgImportCustom
                     ' example, "A+B" with the cursor at 1 and "X" inserted becomes "A X +B". Any
                     ' selected text is replaced.
                     .Text = (subFirst & " " & newText & " " & subLast).Replace("  ", " ")
-                    .SelectionStart = subFirst.Length + newText.Length
+                    .SelectionStart = subFirst.Length + 1 + newText.Length
                     .Select()
                 End If
 
