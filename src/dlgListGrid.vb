@@ -32,7 +32,7 @@ Friend Class dlgListGrid
 
             ' Both this overload and the list one fill a single column named Item1, so column
             ' index 0 is always the one captioned.
-            result = ShowListGrid(listTbl, selectedItem, prompt, False, 0)
+            result = ShowListGrid(listTbl, selectedItem, prompt, sortList, 0)
 
         Catch ex As Exception
             gLogs.WriteErrorLog(_myName & "ShowListGrid:" & vbCrLf & ex.Message, ex.ToString, True)
@@ -60,7 +60,7 @@ Friend Class dlgListGrid
                 End If
             Next
 
-            result = ShowListGrid(listTbl, selectedItem, prompt, False, 0)
+            result = ShowListGrid(listTbl, selectedItem, prompt, sortList, 0)
 
         Catch ex As Exception
             gLogs.WriteErrorLog(_myName & "ShowListGrid:" & vbCrLf & ex.Message, ex.ToString, True)
