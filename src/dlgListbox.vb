@@ -386,7 +386,7 @@ Friend Class dlgListbox
         Dim lstItems() As String = listItems.Split(_delimPipe)
 
         Return ShowListBox(lstItems, selectedItem, prompt, sortList,
-                           showUpDownButtons, useScriptFont, False)
+                           showUpDownButtons, useScriptFont, showAddDeleteButtons)
 
     End Function
 
@@ -1001,7 +1001,7 @@ Friend Class dlgListbox
                      Keys.Insert, 'character
                      Keys.Delete, 'character
                      Keys.Help,
-                     Keys.F1, Keys.F2, Keys.F3, Keys.F4, Keys.F6, Keys.F7, Keys.F8, Keys.F9, Keys.F10, Keys.F11, Keys.F12, Keys.F13, Keys.F14, Keys.F15, Keys.F16, Keys.F17, Keys.F18, Keys.F19, Keys.F20, Keys.F21, Keys.F22, Keys.F23, Keys.F24,
+                     Keys.F1, Keys.F2, Keys.F3, Keys.F4, Keys.F5, Keys.F6, Keys.F7, Keys.F8, Keys.F9, Keys.F10, Keys.F11, Keys.F12, Keys.F13, Keys.F14, Keys.F15, Keys.F16, Keys.F17, Keys.F18, Keys.F19, Keys.F20, Keys.F21, Keys.F22, Keys.F23, Keys.F24,
                      Keys.NumLock,
                      Keys.Scroll,
                      Keys.Control
