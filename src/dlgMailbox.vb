@@ -140,13 +140,14 @@ Friend Class dlgMailbox
       If filePath.Length > 0 Then
         With lstFiles
           destFile = Path.GetFileName(filePath)
-          Dim baseFile As String = destFile.Substring(0, destFile.Length - 4)
+          Dim baseFile As String = Path.GetFileNameWithoutExtension(destFile)
+          Dim extFile As String = Path.GetExtension(destFile)
 
           ' _fileCtr is never reset, so suffixes keep counting across adds. E.g. "report.pdf"
           ' already listed with _fileCtr 0 gives "report_1.pdf".
           Do While .Items.Contains(destFile)
             _fileCtr += 1
-            baseFile = baseFile + "_" + _fileCtr.ToString + destFile.Substring(destFile.Length - 4)
+            baseFile = baseFile + "_" + _fileCtr.ToString + extFile
             destFile = baseFile
           Loop
 
@@ -385,11 +386,13 @@ Friend Class dlgMailbox
                 newPath += newName
                 ' File.Copy without overwrite throws if the target exists, so the old file of that
                 ' name is deleted first.
-                If File.Exists(newPath) Then
-                  File.Delete(newPath)
-                End If
+                If String.Compare(newName, selectedItem, True) <> 0 Then
+                  If File.Exists(newPath) Then
+                    File.Delete(newPath)
+                  End If
 
-                File.Copy(_filePaths(ctr).ToString, newPath)
+                  File.Copy(_filePaths(ctr).ToString, newPath)
+                End If
 
                 ' The entry is updated only if the copy produced a file.
                 If File.Exists(newPath) Then
@@ -404,10 +407,11 @@ Friend Class dlgMailbox
         End If
       End With
 
-      gMailbox.ShowMailbox()
-
     Catch ex As Exception
       gLogs.WriteToLog(ex, True, "")
+
+    Finally
+      gMailbox.ShowMailbox()
     End Try
   End Sub
 
@@ -443,6 +447,7 @@ Friend Class dlgMailbox
 
         For ctr = 0 To .Items.Count - 1
           If .Items(ctr).ToString = selectedItem Then
+            Dim wasChecked As Boolean = .GetItemChecked(ctr)
             .Items.Remove(selectedItem)
 
             If moveUp Then
@@ -454,6 +459,7 @@ Friend Class dlgMailbox
             End If
 
             .SelectedItem = selectedItem
+            .SetItemChecked(.SelectedIndex, wasChecked)
             Exit For
           End If
         Next
@@ -632,6 +638,9 @@ Friend Class dlgMailbox
           MessageBox.Show("Please check at least ONE file to attach.",
                           "No Files Selected", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
+      Else
+        MessageBox.Show("Please check at least ONE file to attach.",
+                        "No Files Selected", MessageBoxButtons.OK, MessageBoxIcon.Information)
       End If
 
       EnableCustomButtons()
