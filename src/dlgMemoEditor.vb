@@ -471,7 +471,7 @@ Friend Class dlgMemoEditor
                 Case Keys.B
                     ' Ctrl+B depends on an earlier ControlKey press. Any other key clears the
                     ' flag.
-                    If _ctrlKey Then AdjustLevels()
+                    If _ctrlKey AndAlso e.Control Then AdjustLevels()
 
                 Case Keys.ControlKey
                     _ctrlKey = True
@@ -495,10 +495,11 @@ Friend Class dlgMemoEditor
 
                         Dim secondPart As String = ""
                         If orgText.Length > cursorLoc Then
-                            ' Skipping one character and then trimming LF drops the CR and LF
+                            ' Dropping a leading CR and then trimming LF drops the CR and LF
                             ' after the cursor. For example, "ab" & vbCrLf & "cd" with the cursor
                             ' at 2 gives a second part of "cd".
-                            secondPart = orgText.Substring(cursorLoc + 1)
+                            secondPart = orgText.Substring(cursorLoc)
+                            If secondPart.StartsWith(vbCr) Then secondPart = secondPart.Substring(1)
                             secondPart = secondPart.TrimStart(vbLf)
                         End If
 
