@@ -88,9 +88,8 @@ Friend Class dlgNavColors
                 retFlag = True
                 colorValues = ""  'Return the color data to the caller
                 colorInts = ""
-                ' This tests the value the caller passed in. The combo selection is read only in
-                ' the Else branch.
-                If selectedColorField = "<No Colors>" Then
+                ' This tests the field the user selected in the combo.
+                If cboColorField.Text = "<No Colors>" Then
                     selectedColorField = ""
                 Else
                     ' Rows are read in order and reading stops at the first empty value, so rows
