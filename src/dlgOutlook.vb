@@ -283,10 +283,12 @@ Friend Class dlgOutlook
             Interaction.SaveSetting(_myApp, _sectionKey, "Operators", mySetting)
 
             ' The parts must stay in the same order that ReadSettings splits them in.
-            mySetting = Me.Top.ToString & "|" & _
-                Me.Left.ToString & "|" & _
-                Me.Height.ToString & "|" & _
-                Me.Width.ToString
+            Dim saveBounds As Rectangle = Me.Bounds
+            If Me.WindowState <> FormWindowState.Normal Then saveBounds = Me.RestoreBounds
+            mySetting = saveBounds.Top.ToString & "|" & _
+                saveBounds.Left.ToString & "|" & _
+                saveBounds.Height.ToString & "|" & _
+                saveBounds.Width.ToString
             Interaction.SaveSetting(_myApp, _sectionKey, "Location", mySetting)
 
         Catch ex As Exception
@@ -647,6 +649,9 @@ Friend Class dlgOutlook
             End If
 
         Catch ex As Exception
+            WriteErrorLog(ex.Message, ex.ToString, False)
+        Finally
+            ShowProgressBar(False)
         End Try
 
     End Sub
@@ -670,7 +675,7 @@ Friend Class dlgOutlook
         mnuCols.Close()
         ' This needs a row to have been entered. That row's current height becomes the custom
         ' height for all rows and is saved.
-        If _currentRow > -1 Then
+        If _currentRow > -1 AndAlso _currentRow < DataGridView1.Rows.Count Then
             With DataGridView1
                 _defaultRowHt = .Rows(_currentRow).Height
                 Interaction.SaveSetting(_myApp, _sectionKey,
@@ -939,12 +944,13 @@ Friend Class dlgOutlook
             Dim g As Graphics = e.Graphics()
             '
             '----- Create gradient brush
-            Dim lgBrush As New System.Drawing.Drawing2D.LinearGradientBrush(New Point(0, 0),
+            Using lgBrush As New System.Drawing.Drawing2D.LinearGradientBrush(New Point(0, 0),
                                                                              New Point(Me.Width, 0),
                                                                              _backcolorDark, _backcolorLight)
             '
             '----- Draw to fill the entire clip rectangle
             g.FillRectangle(lgBrush, Me.ClientRectangle)
+            End Using
         End If
 
     End Sub
