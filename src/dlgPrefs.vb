@@ -24,10 +24,10 @@ Friend Class dlgPrefs
             If showBackup Then Me.TabControl1.SelectedTab = Me.TabControl1.TabPages("TabPage2")
 
             ' display the form
-            Me.ShowDialog()
-
-            ' save form settings
-            SaveSettings()
+            If Me.ShowDialog() = DialogResult.OK Then
+                ' save form settings
+                SaveSettings()
+            End If
 
             ' now save the location and description
 
@@ -200,9 +200,9 @@ Friend Class dlgPrefs
                     ' A table with no stored toolbar setting defaults to off if its name appears
                     ' in gBase.TABLES_SYSTEM, and on otherwise. SaveSettings writes an explicit
                     ' "0" or "1" for every listed table, so this default only applies until the
-                    ' dialog is first closed.
+                    ' dialog is first closed with OK.
                     If sPrefs.Length = 0 Then
-                        If gBase.TABLES_SYSTEM.Contains(sTbl) Then
+                        If ("|" & gBase.TABLES_SYSTEM & "|").Contains("|" & sTbl & "|") Then
                             sPrefs = "0"
                         Else
                             sPrefs = "1"
