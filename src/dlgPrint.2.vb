@@ -108,10 +108,10 @@ Partial Friend Class dlgPrint
   Private _footerChoices As String = _
          "|Page Number|Short Date (" & Date.Today.ToShortDateString() & _
          ")|Short Date/Time (" & Date.Today.ToShortDateString() & _
-         " " & Date.Today.ToShortTimeString() & _
+         " " & Date.Now.ToShortTimeString() & _
          ")|Long Date (" & Date.Today.ToLongDateString() & _
          ")|Long Date/Time (" & Date.Today.ToLongDateString() & _
-         " " & Date.Today.ToShortTimeString() & _
+         " " & Date.Now.ToShortTimeString() & _
          ")|" & _userDefinedTag
 
   Private _viewSettingsKey As String = ""
