@@ -269,8 +269,10 @@ Partial Friend Class dlgPrint
             End If
 
             'Show the resulting template with the current row's data values.
-            tl = tl.Replace(s & s, s) 'Remove blank lines
-            tl = tl.TrimEnd(ControlChars.Cr)
+            Do While tl.Contains(s & s)
+                tl = tl.Replace(s & s, s) 'Remove blank lines
+            Loop
+            tl = tl.TrimEnd(ControlChars.Cr, ControlChars.Lf)
             lblPreview.Text = tl.TrimEnd(ControlChars.Cr)
         Catch ex As Exception
             gLogs.WriteToLog(ex, True, "")
@@ -289,7 +291,7 @@ Partial Friend Class dlgPrint
             ' Single quotes are doubled so that the table name stays inside the SQL string
             ' literal.
             Dim safeTable As String = Me._tableName.Replace("'", "''")
-            wStr = "Table_Menus Like '%" & safeTable & "%' OR Table_Menus = '" & safeTable & "' AND " & mData.FILTER_ACTIVE
+            wStr = "(Table_Menus Like '%" & safeTable & "%' OR Table_Menus = '" & safeTable & "') AND " & mData.FILTER_ACTIVE
             opt = gBase.ReadFieldList(gBase._tblSysChartEx, "Chart_Name", wStr, "", False, False)
 
             With lstCharts
@@ -396,13 +398,13 @@ Partial Friend Class dlgPrint
             ' FooterStringForSaving matches on Contains, so any text that includes "Page Number"
             ' or one of the date prefixes is saved as that code word, not as custom text.
             fr1 = ConvertFooterStringForSaving(Me.cboCalF1.Text, savedUserDefText)
-            If savedUserDefText Then fr1 = Me.cboCalF1.Text
+            If savedUserDefText AndAlso fr1 = Me._userDefinedTag Then fr1 = Me.txtCalF1.Text
 
             fr2 = ConvertFooterStringForSaving(Me.cboCalF2.Text, savedUserDefText)
-            If savedUserDefText Then fr2 = Me.cboCalF2.Text
+            If savedUserDefText AndAlso fr2 = Me._userDefinedTag Then fr2 = Me.txtCalF2.Text
 
             fr3 = ConvertFooterStringForSaving(Me.cboCalF3.Text, savedUserDefText)
-            If savedUserDefText Then fr3 = Me.cboCalF3.Text
+            If savedUserDefText AndAlso fr3 = Me._userDefinedTag Then fr3 = Me.txtCalF3.Text
 
             footers = fr1 & "|" & fr2 & "|" & fr3
 
@@ -611,11 +613,11 @@ Partial Friend Class dlgPrint
                 Case "shortdate"
                     ft = "Short Date (" & Date.Today.ToShortDateString & ")"
                 Case "shortdatetime"
-                    ft = "Short Date/Time (" & Date.Today.ToShortDateString & " " & Date.Today.ToShortTimeString & ")"
+                    ft = "Short Date/Time (" & Date.Today.ToShortDateString & " " & Date.Now.ToShortTimeString & ")"
                 Case "longdate"
                     ft = "Long Date (" & Date.Today.ToLongDateString & ")"
                 Case "longdatetime"
-                    ft = "Long Date/Time (" & Date.Today.ToLongDateString & " " & Date.Today.ToShortTimeString & ")"
+                    ft = "Long Date/Time (" & Date.Today.ToLongDateString & " " & Date.Now.ToShortTimeString & ")"
                 Case "" 'Do nothing.
                 Case Else
                     ft = footerText
