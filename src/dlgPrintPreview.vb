@@ -20,6 +20,8 @@ Friend Class dlgPrintPreview
     Private _myName As String = "dlgPrintPreview."
     Private _useMailBox As Boolean = False
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As System.IntPtr) As Boolean
+
     Private _isRichTextDocument As Boolean = True
 
     ''' <summary>
@@ -198,7 +200,13 @@ Friend Class dlgPrintPreview
                 If .Images.ContainsKey(iconName) Then
                     myImage = CType(.Images(iconName), System.Drawing.Bitmap)
                     iconHandle = myImage.GetHicon
-                    iconImage = System.Drawing.Icon.FromHandle(iconHandle)
+                    Try
+                        Using tempIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(iconHandle)
+                            iconImage = CType(tempIcon.Clone(), System.Drawing.Icon)
+                        End Using
+                    Finally
+                        If Type.GetType("Mono.Runtime") Is Nothing Then DestroyIcon(iconHandle)
+                    End Try
                 End If
             End With
 
