@@ -137,7 +137,7 @@ Friend Class dlgQryBldr
                                 Dim fldName As String = _qryFields(idx)
                                 ' Only qualified names such as "[Items].Qty" match; the text after
                                 ' the first dot is looked up in the field list.
-                                If fldName.StartsWith("[" & masterTblName) And fldName.Contains(".") Then
+                                If fldName.StartsWith("[" & masterTblName & "].") And fldName.Contains(".") Then
                                     fldName = fldName.Substring(fldName.IndexOf(".") + 1).Trim
                                     If .Items.Contains(fldName) Then
                                         .SelectedItem = fldName
@@ -512,6 +512,8 @@ Friend Class dlgQryBldr
                                 Dim fldName As String
                                 Dim typ As String
                                 .Items.Clear()
+                                cboMasterKeyFld.Items.Clear()
+                                cboMasterKeyFld.Items.Add("")
                                 .Sorted = False
                                 For iCt = 0 To _mFlds.GetUpperBound(0)
                                     fldName = _mFlds(iCt, 1).ToString
@@ -554,6 +556,7 @@ Friend Class dlgQryBldr
                 End If
             Else
                 lstMasterFlds.Items.Clear()
+                _mFlds = Nothing
             End If
             ' The number and date lists, the calculated-field list and the filter field lists are
             ' rebuilt on every change, including when the table is cleared.
@@ -620,8 +623,10 @@ Friend Class dlgQryBldr
                 End If
             Else
                 lstDetailFlds.Items.Clear()
+                _dFlds = Nothing
             End If
 
+            CreateNumberDateFldLists()
             RefillCalcFieldList()
             ' Runs after the field lists are filled, so clearing the detail table also blanks the
             ' join choice.
@@ -816,7 +821,6 @@ Friend Class dlgQryBldr
                     .Items.Add(fld)
                 Next
                 cboOrderFlds.Items.Clear()
-                .Items.Add("")
                 .Sorted = False
                 ' cboOrderFlds gets exactly the items of cboWhereFlds, in the same order.
                 For Each item As String In .Items
@@ -1013,8 +1017,8 @@ Friend Class dlgQryBldr
     End Sub
     ''' <summary>
     ''' Swaps the selected line with its neighbour and keeps it selected. Nothing happens at either
-    ''' end of the list or with no selection. WHERE connectors are part of each line's text and move
-    ''' with it.
+    ''' end of the list or with no selection. WHERE connectors are part of each line's text; when the
+    ''' first line changes, the connector passes to the line that leaves the first position.
     ''' </summary>
     Private Sub MoveItemUpOrDown(ByRef lstBox As ListBox, moveUp As Boolean)
         Dim hold As String = ""
@@ -1027,6 +1031,9 @@ Friend Class dlgQryBldr
                     If item > 0 Then
                         hold = .Items(item).ToString
                         hold2 = .Items(item - 1).ToString
+                        If item = 1 AndAlso lstBox Is lstWhere Then
+                            MoveWhereConnector(hold2, hold)
+                        End If
                         .Items(item) = hold2
                         .Items(item - 1) = hold
                         .SelectedIndex = item - 1
@@ -1035,6 +1042,9 @@ Friend Class dlgQryBldr
                     If item > -1 AndAlso item < .Items.Count - 1 Then
                         hold = .Items(item).ToString
                         hold2 = .Items(item + 1).ToString
+                        If item = 0 AndAlso lstBox Is lstWhere Then
+                            MoveWhereConnector(hold, hold2)
+                        End If
                         .Items(item) = hold2
                         .Items(item + 1) = hold
                         .SelectedIndex = item + 1
@@ -1045,6 +1055,18 @@ Friend Class dlgQryBldr
             gLogs.WriteToLog(ex, True, "")
         End Try
 
+    End Sub
+    Private Sub MoveWhereConnector(ByRef toText As String, ByRef fromText As String)
+        Dim conn As String = ""
+        If fromText.StartsWith("AND ") Then
+            conn = "AND"
+        ElseIf fromText.StartsWith("OR ") Then
+            conn = "OR"
+        End If
+        If conn.Length > 0 Then
+            toText = conn & " " & toText
+            fromText = fromText.Substring(conn.Length).Trim
+        End If
     End Sub
 #End Region
 #Region "Order By Clause Code"
@@ -1302,7 +1324,10 @@ Friend Class dlgQryBldr
                 End If
                 If auditStmt.Length > 0 Then
                     auditStmt = auditStmt.Trim.TrimEnd(","c)
-                    qryStmt &= ", " & auditStmt
+                    If qryStmt.Length > 0 Then
+                        auditStmt = ", " & auditStmt
+                    End If
+                    qryStmt &= auditStmt
                 End If
                 masterStmt = "[" & cboMasterTbl.Text & "]"
                 selctStmt &= qryStmt & " FROM " & masterStmt
