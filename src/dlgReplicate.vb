@@ -13,6 +13,7 @@ Friend Class dlgReplicate
     Private _dtRep As DataTable = Nothing                       ' Replication data
 
     Private _allEmailAccts As List(Of String) = Nothing
+    Private _hostTab As TabPage = Nothing
 
     Friend Sub ShowReplicationSettings()
 
@@ -68,7 +69,7 @@ Friend Class dlgReplicate
         Try
             _objRep = gBase.ReferenceToTableObject(_wasInit, _tblSysRep)
             ' When the table object cannot be found, _dtRep stays Nothing, the host-address
-            ' override is skipped, and setting lookups return "False".
+            ' override is skipped, and setting lookups return "".
             If _objRep IsNot Nothing Then _dtRep = _objRep.ReadTableData(False, 0, FILTER_ACTIVE, "", False, False, False)
 
 
@@ -78,12 +79,15 @@ Friend Class dlgReplicate
 
             sReadMe = RepSendToEmailAddress
 
+            If _dtRep IsNot Nothing Then
+                sHostAddr = RepSettingByName("Host Email Address")
+                chkHostAddress.Checked = (RepSettingByName("Host Email Required") = "Yes")
+            End If
             ' if not my own address, try and set host address
             If sReadMe <> txtMyEmail.Text Then
                 If _dtRep IsNot Nothing Then
                     Dim sHostEmailReq As String = RepSettingByName("Host Email Required")
                     If sHostEmailReq = "Yes" Then
-                        sHostAddr = RepSettingByName("Host Email Address")
                         If sHostAddr.Length > 0 Then
                             sReadMe = sHostAddr
                             txtPartnerEmail.ReadOnly = True
@@ -157,7 +161,12 @@ Friend Class dlgReplicate
             End If
             ' Tabs were added as TabPage1, TabPage3, TabPage2, so index 2 is TabPage2, "Replicator
             ' Host". When no host address is stored, bHostSame stays True and the tab is shown.
-            TabControl1.TabPages(2).Visible = bHostSame             ' show local replication tab or not...
+            If _hostTab Is Nothing Then _hostTab = TabControl1.TabPages(2)
+            If bHostSame Then                                       ' show local replication tab or not...
+                If Not TabControl1.TabPages.Contains(_hostTab) Then TabControl1.TabPages.Add(_hostTab)
+            Else
+                TabControl1.TabPages.Remove(_hostTab)
+            End If
 
             txtDBLocal.Text = gPrefs.UserPrefRead(_sectionKey, "LocalRepDB", False)    ' filepath (current db))
             txtDBSource.Text = CurrentDatabase
@@ -212,9 +221,10 @@ Friend Class dlgReplicate
                 End If
             Next
         Catch ex As Exception
-            ' On any failure, such as _dtRep being Nothing, this returns the text "False" rather
-            ' than "". A setting that is not found returns "".
-            RepSettingByName = CStr(False)
+            ' On any failure, such as _dtRep being Nothing, the error is logged and this returns
+            ' "". A setting that is not found returns "".
+            gLogs.WriteToLog(ex, False, "")
+            RepSettingByName = ""
         End Try
     End Function
 
