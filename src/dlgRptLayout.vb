@@ -38,8 +38,8 @@ Friend Class dlgRptLayout
                 _dataTbl = rptDataTable
                 _layoutFile = layoutFileName
                 If _dataTbl IsNot Nothing Then _dsnBuild.Report.DataSource = _dataTbl
-                ' An empty name or a missing file loads no layout, so SetupInterface, the caption
-                ' and maximising are skipped on this path.
+                ' An empty name runs SetupInterface for a new template. A missing file loads no
+                ' layout, so SetupInterface, the caption and maximising are skipped on that path.
                 If _layoutFile.Length > 0 Then
                     If System.IO.File.Exists(_layoutFile) Then
                         _dsnBuild.LoadLayout(_layoutFile)
@@ -51,14 +51,18 @@ Friend Class dlgRptLayout
                         ' is bound to the caller's table.
                         _dsnBuild.Report.DataSource = _dataTbl
                     End If
+                Else
+                    SetupInterface()
                 End If
-                ' This runs after any layout load, so it overrides margins read from the file.
+                ' This runs only when no layout file was loaded, so margins read from a file are kept.
                 ' Each margin is the control's Margin divided by 10, e.g. a Margin.Top of 5 gives
                 ' 0.5.
-                _dsnBuild.Report.PageSetting.Margins.Top = _dsnBuild.Margin.Top / 10
-                _dsnBuild.Report.PageSetting.Margins.Bottom = _dsnBuild.Margin.Bottom / 10
-                _dsnBuild.Report.PageSetting.Margins.Left = _dsnBuild.Margin.Left / 10
-                _dsnBuild.Report.PageSetting.Margins.Right = _dsnBuild.Margin.Right / 10
+                If Not System.IO.File.Exists(_layoutFile) Then
+                    _dsnBuild.Report.PageSetting.Margins.Top = _dsnBuild.Margin.Top / 10
+                    _dsnBuild.Report.PageSetting.Margins.Bottom = _dsnBuild.Margin.Bottom / 10
+                    _dsnBuild.Report.PageSetting.Margins.Left = _dsnBuild.Margin.Left / 10
+                    _dsnBuild.Report.PageSetting.Margins.Right = _dsnBuild.Margin.Right / 10
+                End If
 
                 ResizeMe()
                 _isLoaded = True
@@ -648,6 +652,7 @@ Friend Class dlgRptLayout
                 If pth.Length > 0 Then
                     If System.IO.File.Exists(pth) Then
                         _layoutFile = pth
+                        ShowCaption()
                         _dsnBuild.LoadLayout(_layoutFile)
                         Dim mstr As New MemoryStream
                         _dsnBuild.SaveLayout(mstr)
