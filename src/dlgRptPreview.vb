@@ -123,6 +123,7 @@ Partial Friend Class dlgRptPreview
         On Error Resume Next
         If _ctrlPreview IsNot Nothing Then
             Me.Controls.Remove(_ctrlPreview)
+            _ctrlPreview.Dispose()
             ' Clearing the reference makes a later SetupInterface call build a fresh preview.
             _ctrlPreview = Nothing
         End If
