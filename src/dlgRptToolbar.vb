@@ -44,7 +44,7 @@ Friend Class dlgRptToolbar
     Dim buttons() As String = Me._allButtons.Split("|"c)
     ' In the designer layout, each visible button takes one 44 px slot: 42 high plus a 2 px gap.
     Dim lh As Integer = Me.btnMailbox.Height + 2
-    Dim lt As Integer = Me.btnMailbox.Top + Me.btnMailbox.Height + 2
+    Dim lt As Integer = Me.btnMailbox.Top
     Dim ii As Integer = 0
     Try
       'hide passed button//
