@@ -121,7 +121,7 @@ Friend Class dlgSQLBrowse
             Me.BringToFront()
             If Me.ShowDialog = DialogResult.OK Then
                 serverName = Me.cboServer.Text
-                databaseName = Me.cboDatabases.Text
+                If updateloginInfoOnly = False Then databaseName = Me.cboDatabases.Text
                 If updateloginInfo = True Then
                     loginName = Me.txtSQLLoginName.Text
                     loginPwd = Me.txtSQLLoginPwd.Text
@@ -129,9 +129,10 @@ Friend Class dlgSQLBrowse
                 End If
 
                 ' Server and database are remembered on every accepted close, even when the login
-                ' values are not returned.
+                ' values are not returned. The database is kept as is in login-only mode.
                 gPrefs.UserPrefSave(Me._sectionKey, "ServerName", serverName, False)
-                gPrefs.UserPrefSave(Me._sectionKey, "DatabaseName", databaseName, False)
+                If updateloginInfoOnly = False Then _
+                    gPrefs.UserPrefSave(Me._sectionKey, "DatabaseName", databaseName, False)
 
                 ok = True
             End If
