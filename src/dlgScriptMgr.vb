@@ -78,7 +78,7 @@ Friend Class dlgScriptMgr
                     Dim replaceValue As String
                     Dim myDate As Date = Date.Now
                     myDate = myDate.ToUniversalTime
-                    replaceValue = myDate.ToOADate.ToString
+                    replaceValue = myDate.ToOADate.ToString(Globalization.CultureInfo.InvariantCulture)
                     qry = qry.Replace("@NOW", replaceValue)
                 End If
                 ' Keywords are matched case-insensitively on the upper-cased text, but names are
@@ -163,9 +163,9 @@ Friend Class dlgScriptMgr
                     ' preview and one confirmation for all of them.
                     If qry.Contains(vbCrLf) Then
                         resultsText = ""
-                        ' Splitting on CR alone leaves the LF at the start of every later piece,
-                        ' and the count in the prompt includes blank lines.
-                        Dim cmds() As String = qry.Split(vbCr)
+                        ' Splitting on whole line breaks and dropping empty pieces keeps blank
+                        ' lines out of the statements and out of the count in the prompt.
+                        Dim cmds() As String = qry.Split(New String() {vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
                         Dim thisRecs As Integer = 0
                         If cmds IsNot Nothing Then
                             If MessageBox.Show("There are " & cmds.Length.ToString & " Queries to run....continue?", "Run All?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
@@ -293,10 +293,10 @@ Friend Class dlgScriptMgr
                         If tableName.Contains(" ") = False Then gBase.CloseAppObject(tableName)
                     End If
                 Else
-                    ' Any other statement runs once with no preview; a count of zero is reported
-                    ' as an error.
+                    ' Any other statement runs once with no preview; only a negative count is
+                    ' reported as an error.
                     numRecs = gData.ExecuteUpdateQuery(_currentConn, qry, False, True)
-                    If numRecs > 0 Then
+                    If numRecs > -1 Then
                         resultsText = numRecs.ToString & " Record(s) Affected"
                     Else
                         resultsText = "Results = ERROR!"
