@@ -21,6 +21,7 @@ Friend Class dlgSecurityOpts
 
             'Show the form
             If Me.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+                gForms.LocateMeSave(Me, "")
                 If _changesMade Then
                     SaveSettings()
                 End If
