@@ -290,7 +290,7 @@ Partial Friend Class dlgSetup
                         ' Company settings are copied from the previous database whether or not
                         ' any inventory rows were imported, and they are added to the same record
                         ' count.
-                        sqlExec = "SELECT * FROM System_Settings WHERE System_Settings_ID LIKE 'Company%' AND IsDeleted = 'No'"
+                        sqlExec = "SELECT * FROM System_Settings WHERE System_Settings_ID LIKE 'Company%' AND " & If(versionCd = 4, "IsDeleted = 0", "IsDeleted = 'No'")
                         Dim dtCoSettings As DataTable = gData.ReadDataTable(dbConnStrPrev, sqlExec, "", "System_Settings", "", "", "", "", "", 0, False)
                         If dtCoSettings IsNot Nothing Then
                             'Add the systemDate field to this table...empty...to hold the record when updated.
@@ -482,6 +482,8 @@ Partial Friend Class dlgSetup
                                 End If
                             End With
                             With DirectCast(typeCtl, ListBox)
+                                RemoveHandler .DoubleClick, AddressOf ListBoxDoubleClick
+                                RemoveHandler .MouseUp, AddressOf ListBoxShowMenu
                                 AddHandler .DoubleClick, AddressOf ListBoxDoubleClick
                                 AddHandler .MouseUp, AddressOf ListBoxShowMenu
                             End With
