@@ -507,7 +507,7 @@ Partial Friend Class dlgSetup
         Try
             ' The split only happens when the next slot is empty or holds the same combined text,
             ' so a following field that has its own label keeps it.
-            If lblArray(idx).Contains(" / ") And (lblArray(idx + 1).Length = 0 Or lblArray(idx) = lblArray(idx + 1)) Then
+            If idx < lblArray.GetUpperBound(0) AndAlso lblArray(idx).Contains(" / ") AndAlso (lblArray(idx + 1).Length = 0 Or lblArray(idx) = lblArray(idx + 1)) Then
                 If idx < lblArray.GetUpperBound(0) Then
                     remStg = lblArray(idx)
                     lbl1 = remStg.Substring(0, remStg.IndexOf(" / ")).Trim
@@ -518,7 +518,7 @@ Partial Friend Class dlgSetup
             End If
             ' An empty label at idx takes the right-hand part of the label before it. The
             ' left-hand part stays at idx - 1.
-            If lblArray(idx).Length = 0 Then
+            If idx > 0 AndAlso lblArray(idx).Length = 0 Then
                 If lblArray(idx - 1).Length > 0 Then
                     If lblArray(idx - 1).Contains(" / ") Then
                         remStg = lblArray(idx - 1)
@@ -609,16 +609,19 @@ Partial Friend Class dlgSetup
             ' tables from saving.
             SaveSettings("General")
 
+            lSuccess = True
             For idx = 0 To _listTables.Count - 1
                 ' The list tables are saved in _listTables order, and saving stops at the first
                 ' table that reports failure.
-                If Not SaveSettings(_listTables(idx)) Then Exit For
+                If Not SaveSettings(_listTables(idx)) Then
+                    lSuccess = False
+                    Exit For
+                End If
             Next
-
-            lSuccess = True
 
         Catch ex As Exception
             lSuccess = False
+            gLogs.WriteToLog(ex, True, "")
 
         End Try
 
