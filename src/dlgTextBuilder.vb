@@ -111,7 +111,7 @@ Partial Friend Class dlgTextBuilder
         Try
             ' The token is always appended at the end, not at the caret. Picking the already
             ' selected item raises no event, so it adds nothing.
-            txt0.Text &= "[" & cboFields.Text & "]"
+            If cboFields.Text.Length > 0 Then txt0.Text &= "[" & cboFields.Text & "]"
             ShowPreview()
         Catch ex As Exception
             gLogs.WriteToLog(ex, True, "")
