@@ -108,6 +108,7 @@ Partial Friend Class dlgToolkit
             If lstFRText.Items.Count > 0 And _hasChanges Then
                 If MessageBox.Show("Do you want to save the Find/Replace values in this list?", "Save Project?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                     Call SaveFRProject()
+                    If _lastFRProjectPath.Length > 0 Then gPrefs.SaveSetting(_sectionKey, "FR_Project", _lastFRProjectPath, False)
                 End If
             End If
 
@@ -278,6 +279,7 @@ Partial Friend Class dlgToolkit
             If lstFRText.Items.Count > 0 And _hasChanges Then
                 If MessageBox.Show("Do you want to save the Find/Replace values in this list?", "Save Project?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                     Call SaveFRProject()
+                    If _hasChanges Then Exit Sub
                 End If
             End If
 
@@ -328,12 +330,13 @@ Partial Friend Class dlgToolkit
 
                         Dim sItem As String = .Items(iRow).ToString
 
-                        ' Both parsers split at the first "=" for the find text and after the last
-                        ' "=" for the replace text, so neither side may contain "=". The length
-                        ' IndexOf - 1 drops the padding space before "="; a line with no "=" or
-                        ' "=" at index 0 throws, which is logged and stops the whole run.
-                        Dim sFind As String = sItem.Substring(0, sItem.IndexOf("=") - 1).Trim
-                        Dim sRep As String = sItem.Substring(sItem.LastIndexOf("=") + 1).Trim
+                        ' Both parsers split at the first "=" preceded by ten padding spaces, which
+                        ' the formatting always puts before the separator, so either side may
+                        ' contain a plain "=". A line without that separator throws, which is
+                        ' logged and stops the whole run.
+                        Dim iSep As Integer = sItem.IndexOf(New String(" "c, 10) & "=")
+                        Dim sFind As String = sItem.Substring(0, iSep).Trim
+                        Dim sRep As String = sItem.Substring(iSep + 11).Trim
 
                         lSearch.Add(sFind)
                         lReplace.Add(sRep)
@@ -387,8 +390,9 @@ Partial Friend Class dlgToolkit
 
                     ' Same parsing as the run handler. One malformed line throws and stops
                     ' reformatting, leaving earlier rows reformatted and later ones unchanged.
-                    Dim sFind As String = sItem.Substring(0, sItem.IndexOf("=") - 1).Trim
-                    Dim sRep As String = sItem.Substring(sItem.LastIndexOf("=") + 1).Trim
+                    Dim iSep As Integer = sItem.IndexOf(New String(" "c, 10) & "=")
+                    Dim sFind As String = sItem.Substring(0, iSep).Trim
+                    Dim sRep As String = sItem.Substring(iSep + 11).Trim
 
                     'pad the length to nice numbers...
                     Dim iLen As Integer = sFind.Length + 10
