@@ -2,7 +2,8 @@ Partial Friend Class dlgToolkit
     Inherits baseDlg
 
     ''' <summary>
-    ''' Rewrites every .vb file under folderToSearch and all its subfolders. Returns True when at
+    ''' Rewrites each .vb file under folderToSearch and all its subfolders whose text the pairs
+    ''' change, keeping the file's encoding. Returns True when at
     ''' least one file was written. An exception is logged and ends the run, and the files already
     ''' processed stay changed.
     ''' </summary>
@@ -38,7 +39,13 @@ Partial Friend Class dlgToolkit
                     For Each codeFile As String In m_codeFiles
                         ' Lowercased for the progress text only.
                         Dim fileTitle As String = IO.Path.GetFileName(codeFile).ToLower
-                        Dim fileText As String = IO.File.ReadAllText(codeFile)
+                        Dim fileText As String = ""
+                        Dim fileEnc As System.Text.Encoding = Nothing
+                        Using sr As New IO.StreamReader(codeFile, System.Text.Encoding.Default, True)
+                            fileText = sr.ReadToEnd()
+                            fileEnc = sr.CurrentEncoding
+                        End Using
+                        Dim origText As String = fileText
                         ' An empty file is never rewritten and does not make the result True.
                         If fileText.Length > 0 Then
                             gWait.ShowProgressBar("Updating " & fileTitle & "...")
@@ -50,9 +57,11 @@ Partial Friend Class dlgToolkit
                                 ' string throws, and files already written stay changed.
                                 fileText = fileText.Replace(findList(idx), replaceList(idx))
                             Next
-                            IO.File.WriteAllText(codeFile, fileText)
+                            If fileText <> origText Then
+                                IO.File.WriteAllText(codeFile, fileText, fileEnc)
+                                answer = True
+                            End If
                             fileText = ""
-                            answer = True
                         End If
                     Next
                 End If
@@ -203,8 +212,8 @@ Partial Friend Class dlgToolkit
         Dim m_subFolders As New ArrayList
         Dim m_codeFiles As New ArrayList
 
-        ' lastLine is declared once for the whole run and never reset, so the first line of each
-        ' file is judged against the last line of the file read before it.
+        ' lastLine is declared once for the whole run and reset at the start of each file, so the
+        ' first line of each file is never treated as a continuation.
         Dim lastLine As String = ""
         Dim lstApps As New List(Of String)
         Dim m As Integer = 0
@@ -272,6 +281,7 @@ Partial Friend Class dlgToolkit
                                 If fileText IsNot Nothing Then
                                     gWait.ShowProgressBar("Reading " & fileTitle & "...")
                                     m = fileText.GetUpperBound(0)
+                                    lastLine = ""
                                     x = 0
                                     Do While x <= m
                                         Dim str As String = fileText(x).Trim
@@ -770,7 +780,7 @@ Partial Friend Class dlgToolkit
         If parentDir.Length > 0 Then
             ' A folder already in the list is ignored without a message.
             If lstExcludeFolders.Items.Contains(parentDir) = False Then
-                If parentDir.StartsWith(txtFolder.Text) Then
+                If CheckSeparator(parentDir).StartsWith(CheckSeparator(txtFolder.Text), StringComparison.OrdinalIgnoreCase) Then
                     lstExcludeFolders.Items.Add(parentDir)
                 Else
                     MessageBox.Show("This directory is NOT within the Search Folder.",
