@@ -223,7 +223,7 @@ Partial Friend Class dlgToolkit
                                 ' come from folderList.
                                 fileList = Directory.GetFiles(folderList.Item(cntFld).ToString)
                                 If fileList IsNot Nothing Then
-                                    cntAll = fileList.GetUpperBound(0) - 1
+                                    cntAll = fileList.Length
                                     For cntCurAll = 0 To fileList.GetUpperBound(0)
                                         If fileList(cntCurAll).Length > 0 Then
                                             Dim searchFile As Boolean = False
@@ -271,7 +271,7 @@ Partial Friend Class dlgToolkit
 
                                             'read each File
                                             If searchFile Then
-                                                CodeSearchCheckFilesForValues(resultsTbl, textVals, fileList(cntCurAll), cntFld, cntAll, ignoreCase, showProgress)
+                                                CodeSearchCheckFilesForValues(resultsTbl, textVals, fileList(cntCurAll), cntCurAll, cntAll, ignoreCase, showProgress)
                                             End If
                                         End If
                                     Next
@@ -683,6 +683,7 @@ NextExit:
         End Try
 
 NextExit:
+        If Not blnOK Then Me.Cursor = Cursors.Default
         Return blnOK
     End Function
 
