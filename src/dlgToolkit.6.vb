@@ -62,7 +62,7 @@ Partial Class dlgToolkit
                                 Case mData.FileTypeCSV, mData.FileTypeExcel, mData.FileTypeTXT
                                     ' For CSV, Excel and text sources the table name takes
                                     ' worksheet notation with a trailing "$".
-                                    strTbl = "[" & tblName & "$]"
+                                    strTbl = tblName & "$"
                                 Case Else
                             End Select
                             fldSQLCmd = "SELECT * FROM [" & strTbl & "]"
@@ -160,7 +160,7 @@ Partial Class dlgToolkit
                                                     ' all-null column gives a null MAX and falls back to
                                                     ' 255. If the query returns no table, the length
                                                     ' stays 0.
-                                                    fldSQLCmd = "SELECT MAX(LEN(" & fldName & ")) As Cnt FROM " & strTbl
+                                                    fldSQLCmd = "SELECT MAX(LEN(" & fldName & ")) As Cnt FROM [" & strTbl & "]"
                                                     Dim tblInfoLength As DataTable = gData.ReadDataTable(_conn1, fldSQLCmd, "", strTbl, "", "", "", "", "", 0, False)
                                                     If tblInfoLength IsNot Nothing Then
                                                         If tblInfoLength.Rows.Count > 0 Then
@@ -309,12 +309,9 @@ Partial Class dlgToolkit
                         '++++++++++++++++++++++++++++++
                         '+++++ CLEANUP FILE PATHS +++++
                         '++++++++++++++++++++++++++++++
-                        For x = 0 To tables1.Count - 1
-                            ' Spaces become underscores before sorting, and the second database
-                            ' gets the same treatment, so table names line up when matched below.
-                            ' The underscored name is what ReadFieldNames receives.
-                            tables1(x) = tables1(x).ToString.Replace(" ", "_")
-                        Next
+                        ' Spaces become underscores in the stored table name, and the second
+                        ' database gets the same treatment, so table names line up when matched
+                        ' below. ReadFieldNames receives the original name.
                         tables1.Sort()
 
                         'Replace the Database Path with just the file name
@@ -359,7 +356,7 @@ Partial Class dlgToolkit
                                     Dim newRow As DataRow = resultsTbl.NewRow
 
                                     newRow("Item_No") = z
-                                    newRow("TableName") = t
+                                    newRow("TableName") = t.Replace(" ", "_")
                                     newRow("Database_1") = dbPath1
                                     newRow("FieldName1") = fldInfo1(x, 1).ToString
                                     newRow("FieldType1") = fldInfo1(x, 2).ToString
@@ -375,7 +372,7 @@ Partial Class dlgToolkit
                         Next
                     End If
                 End If
-                tables1.Clear()
+                If tables1 IsNot Nothing Then tables1.Clear()
 
                 exportPath = txtPath2.Text
                 tblName = ""
@@ -391,9 +388,6 @@ Partial Class dlgToolkit
                     End If
 
                     If resultsTbl IsNot Nothing Then
-                        For x = 0 To tables1.Count - 1
-                            tables1(x) = tables1(x).ToString.Replace(" ", "_")
-                        Next
                         tables1.Sort()
 
                         'Get Fields from Remote DB
@@ -406,7 +400,7 @@ Partial Class dlgToolkit
                                     ' Only the first row with the same table and field name is
                                     ' filled in. A field with no such row gets a new row below
                                     ' with the first database side left blank.
-                                    Dim foundRows() As DataRow = resultsTbl.Select("TableName = '" & t & "' AND FieldName1 = '" & fldInfo1(x, 1).ToString & "'")
+                                    Dim foundRows() As DataRow = resultsTbl.Select("TableName = '" & t.Replace(" ", "_").Replace("'", "''") & "' AND FieldName1 = '" & fldInfo1(x, 1).ToString.Replace("'", "''") & "'")
                                     If foundRows IsNot Nothing Then
                                         If foundRows.Length > 0 Then
                                             inResultsTbl = True
@@ -423,7 +417,7 @@ Partial Class dlgToolkit
                                         Dim newRow As DataRow = resultsTbl.NewRow
 
                                         newRow("Item_No") = z
-                                        newRow("TableName") = t
+                                        newRow("TableName") = t.Replace(" ", "_")
                                         newRow("Database_1") = dbPath1
                                         newRow("Database_2") = dbPath2
                                         newRow("FieldName1") = ""
@@ -467,7 +461,7 @@ Partial Class dlgToolkit
             gLogs.WriteToLog(ex, True, "")
         Finally
             fldInfo1 = Nothing
-            tables1.Clear()
+            If tables1 IsNot Nothing Then tables1.Clear()
             fldNames = Nothing
             fldTypes = Nothing
             gWait.ShowProgressBar("")
@@ -511,9 +505,6 @@ Partial Class dlgToolkit
                         '++++++++++++++++++++++++++++++
                         '+++++ CLEANUP FILE PATHS +++++
                         '++++++++++++++++++++++++++++++
-                        For x = 0 To tables1.Count - 1
-                            tables1(x) = tables1(x).ToString.Replace(" ", "_")
-                        Next
                         tables1.Sort()
 
                         ' A placeholder list keeps the Contains and Remove calls valid when the
@@ -555,7 +546,7 @@ Partial Class dlgToolkit
 
                         For Each t As String In tables1
                             ' The same statement is run against both connections.
-                            Dim fldSQLCmd As String = "SELECT COUNT(*) FROM " & t
+                            Dim fldSQLCmd As String = "SELECT COUNT(*) FROM [" & t & "]"
                             Dim tblInfo2 As DataTable = Nothing
                             ' Matched names are removed from tables2, so after this loop it holds
                             ' only tables missing from the first database. With A and B in the
@@ -580,7 +571,7 @@ Partial Class dlgToolkit
                                     newRow("Item_No") = itemNum
                                     newRow("Database_1") = dbPath1
                                     newRow("Database_2") = ""
-                                    newRow("Table_Name") = t
+                                    newRow("Table_Name") = t.Replace(" ", "_")
                                     newRow("Num_Records_1") = nCnt
                                     newRow("Num_Records_2") = 0
                                     ' Until a count is read from the second database, Database_2
@@ -606,8 +597,9 @@ Partial Class dlgToolkit
                 End If
 
                 'Now Read Tables Not in _conn1
+                If resultsTbl Is Nothing Then resultsTbl = mData.CreateEmptyTable(fldNames, fldTypes, "CountRecords", False)
                 For Each t2 As String In tables2
-                    Dim fldSQLCmd2 As String = "SELECT COUNT(*) FROM " & t2
+                    Dim fldSQLCmd2 As String = "SELECT COUNT(*) FROM [" & t2 & "]"
                     Dim tblInfo3 As DataTable = gData.ReadDataTable(_conn2, fldSQLCmd2, "", t2, "", "", "", "", "", 0, False)
                     gWait.ShowProgressBar("Reading information for table called '" & t2 & "'... please wait")
                     If tblInfo3 IsNot Nothing Then
@@ -657,7 +649,7 @@ Partial Class dlgToolkit
             gLogs.WriteToLog(ex, True, "")
         Finally
             fldInfo = Nothing
-            tables1.Clear()
+            If tables1 IsNot Nothing Then tables1.Clear()
             fldNames = Nothing
             fldTypes = Nothing
             gWait.ShowProgressBar("")
