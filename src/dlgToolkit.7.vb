@@ -558,7 +558,7 @@ followTheYellowBrickRoad:
         Dim s As String = ""
         Try
             s = Me.txtFileReaderFolder.Text.Trim
-            If s.Length > 0 Then gPrefs.SaveSetting(_sectionKey, "FileReader_Folder", Me.txtFRFolder.Text, False)
+            If s.Length > 0 Then gPrefs.SaveSetting(_sectionKey, "FileReader_Folder", s, False)
         Catch ex As Exception
             gLogs.WriteToLog(ex, True, "")
         End Try
