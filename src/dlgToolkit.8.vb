@@ -146,6 +146,7 @@ Partial Class dlgToolkit
                     sParentText = ""
                     sChildTables = ""
                     sRelatedTables = ""
+                    sParentKeyFld = ""
                     Dim vLines() As String = File.ReadAllLines(sFile)
                     If vLines IsNot Nothing Then
                         Dim bCheck As Boolean = False
@@ -201,13 +202,13 @@ Partial Class dlgToolkit
                                 ' Every listed child and related table is recorded under this
                                 ' parent. Each is also added to vTables so it is later removed
                                 ' from the singles.
-                                If sChildTables.Length > 0 Then
+                                If sChildTables.Length > 0 OrElse sRelatedTables.Length > 0 Then
                                     If sChildTables.Contains("'") Then
                                         sChildTables = sChildTables.Substring(0, sChildTables.IndexOf("'"))
                                         sChildTables = sChildTables.Trim
                                     End If
                                     Dim iColonIndex As Integer = 0
-                                    Dim vNames() As String = sChildTables.Split("|")
+                                    Dim vNames() As String = If(sChildTables.Length > 0, sChildTables.Split("|"), New String() {})
                                     For iColonIndex = 0 To vNames.GetUpperBound(0)
                                         iExclude = Me.DoesParentTableExists(vChildTables, sParentTable, vNames(iColonIndex))
                                         vTables.Add(vNames(iColonIndex))
@@ -222,7 +223,7 @@ Partial Class dlgToolkit
                                         vNames = Nothing
                                     End If
                                 Else
-                                    ' Only a table with no child tables and no parent text is a
+                                    ' Only a table with no child or related tables and no parent text is a
                                     ' single candidate. It may still be removed later if another
                                     ' file lists it as a child.
                                     If sParentText.Length = 0 Then vSingles.Add(sParentTable)
