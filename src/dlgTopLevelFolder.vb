@@ -209,6 +209,7 @@ Friend Class dlgTopLevelFolder
             ' DialogResult is set to OK inside ValidateListSelection, which closes the modal
             ' dialog.
             Me.ValidateListSelection()
+            ValidateInput = True
 
         Catch ex As Exception
             ValidateInput = False
