@@ -142,6 +142,8 @@ Friend Class dlgUpdateFields
             End If
             Me.txtFilterTarget.Text = targetFilter
 
+            Me.chkUpdateEmptyOnly.Checked = updateEmptyFieldsOnly OrElse gPrefs.UserPrefRead(_targetTable, "UpdateFieldOpt-UpdateEmpty", False) = "Yes"
+
             gForms.LocateMe(Me, False, "", False, False)
             If Me.Top < 0 Then Me.Top = 0
 
