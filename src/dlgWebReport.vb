@@ -133,12 +133,12 @@ Friend Class dlgWebReport
             End With
 #End Region
 
-            ' widths and formats are set here
-            SetDefaultWidthsFormats()
-
             searchString = gPrefs.UserPrefRead("WebReports", "ExcludeSysFields", False)
             If searchString.Length = 0 Then searchString = "Yes"
             chkExcludeSysFlds.Checked = (searchString = "Yes")
+
+            ' widths and formats are set here
+            SetDefaultWidthsFormats()
 
             searchString = gPrefs.UserPrefRead("WebReports", "IncludeColumnHeaders", False)
             If searchString.Length = 0 Then searchString = "Yes"
