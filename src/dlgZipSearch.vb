@@ -43,9 +43,9 @@ Friend Class dlgZipSearch
                 ' A value missing from the list is not shown, so the combo keeps its default.
                 If .Items.Contains(strValue) Then
                     .Text = strValue
-                    ' The combo is locked whenever the shown value equals the countryName passed
-                    ' in.
-                    If strValue = countryName Then .Enabled = False
+                    ' The combo is locked whenever the shown value equals a non-empty countryName
+                    ' passed in.
+                    If countryName.Length > 0 AndAlso strValue = countryName Then .Enabled = False
                 End If
 
             End With
