@@ -507,6 +507,7 @@ Friend Class fEdit
                 ' full light color.
                 Dim linearGradientBrush = New System.Drawing.Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(Me.Width, 0), _backcolorDark, _backcolorLight)
                 graphic.FillRectangle(linearGradientBrush, Me.ClientRectangle)
+                linearGradientBrush.Dispose()
             End If
         End If
 
