@@ -221,11 +221,15 @@ Friend Class fMain
     ''' </summary>
     Private Sub btnPrefs_MouseEnter(sender As Object, e As EventArgs) Handles btnSetupWizard.MouseEnter, btnSupport.MouseEnter, btnPrefs.MouseEnter, btnUtilities.MouseEnter
         Dim senderLabel As Label = CType(sender, Label)
-        senderLabel.Font = New Font(senderLabel.Font.Name, 9, FontStyle.Bold Or FontStyle.Italic)
+        Dim oldFont As Font = senderLabel.Font
+        senderLabel.Font = New Font(oldFont.Name, 9, FontStyle.Bold Or FontStyle.Italic)
+        oldFont.Dispose()
     End Sub
     Private Sub btnPrefs_MouseLeave(sender As Object, e As EventArgs) Handles btnSetupWizard.MouseLeave, btnSupport.MouseLeave, btnPrefs.MouseLeave, btnUtilities.MouseLeave
         Dim senderLabel As Label = CType(sender, Label)
-        senderLabel.Font = New Font(senderLabel.Font.Name, 9, FontStyle.Italic)
+        Dim oldFont As Font = senderLabel.Font
+        senderLabel.Font = New Font(oldFont.Name, 9, FontStyle.Italic)
+        oldFont.Dispose()
     End Sub
     Private Sub btnUtilities_Click(sender As Object, e As EventArgs) Handles btnUtilities.Click
         ' Only one features dialog is created; later clicks bring the existing one to the front.
