@@ -307,8 +307,8 @@ Friend Class fPage
             If _tabCtrl IsNot Nothing Then
 
                 For pgNum = 0 To _tabCtrl.TabPages.Count - 1
-                    For Each pageCtrl As Control In _tabCtrl.TabPages(pgNum).Controls
-                        _tabCtrl.TabPages(pgNum).Controls.Remove(pageCtrl)
+                    For ctrlNum As Integer = _tabCtrl.TabPages(pgNum).Controls.Count - 1 To 0 Step -1
+                        _tabCtrl.TabPages(pgNum).Controls.RemoveAt(ctrlNum)
                     Next
                 Next
 
@@ -1239,6 +1239,7 @@ Friend Class fPage
             loGraphic = e.Graphics
             myBrush = New LinearGradientBrush(New Point(0, 0), New Point(Me.Width, 0), _backcolorDark, _backcolorLight)
             loGraphic.FillRectangle(myBrush, Me.ClientRectangle)
+            myBrush.Dispose()
         End If
     End Sub
 
@@ -1250,6 +1251,7 @@ Friend Class fPage
             loGraphic = e.Graphics
             myBrush = New LinearGradientBrush(New Point(0, 0), New Point(_tabCtrl.Width, 0), _backcolorDark, _backcolorLight)
             loGraphic.FillRectangle(myBrush, _tabCtrl.ClientRectangle)
+            myBrush.Dispose()
         End If
     End Sub
 
@@ -1279,6 +1281,7 @@ Friend Class fPage
             ' not a number fails in CInt, is skipped by On Error Resume Next, and leaves the
             ' splitter unchanged.
             split1.SplitterDistance = CInt(srch) + 1
+            _lastSplitter = CInt(srch)
         End If
     End Sub
 
