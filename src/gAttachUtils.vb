@@ -155,11 +155,13 @@ Friend NotInheritable Class gAttachUtils
                                                         System.IO.File.Delete(sReportPDF)
                                                     End If
                                                     ' The path is returned only if the combine succeeds.
-                                                    ' If no attachment rows match, the result stays
-                                                    ' empty.
+                                                    ' If no attachment rows match, the report is
+                                                    ' returned alone.
                                                     If gPDFUtils.CombineFiles(menuItemList, sReportPDF) Then
                                                         sReturnPDFFile = sReportPDF
                                                     End If
+                                                Else
+                                                    sReturnPDFFile = menuItemList(0).ToString
                                                 End If
                                                 rsAttachFiles = Nothing
                                             End If
