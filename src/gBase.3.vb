@@ -28,12 +28,13 @@ Partial Friend NotInheritable Class gBase
                     Dim _filesToAdd As ArrayList = gDialogs.ShowCheckListBox(attTbl, Nothing, "Choose " & attachCustomCategory & " to attach to this record", fldIdx, -1, True, "")
                     If _filesToAdd.Count > 0 Then
                         Dim attRows() As DataRow
+                        Dim anySaved As Boolean = False
                         For i As Integer = 0 To _filesToAdd.Count - 1
                             Dim fileDesc As String = _filesToAdd.Item(i).ToString
                             If fileDesc.Length > 0 Then
-                                ' Single quotes are removed before the text goes into the Select
+                                ' Single quotes are doubled before the text goes into the Select
                                 ' filter, whose literal is wrapped in single quotes.
-                                fileDesc = fileDesc.Replace("'", "")
+                                fileDesc = fileDesc.Replace("'", "''")
                                 attRows = attTbl.Select("File_Description = '" & fileDesc & "'")
                                 If attRows IsNot Nothing Then
                                     If attRows.Length > 0 Then
@@ -48,9 +49,10 @@ Partial Friend NotInheritable Class gBase
                                         attRows(0).Item("SourceKeyID") = parentKeyID
                                         attRows(0).Item("Parent_Table") = recordParentTable
                                         attRows(0).Item("Parent_KeyID") = recordParentKeyID
-                                        ' This is overwritten on every pick, so it holds the
-                                        ' result of the last save only.
-                                        DocumentsAdded = gBase.SaveAttachmentRow(attRows(0), True)
+                                        ' This is set on every pick, and is True when any save
+                                        ' so far has succeeded.
+                                        anySaved = gBase.SaveAttachmentRow(attRows(0), True) OrElse anySaved
+                                        DocumentsAdded = anySaved
                                     End If
                                     attRows = Nothing
                                 End If
@@ -58,9 +60,9 @@ Partial Friend NotInheritable Class gBase
                         Next
                     End If
                 Else
-                    ' No category is passed here, unlike the branch below. A non-empty returned
+                    ' The category is passed here, as in the branch below. A non-empty returned
                     ' key ID counts as added.
-                    Dim keyID As String = gBase.AddAttachmentFromSourceTable("", "", parentKeyID, parentTable, "", "", recordParentTable, recordParentKeyID)
+                    Dim keyID As String = gBase.AddAttachmentFromSourceTable("", "", parentKeyID, parentTable, attachCustomCategory, "", recordParentTable, recordParentKeyID)
                     DocumentsAdded = keyID.Length > 0
                 End If
             Else
