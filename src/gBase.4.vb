@@ -540,6 +540,8 @@ Partial Friend NotInheritable Class gBase
                     End If
                 End If
                 ShowProgressBar("Restoring database to " & strSourcePath & "...")
+                ' When overwriting, all open app objects are closed before the current file is replaced.
+                If blnOverwriteExisting Then CloseAllAppObjects(True)
                 File.Copy(strDBToRestore, strSourcePath, True)
                 ShowProgressBar("Please wait...")
                 WaitASec(3)
@@ -547,8 +549,6 @@ Partial Friend NotInheritable Class gBase
                 Dim strMsg As String = "The database was successfully restored!" & vbCrLf & vbCrLf
                 If blnOverwriteExisting Then
                     strMsg &= "Your current database has been replaced."
-                    ' After the current file is replaced, all open app objects are closed.
-                    CloseAllAppObjects(True)
                 Else
                     strMsg &= "On the Main Menu, click 'Data Utilities >> Open Database' to select and open this database."
                 End If
@@ -599,6 +599,7 @@ Partial Friend NotInheritable Class gBase
                         intRecs = ReplicateDatabases(strCurrFile, strNewFile, True, "", True, arItems,
                                                      CurrentConnectionString, "", True, True)
                         If intRecs > 0 And strNewFile.Length > 0 Then
+                            blnSuccess = True
                             If MessageBox.Show("The database has been successfully converted as '" & strNewFile &
                                     "' (" & intRecs.ToString & " records transferred). " &
                                     "Do you want to connect to it now?", "Open Converted Database?",
