@@ -523,15 +523,15 @@ Partial Friend NotInheritable Class gBase
                                     Next
 
                                     'Now loop through the checklistbox and check those options in the lblValues() collection.
-                                    bkFirstSetIndex = 0
+                                    bkFirstSetIndex = -1
                                     For ii = 0 To fldCheckBox.Items.Count - 1
                                         'Does this item exist in the array?
                                         Dim isChecked As Boolean = lblValues.Contains(fldCheckBox.Items(ii).ToString)
                                         fldCheckBox.SetItemChecked(ii, isChecked)
-                                        If bkFirstSetIndex = 0 Then bkFirstSetIndex = ii
+                                        If isChecked AndAlso bkFirstSetIndex = -1 Then bkFirstSetIndex = ii
                                     Next
                                     fldCheckBox.Sorted = sorted
-                                    fldCheckBox.TopIndex = bkFirstSetIndex
+                                    fldCheckBox.TopIndex = Math.Max(0, bkFirstSetIndex)
 
                                     lblValues = Nothing
 
@@ -650,14 +650,14 @@ Partial Friend NotInheritable Class gBase
                     imgCtrl = Nothing
                 Next
             End If
-            'Turn screen updating back on.
-            fldCtrl.ResumeLayout()
 
         Catch ex As Exception
             ' Fields already filled before the exception keep their new values.
             resBol = False
             gLogs.WriteToLog(ex, True, "")
         Finally
+            'Turn screen updating back on.
+            fldCtrl.ResumeLayout()
             fldNameList = Nothing
             fldTypeList = Nothing
             fldFmtList = Nothing
