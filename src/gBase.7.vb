@@ -67,7 +67,7 @@ Partial Friend NotInheritable Class gBase
                             End If
                             ' Any non-empty entry in the required list marks the field as
                             ' required. The msgTxt check keeps the first message found.
-                            If msgTxt.Length = 0 And reqAry(tempCtr).Length > 0 And CLng(inputValue) = 0 Then
+                            If msgTxt.Length = 0 AndAlso reqAry(tempCtr).Length > 0 AndAlso CLng(inputValue) = 0 Then
                                 If promptUser Then
                                     msgTxt = "Please enter a number in the " & showLabel & " field."
                                     msgCaption = "Field Is Required"
@@ -82,16 +82,16 @@ Partial Friend NotInheritable Class gBase
                                 If promptUser Then
                                     msgTxt = inputValue.ToString & " Is Not a Number (" & showLabel & ")."
                                 Else
-                                    If mData.IsBigInt(CLng(inputValue)) Then
-                                        If promptUser Then
-                                            msgTxt = inputValue.ToString & " Is too large to be stored in an INT field (" & showLabel & ")."
-                                        Else
-                                            inputValue = 0
-                                        End If
-                                    End If
+                                    inputValue = 0
+                                End If
+                            ElseIf mData.IsBigInt(CLng(inputValue)) Then
+                                If promptUser Then
+                                    msgTxt = inputValue.ToString & " Is too large to be stored in an INT field (" & showLabel & ")."
+                                Else
+                                    inputValue = 0
                                 End If
                             End If
-                            If msgTxt.Length = 0 And reqAry(tempCtr).Length > 0 And CInt(inputValue) = 0 Then
+                            If msgTxt.Length = 0 AndAlso reqAry(tempCtr).Length > 0 AndAlso CInt(inputValue) = 0 Then
                                 If promptUser Then
                                     msgTxt = "Please enter a number in the " & showLabel & " field."
                                     msgCaption = "Field Is Required"
@@ -109,7 +109,7 @@ Partial Friend NotInheritable Class gBase
                                     inputValue = 0
                                 End If
                             End If
-                            If msgTxt.Length = 0 And reqAry(tempCtr).Length > 0 And CDbl(inputValue) = 0 Then
+                            If msgTxt.Length = 0 AndAlso reqAry(tempCtr).Length > 0 AndAlso CDbl(inputValue) = 0 Then
                                 If promptUser Then
                                     msgTxt = "Please enter a number in the " & showLabel & " field."
                                     msgCaption = "Field Is Required"
