@@ -195,7 +195,8 @@ Partial Friend NotInheritable Class gBase
                 ' IsInitialized while CurrentConnectionString points at connString. The object
                 ' is then closed, so nothing stays bound to the target connection once the
                 ' previous string is restored.
-                If IsObjectInitialized(wasInit, tbl) Then CloseAppObject(tbl)
+                IsObjectInitialized(wasInit, tbl)
+                CloseAppObject(tbl)
             Next
         Catch ex As Exception
             result = False
