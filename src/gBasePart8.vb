@@ -71,6 +71,7 @@ Partial Friend NotInheritable Class gBase
       End If
     Catch ex As Exception
       gLogs.WriteToLog(ex, False, "")
+      success = False
     Finally
       dRow = Nothing
     End Try
@@ -145,7 +146,7 @@ Partial Friend NotInheritable Class gBase
       If defaultValues Is Nothing Then
         ReDim defaultValues(fldName.GetUpperBound(0))
 
-        For i = 0 To fldCalc.GetUpperBound(0)
+        For i = 0 To fldName.GetUpperBound(0)
           defaultValue = "" 'reset
           Dim thisCalc As String = fldCalc(i).Trim
           If thisCalc.Length > 0 Then
