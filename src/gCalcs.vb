@@ -61,7 +61,7 @@ Friend NotInheritable Class gCalcs
   "@LEFT([fieldname], <length>)|@UPPER([fieldnames or value])|" &
   "@LOWER([fieldnames or value])|" &
   "@RIGHT([fieldname], <length>)|" &
-  "@FORMAT([field], dd-MMM-yyyy)|@FORMATNUMBER([field], 'n2')" &
+  "@FORMAT([field], dd-MMM-yyyy)|@FORMATNUMBER([field], 'n2')|" &
   "@MONTHSPAST([datefield])|" &
   "@YEARSPAST([datefield])|@MONTHSDIFF([datefield1], [datefield2])|" &
   "@WEEKDAY([datefield])|@NEXTDATE([datefield], [timePeriod], " &
@@ -172,7 +172,10 @@ Friend NotInheritable Class gCalcs
           '----------------------------------------
 
           'values placed into a query get their quotes doubled
-          Dim isQuery As Boolean = formulaField.Trim.TrimStart(CChar("@")).ToUpper.StartsWith("SELECT ")
+          Dim isQuery As Boolean = False
+          For Each formulaLine As String In formulaField.Replace(_fDelim, vbLf).Split(CChar(vbLf))
+            If formulaLine.Trim.TrimStart(CChar("@")).ToUpper.StartsWith("SELECT ") Then isQuery = True
+          Next
           Dim funValue As String = ReplaceFieldNamesWithValues(dRow, fldAry, fmtAry, formulaField, True, isQuery)
 
           'see if this is a combined formula containing @Var1 or like strings
@@ -280,6 +283,7 @@ Friend NotInheritable Class gCalcs
       dRow.EndEdit()
 
     Catch ex As Exception
+      If dRow IsNot Nothing Then dRow.EndEdit()
       mData.WriteErrorLog("CalculateFormulas:" & vbCrLf & ex.Message, ex.ToString, False)
     End Try
 
@@ -509,8 +513,12 @@ Friend NotInheritable Class gCalcs
                 Case Else
                   'remove formatting tags from comment
                   Dim newRtf As New RichTextBox
-                  newRtf.Rtf = formula
-                  results = newRtf.Text
+                  Try
+                    newRtf.Rtf = formula
+                    results = newRtf.Text
+                  Finally
+                    newRtf.Dispose()
+                  End Try
                   'insert commas at the end of each line
                   results = results.Replace(vbLf, ", ")
                   'remove comma after various punctuation
@@ -1069,7 +1077,7 @@ Friend NotInheritable Class gCalcs
               End If
 
 
-            Case formula.ToUpper.Contains("@MONTHENDDATE")
+            Case formula.ToUpper.Contains("@MONTHENDDATE") And formula.Contains(",")
               'returns the full date of the end of the named month
               'in the named year.
               workArea = "@MONTHENDDATE("
@@ -1239,10 +1247,12 @@ Friend NotInheritable Class gCalcs
                 todayDate = CDate(workArea)
                 Dim theMonth As Integer = todayDate.Month
 
-                If theDay >= 16 Then
+                If theDay < 16 Then
                   If theMonth = 1 Then
                     theMonth = 12
                     theYear -= 1
+                  Else
+                    theMonth -= 1
                   End If
                 End If
                 'each month has a different last day.
@@ -1327,7 +1337,7 @@ Friend NotInheritable Class gCalcs
                     Dim dayDate As Date = CDate(firstdate)
                     Do Until dayDate > CDate(seconddate)
                       'get name of weekday for current date, test against workdays
-                      Dim weekDayName As String = Microsoft.VisualBasic.DateAndTime.WeekdayName(Weekday(dayDate), False, FirstDayOfWeek.System)
+                      Dim weekDayName As String = Microsoft.VisualBasic.DateAndTime.WeekdayName(Weekday(dayDate), False, FirstDayOfWeek.Sunday)
                       If workdays.Contains(weekDayName.ToUpper) Then
                         workdayCtr += 1
                       End If
@@ -2210,9 +2220,7 @@ Friend NotInheritable Class gCalcs
     Dim x As Integer = 0
     Dim result As Double = 1
     Try
-      For x = 1 To CInt(value2)
-        result *= value1
-      Next
+      result = Math.Pow(value1, value2)
     Catch ex As Exception
       mData.WriteToLog(ex, True, "")
     End Try
@@ -2327,7 +2335,7 @@ Friend NotInheritable Class gCalcs
                       If IsDate(value) Then
                         value = CDate(value).ToShortTimeString
                       End If
-                    ElseIf IsNumeric(value) Then
+                    ElseIf IsNumeric(value) AndAlso Not value.Contains(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator) Then
                       value = CLng(value).ToString
                       If value.Length < fldLen Then
                         value = value.PadLeft(fldLen, CChar("0"))
@@ -2856,7 +2864,7 @@ Friend NotInheritable Class gCalcs
             workArea = formula.Substring("@LEFTUNDERSCORE(".Length)
             workArea = workArea.TrimEnd(CChar(")"))
 
-            result = workArea.Substring(0, workArea.IndexOf("_"))
+            result = workArea
             If workArea.Contains("_") Then
               result = workArea.Substring(0, workArea.IndexOf("_"))
             Else
@@ -2932,7 +2940,7 @@ Friend NotInheritable Class gCalcs
             End If
 
 
-          Case formula.ToUpper.StartsWith("@RIGHTSPACE")
+          Case formula.ToUpper.StartsWith("@RIGHTSPACE(")
             'the symbol is treated as the delineator before the
             'value to be returned.
             workArea = formula.Substring("@RIGHTSPACE(".Length)
@@ -3028,6 +3036,8 @@ Friend NotInheritable Class gCalcs
                 formula = fldValues(1).Trim
                 If fldValues(0).Length > CInt(formula) Then
                   result = fldValues(0).Substring(fldValues(0).Length - CInt(formula))
+                Else
+                  result = fldValues(0)
                 End If
               End If
             Else
