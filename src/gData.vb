@@ -14,8 +14,8 @@ Friend NotInheritable Class gData
   ''' </summary>
   Private Shared _keyFld As String = FLD_KEYID
   ''' <summary>
-  ''' Tables already indexed in this process. Names are added only after a successful index and are
-  ''' never removed here.
+  ''' Tables already indexed in this process, each kept with its connection string. Entries are
+  ''' added only after a successful index and are never removed here.
   ''' </summary>
   Private Shared _indexedTables As New List(Of String)
 
@@ -340,13 +340,13 @@ GetOut:
           End If
         Next
 
-        ' next, assign view to table and remove any duplicate records remaining in the base table
-        For ndx = dataTbl.Rows.Count - 1 To 0 Step -1
+        ' next, assign view to table and remove any duplicate records remaining in the filtered view
+        For ndx = dv.Count - 1 To 0 Step -1
           ' Values are compared through ToString, so a null and an empty string count as the same
           ' value.
-          Dim distinctValue As String = dataTbl.Rows(ndx)(distinctField).ToString
+          Dim distinctValue As String = dv(ndx)(distinctField).ToString
           If distinctTbl.Contains(distinctValue) Then
-            dataTbl.Rows.RemoveAt(ndx)
+            dv.Delete(ndx)
           Else
             distinctTbl.Add(distinctValue)
           End If
@@ -368,18 +368,20 @@ GetOut:
           For ndx = 0 To selAry.GetUpperBound(0)
             If selAry(ndx).ToUpper.Contains(" AS ") Then
 
-              If selAry(ndx).Contains(" FROM ") Then
+              If selAry(ndx).ToUpper.Contains(" FROM ") Then
                 ' trim everything after " from "
-                selNdx = selAry(ndx).IndexOf(" FROM ")
+                selNdx = selAry(ndx).ToUpper.IndexOf(" FROM ")
                 selAry(ndx) = selAry(ndx).Substring(0, selNdx).Trim
               End If
 
               ' this part of the split contains an alias field, 
               ' so copy data from the original column into this alias column 
-              selNdx = selAry(ndx).IndexOf(" AS ") + 4
+              selNdx = selAry(ndx).ToUpper.IndexOf(" AS ") + 4
               Dim aliasField As String = selAry(ndx).Substring(selNdx).Trim
-              Dim oldField As String = selAry(ndx).Replace(" AS " & aliasField, "").Trim
+              Dim oldField As String = selAry(ndx).Substring(0, selNdx - 4).Trim
+              If oldField.ToUpper.StartsWith("SELECT ") Then oldField = oldField.Substring(7).Trim
               If oldField.EndsWith(",") Then oldField = oldField.TrimEnd(",").Trim
+              oldField = oldField.TrimStart("[").TrimEnd("]")
 
               ' ensure data type matches type of incoming string 
               Dim usingLiteral As Boolean = False
@@ -512,7 +514,7 @@ GetOut:
               Else
                 msg = "The query ran without errors, but found no data."
               End If
-            Else
+            ElseIf msg.Length = 0 Then
               msg = "This query has been successfully verified."
               title = "Query Is Valid"
             End If
@@ -767,7 +769,7 @@ GetOut:
 
     Try
       ' Step 1: Ignore code if table was already validated and indexed
-      If _indexedTables.Contains(tableName) Then
+      If _indexedTables.Contains(databaseConnStr & "|" & tableName) Then
         tableExists = True
         GoTo GetOut
       End If
@@ -792,8 +794,8 @@ GetOut:
 
         ' Step 2: keep track in master list
         If tableExists Then
-          If _indexedTables.Contains(tableName) = False Then
-            _indexedTables.Add(tableName)
+          If _indexedTables.Contains(databaseConnStr & "|" & tableName) = False Then
+            _indexedTables.Add(databaseConnStr & "|" & tableName)
           End If
         End If
       End If
@@ -1108,7 +1110,7 @@ GetOut:
           If updateQry.StartsWith("DELETE FROM ") Then
             Dim tbl As String = updateQry.Substring("DELETE FROM ".Length).Trim
             ' The table name ends at the first space after "DELETE FROM ".
-            tbl = tbl.Substring(0, tbl.IndexOf(" ")).Trim
+            If tbl.Contains(" ") Then tbl = tbl.Substring(0, tbl.IndexOf(" ")).Trim
 
             ' With no WHERE the whole BDF table is deleted, and success is reported as 1, not as a
             ' row count.
