@@ -275,7 +275,7 @@ Friend NotInheritable Class gDataAccess
                     aFieldCommands = aFieldCommands.Trim
                     aFieldCommands = aFieldCommands.TrimEnd(",")
 
-                    sqlCommand &= aFieldCommands & ");"
+                    sqlCommand = (sqlCommand & aFieldCommands).Trim.TrimEnd(",") & ");"
                     records = gDataOLEDB.ExecuteSchemaUpdateQuery(connectionString, sqlCommand, True)
                     bPrimaryKeyAdded = True
                     ' A newly created table holds exactly the listed columns, so the
@@ -438,7 +438,7 @@ Friend NotInheritable Class gDataAccess
         Dim bOK As Boolean = False
         ' Any ".xls" in the connection string, including .xlsx, selects the Excel sheet-name
         ' rules.
-        Dim isExcelSheet As Boolean = connString.ToLower.Contains(".xls")
+        Dim isExcelSheet As Boolean = connString IsNot Nothing AndAlso connString.ToLower.Contains(".xls")
         Dim dt As DataTable = Nothing
         Dim aryIndex As Integer = 0
         Try
