@@ -504,7 +504,7 @@ Friend NotInheritable Class gDataBDF
     Friend Shared Function BDFCopyDatabase(ByVal newPath As String) As Boolean
         '   currently only copies one level deep
         Dim success As Boolean = False
-        Dim oldPath As String = CurrentDatabase
+        Dim oldPath As String = BDFCreateConnectionString(CurrentDatabase, False, False, False, False)
         Dim dirUpdateCnt As Integer = 0
         Dim fileUpdateCnt As Integer = 0
         Dim allFiles() As String = Nothing
@@ -721,10 +721,10 @@ Friend NotInheritable Class gDataBDF
     Friend Shared Function BDFReadTableNames(ByVal databaseConnStr As String) As ArrayList
         Dim success As New ArrayList
         Try
-            ' A .bdf path is cut back to its containing folder, keeping the final backslash.
+            ' A .bdf path is turned into the "_Data\" folder beside it.
             If databaseConnStr.ToLower.EndsWith(BDF_EXT.ToLower) Then
                 ' converts DB File to DB Folder
-                databaseConnStr = databaseConnStr.Substring(0, databaseConnStr.LastIndexOf("\") + 1)
+                databaseConnStr = databaseConnStr.Substring(0, databaseConnStr.LastIndexOf("\") + 1) & BDF_DATAFLDR
             End If
 
             If Directory.Exists(databaseConnStr) Then
@@ -754,7 +754,7 @@ Friend NotInheritable Class gDataBDF
 
         Try
             If databaseConnStr.ToLower.EndsWith(BDF_EXT.ToLower) Then
-                databaseConnStr = databaseConnStr.Substring(0, databaseConnStr.LastIndexOf("\") + 1)
+                databaseConnStr = databaseConnStr.Substring(0, databaseConnStr.LastIndexOf("\") + 1) & BDF_DATAFLDR
                 tablePath = databaseConnStr & tableName & "\"
             End If
 
@@ -896,11 +896,11 @@ Friend NotInheritable Class gDataBDF
 
         Try
             If tableName.Length > 0 Then
-                ' A .bdf path is cut back to its containing folder, keeping the final backslash.
-                ' "C:\Inv\stock.bdf" becomes "C:\Inv\", so tablePath becomes "C:\Inv\Items\".
+                ' A .bdf path is turned into the "_Data\" folder beside it.
+                ' "C:\Inv\stock.bdf" becomes "C:\Inv\_Data\", so tablePath becomes "C:\Inv\_Data\Items\".
                 If databasePath.ToLower.EndsWith(BDF_EXT.ToLower) Then
                     ' converts DB File to DB Folder
-                    databasePath = databasePath.Substring(0, databasePath.LastIndexOf("\") + 1)
+                    databasePath = databasePath.Substring(0, databasePath.LastIndexOf("\") + 1) & BDF_DATAFLDR
                 End If
                 tablePath = databasePath & tableName & "\"
 
@@ -1210,6 +1210,9 @@ Friend NotInheritable Class gDataBDF
                                 Dim imgBinary() As Byte = CType(dRow(fldName), Byte())
                                 File.WriteAllBytes(imgFilePath, imgBinary)
                                 imgBinary = Nothing
+                            Else
+                                Dim oldImgPath As String = folderPath & rKey & fldName & BDF_ATT_EXT
+                                If File.Exists(oldImgPath) Then File.Delete(oldImgPath)
                             End If
                             ' For a null image the line is written as "Photo=" with an empty path.
                             ' On read the attachment is found by its file name, not by this value.
@@ -1222,8 +1225,8 @@ Friend NotInheritable Class gDataBDF
                                 Dim fldVal As String = dRow(fldName).ToString
                                 ' Each field must stay on one line of the record file, so CR+LF
                                 ' pairs are swapped for the placeholder here and restored on read.
-                                ' Only the CR+LF pair is replaced.
-                                fldVal = fldVal.Replace(vbNewLine, BDF_CR_PLACEHLDR)
+                                ' Bare CR or LF characters are replaced too and read back as CR+LF.
+                                fldVal = fldVal.Replace(vbNewLine, BDF_CR_PLACEHLDR).Replace(vbLf, BDF_CR_PLACEHLDR).Replace(vbCr, BDF_CR_PLACEHLDR)
                                 objArray(j) = fldName & "=" & fldVal
                             End If
                     End Select
@@ -1323,6 +1326,8 @@ Friend NotInheritable Class gDataBDF
                                                 End If
                                             End If
                                             imgBinary = Nothing
+                                        ElseIf File.Exists(filePath & recID & fldName & BDF_ATT_EXT) Then
+                                            File.Delete(filePath & recID & fldName & BDF_ATT_EXT)
                                         End If
                                         objArray(j) = fldName & "=" & imgFilePath
                                     Else
@@ -1332,7 +1337,7 @@ Friend NotInheritable Class gDataBDF
                                             fldVal = fldName & "=" & BDF_NULL_VAL
                                         Else
                                             fldVal = dRow(fldName).ToString
-                                            fldVal = fldVal.Replace(vbNewLine, BDF_CR_PLACEHLDR)
+                                            fldVal = fldVal.Replace(vbNewLine, BDF_CR_PLACEHLDR).Replace(vbLf, BDF_CR_PLACEHLDR).Replace(vbCr, BDF_CR_PLACEHLDR)
                                             fldVal = fldName & "=" & fldVal
                                         End If
                                         objArray(j) = fldVal
@@ -1411,10 +1416,18 @@ Friend NotInheritable Class gDataBDF
 
             ' Every match is collected before anything is deleted, so the read is not affected by
             ' its own deletions.
+            Dim fldArr(,) As Object = Nothing
+            If filesToDelete.Count > 0 Then fldArr = CType(BDFReadFieldNames(databasePath, tableName), Object(,))
             For i = 0 To filesToDelete.Count - 1
                 Dim tempStr As String = filesToDelete(i).ToString
                 File.Delete(tempStr)
                 iResult += 1
+                If fldArr IsNot Nothing Then
+                    For k As Integer = 0 To fldArr.GetUpperBound(0)
+                        Dim attPath As String = tempStr & fldArr(k, 1).ToString & BDF_ATT_EXT
+                        If File.Exists(attPath) Then File.Delete(attPath)
+                    Next
+                End If
             Next
 
         Catch ex As Exception
@@ -1517,7 +1530,7 @@ Friend NotInheritable Class gDataBDF
                 tempTable = New DataTable
                 tempTable.TableName = tableName
 
-                Call AppendFieldsToTable(tempTable, flds, typs, tableName, "", False)
+                Call AppendFieldsToTable(tempTable, flds, typs, tableName, "", isXMLTable)
             End If
 
         Catch ex As Exception
