@@ -8,7 +8,7 @@ Friend Class gDataOLEDB
 #Region "DATA CONNECTION PROCEDURES"
     ''' <summary>
     ''' A non-empty string opens a new shared connection. An empty string closes and releases it.
-    ''' Errors are only logged, and a Nothing string ends up in the Catch.
+    ''' Errors are logged, a connection left closed is released, and a Nothing string ends up in the Catch.
     ''' </summary>
     Friend Shared Sub DBConnectionBatchCreate(ByVal connString As String)
         Try
@@ -25,6 +25,10 @@ Friend Class gDataOLEDB
                 End If
             End If
         Catch ex As Exception
+            If Not _batchDBConnection Is Nothing AndAlso _batchDBConnection.State = ConnectionState.Closed Then
+                _batchDBConnection.Dispose()
+                _batchDBConnection = Nothing
+            End If
             gLogs.WriteToLog(ex, False, "")
         End Try
     End Sub
@@ -94,8 +98,10 @@ Friend Class gDataOLEDB
     Private Shared Sub ReTryConnection(ByRef dbConnection As OleDb.OleDbConnection)
         On Error Resume Next
         If Not dbConnection.State = ConnectionState.Closed Then dbConnection.Close()
+        Dim oldConnection As OleDb.OleDbConnection = dbConnection
         dbConnection = Nothing
-        dbConnection = New OleDb.OleDbConnection
+        dbConnection = CType(CType(oldConnection, ICloneable).Clone(), OleDb.OleDbConnection)
+        oldConnection.Dispose()
         dbConnection.Open()
     End Sub
 
@@ -236,6 +242,7 @@ Friend Class gDataOLEDB
                 End If
             Else
                 countTotal = -1
+                SingleRecordFailures = 0
                 WriteToLog(ex, showMessages, "")
             End If
         Finally
@@ -290,7 +297,7 @@ Friend Class gDataOLEDB
                     'HERE MUST DELETE THE COLUMNS FROM IMPORT THAT DO NOT EXIST.
                     '   FOR THE MAXIMUM IMPORT VALUES, DELETE EACH COLUMN NOT CONTAINED IN THE FIELD LIST.
                     For fldCount = thisTbl.Columns.Count - 1 To 0 Step -1
-                        If fldList.Contains(thisTbl.Columns(fldCount).ColumnName) Then
+                        If fldList.Contains(thisTbl.Columns(fldCount).ColumnName, StringComparer.OrdinalIgnoreCase) Then
                         Else
                             thisTbl.Columns.RemoveAt(fldCount)
                         End If
