@@ -111,6 +111,10 @@ Friend NotInheritable Class gDataSQL
                 End If
             End If
         Catch ex As Exception
+            If _batchDBConnection IsNot Nothing AndAlso _batchDBConnection.State = ConnectionState.Closed Then
+                _batchDBConnection.Dispose()
+                _batchDBConnection = Nothing
+            End If
             gLogs.WriteToLog(ex, False, "")
         End Try
     End Sub
@@ -257,6 +261,15 @@ Friend NotInheritable Class gDataSQL
                         If SP_DISTINCTFIELD = StoredProcList(I) Then SP_DISTINCTFIELD = ""
                     End If
                 Next
+            Else
+                ValidateGlobalStoredProcs = False                                   'stored procs were not created, set SP_ to empty
+                SP_READBYTBL = ""
+                SP_SUMFIELDVALUE = ""
+                SP_AVGFIELDVALUE = ""
+                SP_CNTFIELDVALUE = ""
+                SP_MINFIELDVALUE = ""
+                SP_MAXFIELDVALUE = ""
+                SP_DISTINCTFIELD = ""
             End If
 
         Catch ex As Exception
@@ -305,6 +318,8 @@ Friend NotInheritable Class gDataSQL
                             If SP_READNAVIGATOR = StoredProcList(I) Then SP_READNAVIGATOR = ""
                         End If
                     Next
+                Else
+                    ValidateTableStoredProcs = False
                 End If
             End If
 
@@ -430,7 +445,7 @@ Friend NotInheritable Class gDataSQL
                         If Not ExecuteCommandText(myCommand) Then
                             storedProcList(count) = ""                                  'didn't create, clear so it's not set as user option
                         Else
-                            If storedProcList(count).ToString = SP_READNAVIGATOR Then SP_READNAVIGATOR = storedProcText     'make sure to set it for later use
+                            If storedProcName.StartsWith(gData.SP_READNAVIGATOR_NAME & "_") Then SP_READNAVIGATOR = storedProcName     'make sure to set it for later use
                         End If
                         myCommand.Dispose()
                     End If
@@ -680,8 +695,10 @@ Friend NotInheritable Class gDataSQL
                     Dim customMsg As String = "Unable to connect to this new SQL database called '" & databaseName & "'. Please verify that you have the correct SQL Role Name and Password setup on the server, and that you are using those values when creating this database."
                     mData.WriteToLog(Nothing, showMessages, customMsg)
                 Else
-                    Dim validateProcs As Boolean = ValidateGlobalStoredProcs(connString, True)
-                    If Not ValidateGlobalStoredProcs(connString, True) Then gLogs.WriteErrorLog("Unable to create Global Stored Procedures in " & databaseName & ".", "Unknown Error", showMessages)
+                    Dim dbConnBuilder As New OleDbConnectionStringBuilder(connString)
+                    dbConnBuilder("Initial Catalog") = databaseName
+                    Dim validateProcs As Boolean = ValidateGlobalStoredProcs(dbConnBuilder.ConnectionString, True)
+                    If Not validateProcs Then gLogs.WriteErrorLog("Unable to create Global Stored Procedures in " & databaseName & ".", "Unknown Error", showMessages)
                 End If
             End If
 
@@ -791,7 +808,7 @@ Friend NotInheritable Class gDataSQL
                 If conn IsNot Nothing Then
                     iName = fieldName & "_IDX"
 
-                    updateSQL = "DROP INDEX IF EXISTS " & iName & ";"
+                    updateSQL = "DROP INDEX IF EXISTS " & iName & " ON " & tableName & ";"
                     Dim updateCmd As New OleDbCommand(updateSQL, conn)
                     If ExecuteCommandText(updateCmd) Then
                         updateCmd.Dispose()
@@ -881,7 +898,7 @@ Friend NotInheritable Class gDataSQL
 
                     mySQL = mySQL.Trim
                     mySQL = mySQL.TrimEnd(","c)
-                    updateSQL &= mySQL & ");"
+                    updateSQL = (updateSQL & mySQL).Trim.TrimEnd(","c) & ");"
 
                     result = gDataOLEDB.ExecuteSchemaUpdateQuery(connectionString, updateSQL, True)
                     ValidateTable = (result = 0)
@@ -922,10 +939,10 @@ Friend NotInheritable Class gDataSQL
                         fieldCommandText = FieldCommandTextForSQL(typAry(i), lenAry(i))
                         updateSQL = "ALTER TABLE " & tableName & " ADD " & fldAry(i) & " " & fieldCommandText
                         result = gDataOLEDB.ExecuteSchemaUpdateQuery(connectionString, updateSQL, True)
-                        ValidateTable = (result = 0)
+                        ValidateTable = ValidateTable AndAlso (result = 0)
 
                         'add default value for nored field in records with nothing in that field
-                        If ValidateTable Then
+                        If result = 0 Then
                             If Not isNewTable Then
                                 Dim f As Integer = 0
                                 For f = 0 To 15
