@@ -405,7 +405,7 @@ Friend NotInheritable Class gDataSQLite
                 fldTypesAry(i) = TranslateDataTypeToSQL(fldTypesAry(i))
             Next
 
-            ' TableExists matches the name exactly, including case.
+            ' TableExists matches the name ignoring case.
             tblExists = TableExists(connectionString, tableName)
 
             'Add 
@@ -430,7 +430,7 @@ Friend NotInheritable Class gDataSQLite
                         'Trim end of string (which should be comma space):
                         addQryParam = addQryParam.Trim
                         addQryParam = addQryParam.TrimEnd(",")
-                        addQry = addQry & addQryParam & ");"
+                        addQry = (addQry & addQryParam).Trim.TrimEnd(",") & ");"
                         addTableCnt = ExecuteSchemaUpdateQuery(connectionString, addQry)
 
                         ' 0 means success. ExecuteSchemaUpdateQuery reports -1 as 0 on Version=3
@@ -476,11 +476,10 @@ Friend NotInheritable Class gDataSQLite
                             addFieldDefn = FieldCommandTextForSQLite(fldTypesAry(i), fldLengthsAry(i))
                             addQry = "ALTER TABLE " & tableName & " ADD " & fldNamesAry(i) & " " & addFieldDefn & ";"
                             addTableCnt = ExecuteSchemaUpdateQuery(connectionString, addQry)
-                            ' retVal is overwritten for each added column, so it reflects the last
-                            ' ALTER run.
-                            retVal = addTableCnt = 0  'Table added (0)
+                            ' retVal stays False once any ALTER run has failed.
+                            retVal = retVal AndAlso addTableCnt = 0  'Table added (0)
 
-                            If retVal Then
+                            If addTableCnt = 0 Then
                                 ''If table already exists, we'll update all records with a default value.
                                 If tableMissing = False Then
                                     ' Fills the new column in 16 passes, one for each leading
@@ -618,9 +617,9 @@ Friend NotInheritable Class gDataSQLite
 
         Try
             tablesList = TablesReadNames(connString)
-            ' ArrayList.Contains compares strings exactly, including case. A Nothing list throws,
+            ' Names are compared ignoring case, as SQLite does. A Nothing list throws,
             ' and that is reported as False.
-            isExists = tablesList.Contains(tableName)
+            isExists = tablesList.Cast(Of String)().Any(Function(t) String.Equals(t, tableName, StringComparison.OrdinalIgnoreCase))
 
         Catch ex As Exception
             WriteToLog(ex, False, "")
@@ -986,7 +985,7 @@ Friend NotInheritable Class gDataSQLite
         Catch ex As Exception
             ' On failure the whole save is retried by calling itself while the Static counter is 0
             ' or 1, so there are at most two retries; after that -1 is returned. The counter is
-            ' shared by all calls and returns to 0 only when a retry reports 0 or more.
+            ' shared by all calls and returns to 0 when a retry reports 0 or more or all retries fail.
             If loginAttempts <= 1 Then
                 WriteToLog(ex, False, "")
                 loginAttempts += 1
@@ -995,6 +994,7 @@ Friend NotInheritable Class gDataSQLite
                 If recsAffected > -1 Then loginAttempts = 0
             Else
                 recsAffected = -1 'an error occurred.
+                loginAttempts = 0
                 WriteToLog(ex, showMessages, "")
             End If
 
@@ -1054,10 +1054,10 @@ Friend NotInheritable Class gDataSQLite
                         End If
                     Next
                     ' Columns not in the list are removed from the caller's own DataTable. This
-                    ' match needs the exact case of the name. Walking backwards keeps RemoveAt
+                    ' match ignores the case of the name. Walking backwards keeps RemoveAt
                     ' from shifting columns not yet checked.
                     For i = thisTbl.Columns.Count - 1 To 0 Step -1
-                        If fldnameAry.Contains(thisTbl.Columns(i).ColumnName) = False Then
+                        If fldnameAry.Contains(thisTbl.Columns(i).ColumnName, StringComparer.OrdinalIgnoreCase) = False Then
                             thisTbl.Columns.RemoveAt(i)
                         End If
                     Next
@@ -1107,10 +1107,9 @@ Friend NotInheritable Class gDataSQLite
                         If cmdTxt.Length = 0 Then
                             recsAffected += 1
                         Else
-                            ' keyFldName and navFldName must name columns of the table. Otherwise
-                            ' this lookup throws, and the outer Catch ends the save with the rows
-                            ' counted so far.
-                            Dim cmdErrorInfo As String = "IDX: " & currRec.ToString & "; KEY: " & dRow(keyFldName).ToString & "; ID: " & dRow(navFldName).ToString & vbCrLf
+                            ' A keyFldName or navFldName that is not a column of the table is
+                            ' logged as an empty value.
+                            Dim cmdErrorInfo As String = "IDX: " & currRec.ToString & "; KEY: " & If(thisTbl.Columns.Contains(keyFldName), dRow(keyFldName).ToString, "") & "; ID: " & If(thisTbl.Columns.Contains(navFldName), dRow(navFldName).ToString, "") & vbCrLf
                             cmdTxt = cmdErrorInfo & cmdTxt
                             WriteErrorLog(cmdTxt, "SaveDataTable Failed.", False)
                         End If
