@@ -148,13 +148,13 @@ Friend NotInheritable Class gDialogs
             If filePath.Length > 0 Then
                 ' The key is the text after the last dot. For "C:\Data\stock.csv" the variable is
                 ' "lastpathopen-csv". With several files selected, the key comes from the last
-                ' file and the stored value is the whole "|"-joined string. A path with no dot
+                ' file and the stored value is that last file's path. A path with no dot
                 ' uses the whole path as the key.
                 ext = filePath.Substring(filePath.LastIndexOf(".") + 1)
                 ' With no target given, SetEnvironmentVariable writes only to the current process.
                 ' These remembered paths therefore last only until the program exits.
                 ' ShowSaveDialog reads them back through the same "lastpath..." names.
-                Environment.SetEnvironmentVariable("lastpathopen-" & ext, filePath)
+                Environment.SetEnvironmentVariable("lastpathopen-" & ext, filePath.Substring(filePath.LastIndexOf("|") + 1))
             End If
         Catch ex As Exception
             filePath = ""
@@ -259,12 +259,12 @@ Friend NotInheritable Class gDialogs
             End If
         Else
             ' Without a path or default type, the extension comes from the first entry of the
-            ' list, with only the dots removed. For example, "*.mdb|*.accdb" gives "*mdb". A
+            ' list, with the dots and asterisks removed. For example, "*.mdb|*.accdb" gives "mdb". A
             ' single "csv" stays "csv".
             If defaultSaveAsTypeExt.Length = 0 Then
                 ext = fileExtensions
                 If fileExtensions.Contains("|") Then ext = fileExtensions.Substring(0, fileExtensions.IndexOf("|"c))
-                ext = ext.Replace(".", "")
+                ext = ext.Replace(".", "").Replace("*", "")
             Else
                 ext = defaultSaveAsTypeExt
             End If
@@ -293,10 +293,10 @@ Friend NotInheritable Class gDialogs
                 ' characters, so FilterIndex is changed only for lists of three or more entries.
                 ' The first entry that contains ext wins.
                 If Not fileExtensions.IndexOf("|") = fileExtensions.LastIndexOf("|") Then
-                    split = fileExtensions.Split("|"c)
+                    split = .Filter.Split("|"c)
                     For extIdx = 0 To split.GetUpperBound(0)
                         If split(extIdx).Contains(ext) Then
-                            .FilterIndex = extIdx
+                            .FilterIndex = extIdx \ 2 + 1
                             Exit For
                         End If
                     Next
@@ -308,7 +308,7 @@ Friend NotInheritable Class gDialogs
 
             If saveFilePath.Length > 0 Then
                 'save the directory for quick access
-                ext = Right(saveFilePath, 3)
+                ext = saveFilePath.Substring(saveFilePath.LastIndexOf(".") + 1)
                 Environment.SetEnvironmentVariable("lastpathsave-" & ext, saveFilePath)
             End If
         Catch ex As Exception
@@ -602,7 +602,7 @@ Friend NotInheritable Class gDialogs
         Catch ex As Exception
             gLogs.WriteToLog(ex, True, "")
         Finally
-            pdlg = Nothing
+            pdlg.Dispose()
         End Try
 
         Return ret
@@ -1054,7 +1054,7 @@ Friend NotInheritable Class gDialogs
         Try
             selList = dlg.ShowCheckListBox(listItems, selectedItems, prompt, returnOrigListOnCancel, useScriptFont, showColorButton)
         Catch ex As Exception
-            selList.Clear()
+            selList = New ArrayList
             gLogs.WriteErrorLog("ShowCheckListBox" & vbCrLf & ex.Message, ex.ToString, True)
         Finally
             dlg = Nothing
@@ -1090,7 +1090,7 @@ Friend NotInheritable Class gDialogs
         Try
             selList = dlg.ShowCheckListBox(listAry, selectedItems, prompt, returnOrigListOnCancel, useScriptFont, showColorButton)
         Catch ex As Exception
-            selList.Clear()
+            selList = New ArrayList
             gLogs.WriteErrorLog("ShowCheckListBox" & vbCrLf & ex.Message, ex.ToString, True)
         Finally
             dlg = Nothing
@@ -1504,7 +1504,7 @@ Friend NotInheritable Class gDialogs
         Try
             newVal = dlg.ShowListGrid(listTbl, selectedItem, prompt, sortList, columnIdx)
         Catch ex As Exception
-            newVal = False
+            newVal = ""
             gLogs.WriteErrorLog("ShowListGrid Failed:" & vbCrLf & ex.Message, ex.ToString, True)
         Finally
             dlg = Nothing
@@ -1535,7 +1535,7 @@ Friend NotInheritable Class gDialogs
         Try
             newVal = dlg.ShowListGrid(thisList, selectedItem, prompt, sortList)
         Catch ex As Exception
-            newVal = False
+            newVal = ""
             gLogs.WriteErrorLog("ShowListGrid Failed:" & vbCrLf & ex.Message, ex.ToString, True)
         Finally
             dlg = Nothing
@@ -1570,7 +1570,7 @@ Friend NotInheritable Class gDialogs
         Try
             newVal = dlg.ShowListGrid(listItems, selectedItem, prompt, sortList)
         Catch ex As Exception
-            newVal = False
+            newVal = ""
             gLogs.WriteErrorLog("ShowListGrid Failed:" & vbCrLf & ex.Message, ex.ToString, True)
         Finally
             dlg = Nothing
