@@ -240,9 +240,9 @@ Friend NotInheritable Class gExport
             If showMessages Then
                exportPath = gDialogs.ShowSaveDialog("Save Data As Comma-Separated-Values File...", ext, "", "", True, "")
             Else
-               ' Without prompting, this call always asks for a .txt name in the documents
-               ' folder.
-               exportPath = CreateTempCSVFile(True)
+               ' Without prompting, this call asks for a name with the chosen extension in the
+               ' documents folder.
+               exportPath = CreateTempCSVFile(saveAsTextFile)
             End If
          End If
 
