@@ -47,6 +47,10 @@ Friend NotInheritable Class gFileZip
             gLogs.WriteToLog(ex, True, "CompressFile:" & vbNewLine & "FILE: " & filePath & vbNewLine & "TARGET: " & targetFilePath & vbNewLine & ex.Message & vbNewLine & ex.ToString)
         Finally
             Cursor.Current = Cursors.Default
+            Try
+                If tempDir.EndsWith(ID.Substring(0, 10) & "\") AndAlso Directory.Exists(tempDir) Then Directory.Delete(tempDir, True)
+            Catch
+            End Try
         End Try
         Return successful
     End Function
@@ -89,6 +93,10 @@ Friend NotInheritable Class gFileZip
             gLogs.WriteToLog(ex, True, "UncompressFile:" & vbNewLine & "ZIPFILE: " & sourceZipFile & vbNewLine & "TARGET: " & targetFilePath & vbNewLine & ex.Message & vbNewLine & ex.ToString)
         Finally
             Cursor.Current = Cursors.Default
+            Try
+                If Directory.Exists(tempDir) Then Directory.Delete(tempDir, True)
+            Catch
+            End Try
         End Try
         Return successful
     End Function
