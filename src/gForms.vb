@@ -91,8 +91,8 @@ Friend NotInheritable Class gForms
                     If IsNumeric(istr) Then top = CInt(istr)
                 Else
                     ' With no stored value the form is centred vertically. For example, (1040 -
-                    ' 600) / 2 = 220. This uses the working area's height, not its origin.
-                    top = (workRec.Height - height) / 2
+                    ' 600) / 2 = 220, offset by the working area's origin.
+                    top = workRec.Top + (workRec.Height - height) / 2
                 End If
                 istr = gPrefs.UserPrefRead(fname, "Left", False)
                 If istr.Length > 0 Then
@@ -101,11 +101,15 @@ Friend NotInheritable Class gForms
                         If CInt(istr) >= 0 Then
                             left = CInt(istr)
                         Else
-                            left = (workRec.Width - width) / 2
+                            left = workRec.Left + (workRec.Width - width) / 2
                         End If
                     End If
                 Else
-                    left = (workRec.Width - width) / 2
+                    left = workRec.Left + (workRec.Width - width) / 2
+                End If
+                If Not Screen.FromPoint(New Point(left, top)).WorkingArea.Contains(left, top) Then
+                    top = workRec.Top + (workRec.Height - height) / 2
+                    left = workRec.Left + (workRec.Width - width) / 2
                 End If
                 fDlg.Location = New Point(left, top)
             End If
@@ -133,6 +137,7 @@ Friend NotInheritable Class gForms
             If showMe Then fDlg.Show()
         Catch ex As Exception
             gLogs.WriteToLog(ex, False, "")
+            If showMe AndAlso Not fDlg.Visible Then fDlg.Show()
         End Try
     End Sub
 
@@ -140,9 +145,9 @@ Friend NotInheritable Class gForms
         Dim fname As String = fDlg.Name
         Try
             If altKey.Length > 0 Then fname = altKey
-            ' Top is always saved, but Left only when above 0, so a Left of 0 or less keeps the
-            ' previously stored value.
-            gPrefs.UserPrefSave(fname, "Top", fDlg.Top.ToString, False)
+            ' Top is saved unless the form is minimized, but Left only when above 0, so a Left of 0
+            ' or less keeps the previously stored value.
+            If fDlg.WindowState <> FormWindowState.Minimized Then gPrefs.UserPrefSave(fname, "Top", fDlg.Top.ToString, False)
             If fDlg.Left > 0 Then gPrefs.UserPrefSave(fname, "Left", fDlg.Left.ToString, False)
             If fDlg.FormBorderStyle = FormBorderStyle.Sizable Or fDlg.FormBorderStyle = FormBorderStyle.SizableToolWindow Then
                 Dim maxResize As String = "0"
@@ -222,9 +227,9 @@ Friend NotInheritable Class gForms
                 If skrn.Primary Then
                     workRec = skrn.WorkingArea()
                     If thisForm.Location.X >= workRec.Location.X And
-                        thisForm.Location.X <= workRec.Width And
+                        thisForm.Location.X <= workRec.Right And
                         thisForm.Location.Y >= workRec.Location.Y And
-                        thisForm.Location.Y <= workRec.Height Then
+                        thisForm.Location.Y <= workRec.Bottom Then
                         bresult = True
                         Exit For
                     End If
