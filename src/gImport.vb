@@ -138,7 +138,7 @@ Friend NotInheritable Class gImport
                                     dataSrc = mData.CreateConnectionString(selFile, "", gDataSQLite.SQLite_DBPassword, False, False, False, False, True)
                                 Case mData.FileTypeAccess
                                     'if an Access database, may need to specify password
-                                    dataSrc = mData.CreateConnectionString(selFile, "", gData.ACCESS_DBPWD, False, False, False, False, True)
+                                    dataSrc = mData.CreateConnectionString(selFile, "", _accessPassword, False, False, False, False, True)
                                     If dataSrc.Length = 0 Then
                                         'try to open the file with no password before proceeding
                                         Dim dataSrcWOPW As String = mData.CreateConnectionString(selFile, "", "", False, False, False, False, True)
@@ -475,9 +475,8 @@ Friend NotInheritable Class gImport
                           "Duplicates Updated: " & dupCtr.ToString, "", False)
         Catch ex As Exception
             gLogs.WriteToLog(ex, True, "")
-            ' An exception returns 0, not -1, so ImportRecords reports "No records were
-            ' imported."
-            rVal = 0
+            ' An exception returns -1, so ImportRecords reports an unknown error.
+            rVal = -1
         Finally
             fldList = Nothing
             srcTypeList = Nothing
@@ -714,7 +713,6 @@ Friend NotInheritable Class gImport
                             ' Single quotes are doubled for the DataTable.Select filter. For
                             ' example, O'Brien becomes 'O''Brien'.
                             keyVal = keyVal.Replace("'", "''")
-                            keyVal = keyVal.Replace(",", "\,")
                             selText = keyFldName & " = '" & keyVal & "'"
                         End If
                     End If
@@ -733,13 +731,12 @@ Friend NotInheritable Class gImport
                                 ' BeginEdit and EndEdit apply each merged row's changes as one
                                 ' edit.
                                 drRows(rowIdx).BeginEdit()
-                                ' dtRow came from targTbl.NewRow, so every target column
-                                ' passes this check. Each matched row takes all of dtRow's
-                                ' values, and columns with no mapping get the new row's
-                                ' defaults.
+                                ' Each matched row takes dtRow's values only for mapped
+                                ' target columns, so columns with no mapping keep their
+                                ' stored values.
                                 For fldIdx = 0 To targTbl.Columns.Count - 1
                                     Dim colName As String = targTbl.Columns(fldIdx).ColumnName
-                                    If dtRow.Table.Columns.Contains(colName) Then
+                                    If targFldList.Contains(colName) Then
                                         drRows(rowIdx).Item(colName) = dtRow(colName)
                                     End If
                                 Next
@@ -820,7 +817,7 @@ Friend NotInheritable Class gImport
                         Case mData.FLDTYPE_INT, mData.FLDTYPE_BIGINT, mData.FLDTYPE_NUMERIC
                         Case mData.FLDTYPE_DATE
                             'enclose the entire name in date delimiters
-                            If fldName.Length > 0 Then
+                            If fld.Length > 0 Then
                                 fldName = "#[" & fld & "]#"
                             End If
                         ' Fields left with an empty fldName add nothing to the filter.
