@@ -165,6 +165,8 @@ Friend NotInheritable Class gLogs
             End If
         Catch exp As Exception
             gLogs.WriteToLog(exp, True)
+        Finally
+            newprocess.Dispose()
         End Try
     End Sub
     Friend Shared Sub LogFileEmail()
