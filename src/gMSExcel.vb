@@ -284,7 +284,7 @@ Friend NotInheritable Class gMSExcel
         End If
         xlsSheet = xlsBook.Worksheets(tableName)
         If Not xlsSheet Is Nothing Then
-            xlsSheet.UsedRange.Cells.UnMerg()
+            xlsSheet.UsedRange.Cells.UnMerge()
             xlsRange = xlsSheet.UsedRange
             ' The header row is the first row of the used range in which every column is
             ' non-empty. Repeated names still count toward numCols, so a row with duplicate
@@ -363,7 +363,7 @@ Friend NotInheritable Class gMSExcel
             xlsObj.DisplayAlerts = True
             xlsObj.ScreenUpdating = True
             xlsObj.AskToUpdateLinks = True
-            xlsObj.Exit()
+            xlsObj.Quit()
             Marshal.ReleaseComObject(xlsObj)
             xlsObj = Nothing
             GC.Collect()
@@ -440,6 +440,7 @@ Friend NotInheritable Class gMSExcel
         Next
         If alFiles.Count > 0 Then
             ' A single file is copied as is; several files are merged in sheet order by gPDFUtils.
+            If IO.File.Exists(pdfFilePath) Then IO.File.Delete(pdfFilePath)
             If alFiles.Count = 1 Then 'just rename the one file
                 IO.File.Copy(alFiles.Item(0).ToString, pdfFilePath)
             Else 'concatenate the tmp files
@@ -466,7 +467,7 @@ Friend NotInheritable Class gMSExcel
             xlsObj.DisplayAlerts = True
             xlsObj.ScreenUpdating = True
             xlsObj.AskToUpdateLinks = True
-            xlsObj.Exit()
+            xlsObj.Quit()
             Marshal.ReleaseComObject(xlsObj)
             xlsObj = Nothing
             GC.Collect()
@@ -516,7 +517,7 @@ Friend NotInheritable Class gMSExcel
             xlsObj.DisplayAlerts = True
             xlsObj.ScreenUpdating = True
             xlsObj.AskToUpdateLinks = True
-            xlsObj.Exit()
+            xlsObj.Quit()
             Marshal.ReleaseComObject(xlsObj)
             xlsObj = Nothing
             GC.Collect()
@@ -565,7 +566,7 @@ Friend NotInheritable Class gMSExcel
             xlsObj.DisplayAlerts = True
             xlsObj.ScreenUpdating = True
             xlsObj.AskToUpdateLinks = True
-            xlsObj.Exit()
+            xlsObj.Quit()
             Marshal.ReleaseComObject(xlsObj)
             GC.Collect()
         End If
@@ -614,7 +615,7 @@ Friend NotInheritable Class gMSExcel
             xlsObj.DisplayAlerts = True
             xlsObj.ScreenUpdating = True
             xlsObj.AskToUpdateLinks = True
-            xlsObj.Exit()
+            xlsObj.Quit()
             Marshal.ReleaseComObject(xlsObj)
             GC.Collect()
         End If
@@ -688,6 +689,7 @@ Friend NotInheritable Class gMSExcel
         End If
 
         If createNewSheet Then
+            If Not xlsBook Is Nothing Then xlsBook.Close(SaveChanges:=False)
             xlsBooks = xlsObj.Workbooks
             xlsBook = xlsBooks.Add
             xlsSheets = xlsBook.Worksheets
@@ -824,17 +826,17 @@ Friend NotInheritable Class gMSExcel
             If xlsSheets.Count > 1 Then 'remove extra sheets
                 Dim m As Integer = xlsSheets.Count
                 For n = m To 2 Step -1
-                    xlsBook.Worksheets(n).Remove()
+                    xlsBook.Worksheets(n).Delete()
                 Next
             End If
         End If
         If saveAsSpreadsheetPath.Length > 0 Then
             gWait.ShowProgressBar("Saving Worksheet...")
-            ' An existing path is saved in place; a new path is saved as .xlsx (format 51).
-            If IO.File.Exists(saveAsSpreadsheetPath) Then
-                xlsBooks.Item(1).Save()
+            ' A workbook with a reused sheet is saved in place; a new workbook is saved to the path as .xlsx (format 51).
+            If Not createNewSheet Then
+                xlsBook.Save()
             Else
-                xlsBooks.Item(1).SaveAs(saveAsSpreadsheetPath, 51)
+                xlsBook.SaveAs(saveAsSpreadsheetPath, 51)
             End If
             xlsBooks.Close()
             ' -1 signals that the save did not produce the file. CreateMatchingSpreadsheet treats
@@ -842,6 +844,11 @@ Friend NotInheritable Class gMSExcel
             If Not IO.File.Exists(saveAsSpreadsheetPath) Then
                 numRowsCreated = -1
             End If
+            Marshal.ReleaseComObject(xlsRange)
+            Marshal.ReleaseComObject(xlsSheet)
+            Marshal.ReleaseComObject(xlsSheets)
+            Marshal.ReleaseComObject(xlsBook)
+            Marshal.ReleaseComObject(xlsBooks)
             xlsSheet = Nothing
             xlsSheets = Nothing
             xlsBooks = Nothing
@@ -856,6 +863,7 @@ Friend NotInheritable Class gMSExcel
             xlsObj.DisplayAlerts = True
             xlsObj.ScreenUpdating = True
             xlsObj.AskToUpdateLinks = True
+            If saveAsSpreadsheetPath.Length > 0 Then xlsObj.Quit()
             Marshal.ReleaseComObject(xlsObj)
             GC.Collect()
             xlsObj = Nothing
@@ -907,7 +915,8 @@ Friend NotInheritable Class gMSExcel
         ' Walks backwards so RemoveAt does not shift entries not yet checked. Sheets the workbook
         ' lacks are dropped, so later code addresses only existing sheets.
         For i = worksheetList.Count - 1 To 0 Step -1
-            Dim tmpSheet As Object = xlsSheets(worksheetList.Item(i).ToString)
+            Dim tmpSheet As Object = Nothing
+            tmpSheet = xlsSheets(worksheetList.Item(i).ToString)
             If tmpSheet Is Nothing Then
                 worksheetList.RemoveAt(i)
             End If
@@ -1024,9 +1033,8 @@ Friend NotInheritable Class gMSExcel
         ' Selecting the first listed sheet before saving makes the workbook open on it.
         xlsSheet = xlsSheets(worksheetList.Item(0).ToString)
         xlsSheet.Select()
-        ' 51 is the .xlsx workbook format. Saving over the opened path relies on DisplayAlerts
-        ' being False to skip the overwrite prompt.
-        xlsBook.SaveAs(spreadsheetToUpdate, 51)
+        ' Saves in place, keeping the workbook's own file format.
+        xlsBook.Save()
         xlsBook.Close()
         xlsSheet = Nothing
         xlsSheets = Nothing
@@ -1260,7 +1268,7 @@ Friend NotInheritable Class gMSExcel
                 xlsSheet.Columns.AutoFit()
                 xlsObj.Visible = True
                 If xlsBook.Sheets.Count > 1 Then 'remove extra sheets
-                    For i = xlsBook.Sheets.Count To 1 Step -1
+                    For i = xlsBook.Sheets.Count To 2 Step -1
                         xlsBook.Sheets(i).Delete()
                     Next
                 End If
@@ -1332,7 +1340,7 @@ ErrorHandler:
             xlsObj.DisplayAlerts = True
             xlsObj.ScreenUpdating = True
             xlsObj.AskToUpdateLinks = True
-            xlsObj.Exit()
+            xlsObj.Quit()
             Marshal.ReleaseComObject(xlsObj)
             GC.Collect()
         End If
@@ -1378,7 +1386,7 @@ ErrorHandler:
         End If
         xlsSheet = xlsBook.Worksheets(tableName)
         If Not xlsSheet Is Nothing Then
-            xlsSheet.UsedRange.Cells.UnMerg()
+            xlsSheet.UsedRange.Cells.UnMerge()
             xlsRange = xlsSheet.UsedRange
             Do
                 'find the first row with data in it
@@ -1425,7 +1433,7 @@ ErrorHandler:
             xlsObj.DisplayAlerts = True
             xlsObj.ScreenUpdating = True
             xlsObj.AskToUpdateLinks = True
-            xlsObj.Exit()
+            xlsObj.Quit()
             Marshal.ReleaseComObject(xlsObj)
             xlsObj = Nothing
             GC.Collect()
@@ -1468,9 +1476,30 @@ exitFunction:
         Return success
 ErrorHandler:
         gLogs.WriteErrorLog("RunExcelMacros:" & vbCrLf & Err.Description & " (" & Err.Number & ")", "", False)
+        CloseExcelAfterError(xlsObj, xlsBook)
         success = False
         GoTo exitFunction
     End Function
+
+    Private Shared Sub CloseExcelAfterError(ByVal xlsObj As Object, ByVal xlsBook As Object)
+        Try
+            If Not xlsBook Is Nothing Then xlsBook.Close(SaveChanges:=False)
+        Catch
+        End Try
+        Try
+            If Not xlsBook Is Nothing Then Marshal.ReleaseComObject(xlsBook)
+        Catch
+        End Try
+        Try
+            If Not xlsObj Is Nothing Then xlsObj.Quit()
+        Catch
+        End Try
+        Try
+            If Not xlsObj Is Nothing Then Marshal.ReleaseComObject(xlsObj)
+        Catch
+        End Try
+        GC.Collect()
+    End Sub
 
     'EXPERIMENTATIONAL:
     Friend Shared Function ExportTableRelationships(ByRef sysList As List(Of String), ByRef singleList As List(Of String), ByRef parentList As List(Of String), _
@@ -1525,7 +1554,7 @@ ErrorHandler:
             ' -4152 right-aligns the cell and -4108 centers it.
             .Range("C1").HorizontalAlignment = -4152
             .Range("D1") = Date.Today.ToShortDateString
-            .Range("D1").Font.Color = Color.Red
+            .Range("D1").Font.Color = System.Drawing.ColorTranslator.ToOle(Color.Red)
             .Range("D1").HorizontalAlignment = -4108
             .Range("E1") = "*Related Object (Not Child)"
             .Range("E1").Font.Italic = True
@@ -1546,8 +1575,8 @@ ErrorHandler:
 
                     .Range(cellRange).HorizontalAlignment = -4108
 
-                    .range(cellRange).Interior.Color = systemColor
-                    .Range(cellRange).Font.Color = Color.White
+                    .range(cellRange).Interior.Color = System.Drawing.ColorTranslator.ToOle(systemColor)
+                    .Range(cellRange).Font.Color = System.Drawing.ColorTranslator.ToOle(Color.White)
                 End If
                 rowCount += 2
             Next
@@ -1567,8 +1596,8 @@ ErrorHandler:
 
                         .Range(cellRange).HorizontalAlignment = -4108
 
-                        .range(cellRange).Interior.Color = singleColor
-                        .Range(cellRange).Font.Color = Color.Black
+                        .range(cellRange).Interior.Color = System.Drawing.ColorTranslator.ToOle(singleColor)
+                        .Range(cellRange).Font.Color = System.Drawing.ColorTranslator.ToOle(Color.Black)
                     End If
                     rowCount += 2
                 Next
@@ -1593,11 +1622,11 @@ ErrorHandler:
                     Dim ary() As String = children.Split(CChar("|"))
                     Array.Sort(ary)
                     .Range(cellRange) = itm
-                    .Range(cellRange).Font.Color = Color.White
+                    .Range(cellRange).Font.Color = System.Drawing.ColorTranslator.ToOle(Color.White)
 
                     cellRange = "C" & rowCount.ToString & ":D" & rowCount.ToString
-                    .range(cellRange).Interior.Color = parentColor
-                    .Range(cellRange).Font.Color = Color.White
+                    .range(cellRange).Interior.Color = System.Drawing.ColorTranslator.ToOle(parentColor)
+                    .Range(cellRange).Font.Color = System.Drawing.ColorTranslator.ToOle(Color.White)
 
                     cellRange = "E" & rowCount.ToString
                     ' For a parent "Orders", this reads "KeyID ---> Orders_KeyID".
@@ -1609,8 +1638,8 @@ ErrorHandler:
                             rowCount += 1
                             cellRange = "E" & rowCount.ToString
                             .Range(cellRange) = ary(i)
-                            .range(cellRange).Interior.Color = childColor
-                            .Range(cellRange).Font.Color = Color.Black
+                            .range(cellRange).Interior.Color = System.Drawing.ColorTranslator.ToOle(childColor)
+                            .Range(cellRange).Font.Color = System.Drawing.ColorTranslator.ToOle(Color.Black)
                             cellRange = "D" & rowCount.ToString & ":E" & rowCount.ToString
                             .Range(cellRange).BorderAround(1, 2)
                         End If
@@ -1620,8 +1649,8 @@ ErrorHandler:
                             rowCount += 1
                             cellRange = "E" & rowCount.ToString
                             .Range(cellRange) = ary(i)
-                            .range(cellRange).Interior.Color = singleColor
-                            .Range(cellRange).Font.Color = Color.Black
+                            .range(cellRange).Interior.Color = System.Drawing.ColorTranslator.ToOle(singleColor)
+                            .Range(cellRange).Font.Color = System.Drawing.ColorTranslator.ToOle(Color.Black)
                             cellRange = "D" & rowCount.ToString & ":E" & rowCount.ToString
                             .Range(cellRange).BorderAround(1, 2)
                         End If
