@@ -315,8 +315,8 @@ Friend NotInheritable Class gMSOutlook
     On Error Resume Next
     Dim result As Integer = -1
 
-    ' Nothing converts to 0 for an Integer result.
-    If (InitializeOutTalker(False, False) = False) Then Return Nothing
+    ' -1 is returned when Outlook is not available.
+    If (InitializeOutTalker(False, False) = False) Then Return -1
     Dim olApp As Object
     Dim leaveOpen As Boolean = False
     olApp = CreateObject("Outlook.Application")
@@ -358,7 +358,7 @@ Friend NotInheritable Class gMSOutlook
       If (leaveOpen = True) Then olApp = Nothing
       Return result
     End If
-    Return Nothing
+    Return -1
 
   End Function
 
@@ -408,9 +408,10 @@ Friend NotInheritable Class gMSOutlook
                     ' Takes the subject up to the first "*", dropping the character just before
                     ' it. Text after a ":" is then kept. "PKG: ABC *1 OF 2*" gives "PKG: ABC",
                     ' then "ABC".
-                    foldName = foldSub.Substring(0, foldSub.IndexOf("*"c) - 1).Trim
+                    Dim starPos As Integer = foldSub.IndexOf("*"c)
+                    If (starPos > 0) Then foldName = foldSub.Substring(0, starPos - 1).Trim Else foldName = ""
                     If (foldName.Contains(":") = True) Then foldName = foldName.Substring(foldName.IndexOf(":"c) + 1).Trim
-                    If (IsPlainName(foldName) = True) Then
+                    If (foldName.Length > 0) AndAlso (IsPlainName(foldName) = True) Then
                       foldName = packageFolder & foldName & "\"
                       If (Directory.Exists(foldName) = False) Then
                         Directory.CreateDirectory(foldName)
@@ -457,16 +458,19 @@ Friend NotInheritable Class gMSOutlook
                   Dim myFolder As Object = oFolderSub(outlookFolder)
                   If (myFolder Is Nothing) Then oFolderSub.Add(outlookFolder)
                   myFolder = oFolderSub(outlookFolder)
+                  Dim itemMoved As Boolean = False
                   If (myFolder IsNot Nothing) Then
                     ' The message is marked read before it is moved.
                     oItemsSub.UnRead = False
+                    Err.Clear()
                     oItemsSub.Move(myFolder)
+                    itemMoved = (Err.Number = 0)
                   End If
-                  ' The subject was uppercased at the top of the loop, and this test compares it
-                  ' with the text "*1 of 1*". A match without that text ends this pass. The
+                  ' The subject was uppercased at the top of the loop, so this test uses the
+                  ' text "*1 OF 1*". A moved match without that text ends this pass. The
                   ' recursive call at the end then scans the folder again from the start, because
                   ' moving items shifts the indexes of the Items collection.
-                  If (foldSub.Contains("*1 of 1*") = False) Then
+                  If (itemMoved = True) AndAlso (foldSub.Contains("*1 OF 1*") = False) Then
                     foundSubj = True
                     Exit For
                   End If
@@ -584,9 +588,9 @@ Friend NotInheritable Class gMSOutlook
         If (emailAddresses(i).Length > 0) Then
           ' The arrays are parallel by index. Each of keyCodes, emailSubject, versionNo and
           ' emailTemplateIDs must have at least as many elements as emailAddresses. Left as
-          ' Nothing, emailTemplateIDs makes the indexing fail and the result -1.
+          ' Nothing, emailTemplateIDs gives an empty template ID for every address.
           mCount = SendSelectedMessage(emailAddresses(i), keyCodes(i), emailSubject(i),
-              versionNo(i), displayMessage, emailTemplateIDs(i))
+              versionNo(i), displayMessage, If(emailTemplateIDs Is Nothing, "", emailTemplateIDs(i)))
           If (mCount > 0) Then
             'Keep track of number of emails successfully sent.
             nCount = nCount + 1
@@ -966,7 +970,7 @@ Friend NotInheritable Class gMSOutlook
                 txtMessages(textLine) = vbCrLf & vbCrLf & txtMessages(textLine)
               End If
               'Place subject line on separate solid line.
-              If (txtMessages(textLine).ToLower.StartsWith("subject;")) Then
+              If (txtMessages(textLine).ToLower.StartsWith("subject:")) Then
                 txtMessages(textLine) = txtMessages(textLine) & vbCrLf & vbCrLf
               End If
               ' Everything after the end-of-forwarded-message marker is dropped.
@@ -1000,12 +1004,12 @@ Friend NotInheritable Class gMSOutlook
             If (txtMessages(textLine).Length > 0) Then
               'MUST CHECK FOR SENDER NAME, not just "<http://>" because that chops off
               'the FWD message.
-              If (txtMessages(textLine).ToLower.Contains("<http://>") = True And txtMessages(textLine).Contains(senderName) = True) Or
-                  (txtMessages(textLine).StartsWith(senderName) = True) Or txtMessages(textLine).StartsWith("<http://>") Then
+              If (txtMessages(textLine).ToLower.Contains("<http://>") = True And (senderName.Length > 0 AndAlso txtMessages(textLine).Contains(senderName) = True)) Or
+                  (senderName.Length > 0 AndAlso txtMessages(textLine).StartsWith(senderName) = True) Or txtMessages(textLine).StartsWith("<http://>") Then
                 'Only show the first section of the chain
                 txtMessages(textLine) = txtMessages(textLine).Replace("<http://>", "").Trim
                 Dim tmpText As String = txtMessages(textLine) & vbCrLf
-                If (origTextList(textIdx).Length > 0 And origTextList(textIdx) <> vbCrLf And
+                If (textIdx >= 0) AndAlso (origTextList(textIdx).Length > 0 And origTextList(textIdx) <> vbCrLf And
                     origTextList(textIdx).EndsWith(vbCrLf & vbCrLf) = False) Then
                   tmpText = ParagraphDelim & tmpText
                 End If
