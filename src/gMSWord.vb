@@ -379,8 +379,8 @@ Friend NotInheritable Class gMSWord
           rng = WordDoc.Paragraphs.Add
           If WordDoc.Paragraphs.Count > 1 Then
             WordDoc.Paragraphs(1).Range.InsertParagraphBefore()
-            WordDoc.Paragraphs(1).Range.Text = insertTitle
-            WordDoc.Paragraphs(1).Range.Font = insertFont.Name
+            WordDoc.Paragraphs(1).Range.InsertBefore(insertTitle)
+            WordDoc.Paragraphs(1).Range.Font.Name = insertFont.Name
             WordDoc.Paragraphs(1).Range.Font.Size = insertFont.Size
             WordDoc.Paragraphs(1).Range.Font.Bold = insertFont.Bold
             WordDoc.Paragraphs(1).Range.Font.Underline = insertFont.Underline
@@ -599,7 +599,7 @@ Friend NotInheritable Class gMSWord
                 Select Case fldTypes(fldIdx).ToUpper
                   Case mData.FLDTYPE_IMAGE
                     'need to insert an image in place of the tag
-                    If Not (drow(tblFldNamesAll(fldIdx)) Is System.DBNull.Value) Then
+                    If Not (drow(mrgFldNames(fldIdx)) Is System.DBNull.Value) Then
                       Dim imgBytes() As Byte = drow(mrgFldNames(fldIdx))
                       If imgBytes IsNot Nothing Then
                         If imgBytes.Length > 0 Then
@@ -717,6 +717,7 @@ Friend NotInheritable Class gMSWord
         End If
 
         'SAVE DOCUMENT'
+        Err.Clear()
         If saveAsPDF Then
           ' The extension after the last dot is replaced, e.g. "letter.docx" becomes "letter.pdf".
           docFilePath = docFilePath.Substring(0, docFilePath.LastIndexOf("."))
@@ -728,11 +729,12 @@ Friend NotInheritable Class gMSWord
           'And clean up my mess
           objDoc.Close(SaveChanges:=True)
         End If
+        If Err.Number <> 0 Then retValue = False
       End If
     End If
 
-    ' The result is True whatever happened above.
-    retValue = True
+    ' The result is False when the document could not be opened or saved.
+    retValue = retValue AndAlso (objDoc IsNot Nothing)
     If Not (objDoc Is Nothing) Then
       Marshal.ReleaseComObject(objDoc)
       objDoc = Nothing
@@ -813,7 +815,7 @@ Friend NotInheritable Class gMSWord
               Select Case mergeTyps(fldIdx).ToUpper
                 Case mData.FLDTYPE_IMAGE
                   'need to insert an image in place of the tag
-                  If Not (thisRow(mergeFlds(fldIdx)) Is System.DBNull.Value) Then
+                  If Not (thisRow(dataFlds(fldIdx)) Is System.DBNull.Value) Then
                     Dim imgBytes() As Byte = thisRow(dataFlds(fldIdx))
                     If imgBytes IsNot Nothing Then
                       If imgBytes.Length > 0 Then
@@ -928,6 +930,7 @@ Friend NotInheritable Class gMSWord
 
           If docAlreadyOpen Then
             'SAVE DOCUMENT'
+            Err.Clear()
             If saveAsPDF Then
               docFilePath = docFilePath.Substring(0, docFilePath.LastIndexOf("."))
               docFilePath &= ".pdf"
@@ -938,10 +941,11 @@ Friend NotInheritable Class gMSWord
               'And clean up my mess
               objDoc.Close(SaveChanges:=True)
             End If
+            If Err.Number <> 0 Then retValue = False
           End If
         End If
       End If
-      retValue = True
+      retValue = retValue AndAlso (objDoc IsNot Nothing)
     End If
 
     If docAlreadyOpen Then
