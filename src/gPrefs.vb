@@ -186,7 +186,7 @@ Friend NotInheritable Class gPrefs
 
         Try
             Dim returnValue As Integer = WritePrivateProfileString(section, keyValue, valueToSave, configFilePath)
-            If returnValue < 0 Then
+            If returnValue = 0 Then
                 MessageBox.Show("An error occurred trying to write to the configuration file called '" & configFilePath & _
                     "'.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 reply = False
@@ -401,7 +401,6 @@ Friend NotInheritable Class gPrefs
         Set(ByVal value As Color)
             Dim intColor As Integer = value.ToArgb
             UserPrefSave(_sectionKey, "PrefFormBackColor", intColor.ToString)
-            Clipboard.SetText(intColor.ToString)
         End Set
     End Property
 
@@ -441,7 +440,6 @@ Friend NotInheritable Class gPrefs
         Set(ByVal value As Color)
             Dim intColor As Integer = value.ToArgb
             UserPrefSave(_sectionKey, "PrefViewBackColor", intColor.ToString)
-            Clipboard.SetText(intColor.ToString)
         End Set
     End Property
 
