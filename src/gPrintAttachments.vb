@@ -94,14 +94,15 @@ Friend NotInheritable Class gPrintAttachments
                                             tmpFilter &= ")"
                                         Else
                                             ' If the user continues, the filter stays empty, so
-                                            ' the block below is skipped and no PDF path is
-                                            ' returned from here.
+                                            ' the block below is skipped and the report file
+                                            ' alone is returned from here.
                                             If (MessageBox.Show("There are no Attachments for this project; do you want to continue printing '" & tmpReportTitle & "'?",
                                                                 "Continue?",
                                                                 MessageBoxButtons.YesNo,
                                                                 MessageBoxIcon.Question) = DialogResult.No) Then
                                                 Exit Try
                                             End If
+                                            tmpPrintToLocation = tmpReportList(0).ToString
                                         End If
 
                                         If (tmpFilter.Length > 0) Then
