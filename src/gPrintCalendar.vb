@@ -76,8 +76,11 @@ Friend Class gPrintCalendar
                     .RepeatColumnHeadings = True
 
                     ' Call the PrintPreview sub on the Printer object
-                    .PrintPreview()
-                    .Dispose()
+                    Try
+                        .PrintPreview()
+                    Finally
+                        .Dispose()
+                    End Try
                 End With
 
             End If
@@ -268,7 +271,7 @@ Friend Class gPrintCalendar
 
                             ' Try to get the next subject for this day
                             With dtTbl
-                                Dim rows As DataRow() = dtTbl.Select(dateField & " = #" & dtBeginDate.ToString & "#")
+                                Dim rows As DataRow() = dtTbl.Select(dateField & " >= #" & dtBeginDate.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "# AND " & dateField & " < #" & DateAdd(DateInterval.Day, 1, dtBeginDate).ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#")
                                 If rows IsNot Nothing Then
 
                                     For ii = 0 To rows.GetUpperBound(0)
@@ -276,7 +279,7 @@ Friend Class gPrintCalendar
                                             With CType(rows(ii)(dateField), Date)
 
                                                 ' If running dates equals current viewing day and there is a subject get it
-                                                If .CompareTo(dtBeginDate) = 0 Then
+                                                If .Date.CompareTo(dtBeginDate) = 0 Then
                                                     ' A DBNull subject makes CStr throw, which fails the
                                                     ' whole fill.
                                                     subjectLine = CStr(rows(ii)(subjectField))
