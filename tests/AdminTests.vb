@@ -215,6 +215,27 @@ Public Class AdminTests
     End Sub
 
     <Fact>
+    Public Sub SetupWizardSavesTheLabelOfTheFirstListedField()
+        Dim given As String = "", saved As String = ""
+        OnForm(Of dlgSetup)(
+            Sub(d)
+                Dim opts As ctrlCustomOpts = d.CtrlCustomOpts1
+                given = opts.Textbox0.Text
+                opts.Textbox0.Text = "First " & given
+                opts.btnOK.PerformClick()
+                Dim contacts As objTbl = gBase.ReferenceToTableObject(True, gApp._tblContacts)
+                contacts.InitializeDesign()
+                saved = contacts._fldLabels
+                opts.Textbox0.Text = given
+                opts.btnOK.PerformClick()
+                d.btnCancel.PerformClick()
+            End Sub)
+        Assert.False(New dlgSetup().ShowSetupWizard())
+        Assert.NotEqual("", given)
+        Assert.Contains("|First " & given & "|", "|" & saved & "|")
+    End Sub
+
+    <Fact>
     Public Sub SystemSettingsOptionsSwitchSecurityPurgeAndMakeDictionary()
         gBase.OpenNextPage(gBase._tblSysSettings)
         Dim tbl As objTbl = gBase.ReferenceToTableObject(True, gBase._tblSysSettings)
