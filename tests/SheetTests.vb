@@ -177,6 +177,18 @@ Public Class SheetTests
         Assert.Equal("Number_of_Items = 'five'", clause("Number_of_Items", "=", "five"))
     End Sub
 
+    <Fact>
+    Public Sub CustomNumberFilterTakesAThousandsSeparator()
+        Dim t = Tag()
+        Dim few = NewInventory(t & " few"), many = NewInventory(t & " many")
+        gData.ExecuteUpdateQuery(mData.CurrentConnectionString, "UPDATE Inventory SET Number_of_Items = 2500 WHERE KeyID = '" & many & "'", False, False)
+        Dim sheet = OpenSheet("Inventory", "Group_Title LIKE '" & t & "%'")
+        sheet.DataGridView1.CurrentCell = sheet.DataGridView1.Rows(0).Cells("Number_of_Items")
+        Steps.Queue(Steps.Type("1,000"))
+        sheet.miFilterGreater.PerformClick()
+        Assert.Equal({many}, SheetKeys(sheet))
+    End Sub
+
     '===== J10 worksheet
 
     <Fact>
