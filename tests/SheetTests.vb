@@ -368,6 +368,32 @@ Public Class SheetTests
     End Sub
 
     <Fact>
+    Public Sub CalculatorStartsANewSumWithTheNumberTypedAfterAResult()
+        Dim key = NewContact(Tag(), "W4calc")
+        gBase.OpenNextPage("Contacts", key, False, "")
+        Dim con = Tbl("Contacts")
+        con._fPage.btnEdit.PerformClick()
+        Try
+            Dim miles = con._cFlds.FindMyControl("Distance_Miles")
+            Steps.Queue(Steps.OnForm(Of dlgCalculator)(Sub(d)
+                                                          d.Button7.PerformClick()
+                                                          d.btnPlus.PerformClick()
+                                                          d.Button5.PerformClick()
+                                                          d.btnEquals.PerformClick()
+                                                          d.Button3.PerformClick()
+                                                          d.btnPlus.PerformClick()
+                                                          d.Button1.PerformClick()
+                                                          d.btnEquals.PerformClick()
+                                                          d.btnOK.PerformClick()
+                                                      End Sub))
+            Raise(miles, "DoubleClick")
+            Assert.Equal("4", miles.Text)
+        Finally
+            con._fPage.btnCancel.PerformClick()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ImageFieldStoresTheBrowsedPicture()
         Dim key = NewInventory(Tag() & " photo")
         Dim png = IO.Path.Combine(IO.Path.GetTempPath(), "w4sheet-red.png")
