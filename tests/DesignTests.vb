@@ -299,4 +299,23 @@ Public Class DesignTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub MailboxRenameThatKeepsTheNameKeepsTheFile()
+        Dim name = "Kept " & DateTime.Now.ToString("HHmmssfff")
+        Directory.CreateDirectory(_work)
+        File.WriteAllText(_work & name & ".txt", "kept")
+        gMailbox.CloseMailbox()
+        gMailbox.AddFileToMailbox(_work & name & ".txt")
+        Dim mailbox = Application.OpenForms.OfType(Of dlgMailbox).Single()
+        Try
+            mailbox.lstFiles.SelectedIndex = 0
+            TypeInto("Rename File", name, "OK")
+            mailbox.miRename.PerformClick() : Application.DoEvents()
+            Assert.Equal({name & ".txt"}, mailbox.lstFiles.Items.Cast(Of String))
+            Assert.Single(Directory.GetFiles(gFiles.GetTempDirectory(), name & ".txt", SearchOption.AllDirectories))
+        Finally
+            gMailbox.CloseMailbox()
+        End Try
+    End Sub
+
 End Class
