@@ -189,6 +189,14 @@ Public Class SheetTests
         Assert.Equal({many}, SheetKeys(sheet))
     End Sub
 
+    <Fact>
+    Public Sub UserFilterDialogKeepsAnExistingFilterWithAnApostrophe()
+        Dim where = "Owner_Name = 'O''Brien' "
+        Steps.Queue(Steps.OnForm(Of dlgFilterMini)(Sub(d) d.btnOK.PerformClick()))
+        Assert.True(mData.ShowFiltersDialog(where, "Owner_Name|Number_of_Items", "VARCHAR|INT"))
+        Assert.Equal("Owner_Name = 'O''Brien'", where.Trim)
+    End Sub
+
     '===== J10 worksheet
 
     <Fact>
