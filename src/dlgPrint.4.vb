@@ -243,13 +243,14 @@ Partial Friend Class dlgPrint
             temp = ""           'FooterText(2)
             footer = ""         'FooterText(3)
             ignore = False
-            ' When ConvertFooterStringForSaving sets ignore, the raw box text is kept instead.
+            ' When ConvertFooterStringForSaving sets ignore, the typed text is kept; for the
+            ' user-defined entry that is the text of its text box.
             prnValue = ConvertFooterStringForSaving(cboCalF1.Text, ignore)
-            If ignore Then prnValue = cboCalF1.Text
+            If ignore AndAlso prnValue = _userDefinedTag Then prnValue = txtCalF1.Text
             temp = ConvertFooterStringForSaving(cboCalF2.Text, ignore)
-            If ignore Then temp = cboCalF2.Text
+            If ignore AndAlso temp = _userDefinedTag Then temp = txtCalF2.Text
             footer = ConvertFooterStringForSaving(cboCalF3.Text, ignore)
-            If ignore Then footer = cboCalF3.Text
+            If ignore AndAlso footer = _userDefinedTag Then footer = txtCalF3.Text
             ' The three footers are joined as "first|second|third", for example "a|b|c". The
             ' joined string is also kept in _footerText.
             _footerText = prnValue + "|" + temp + "|" + footer
