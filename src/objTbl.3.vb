@@ -66,7 +66,7 @@ Partial Friend Class objTbl
                 ' for ordinary tables but stays off for system tables.
                 If _optionBtns.Length > 0 Then
                     Dim _savedValue As String = gPrefs.UserPrefRead(_tableName, "MoreOptionsToolbar", False)
-                    If Not TABLES_SYSTEM.Contains(_tableName) Then
+                    If Not ("|" & TABLES_SYSTEM & "|").Contains("|" & _tableName & "|") Then
                         If _savedValue.Length = 0 Then _savedValue = "1"
                     End If
                     _moreOptionsEnableToolbar = (_savedValue = "1")
