@@ -99,6 +99,21 @@ Public Class ToolTests
     End Sub
 
     <Fact>
+    Public Sub QueryBuilderBuildsAQueryOfAuditFieldsOnly()
+        Dim built As String = ""
+        OnForm(Of dlgQryBldr)(
+            Sub(d)
+                d.cboMasterTbl.SelectedItem = gBase._tblSysHolidays
+                d.lstMasterFlds.SetItemChecked(d.lstMasterFlds.Items.IndexOf("IsActive"), True)
+                d.btnCreateQry.PerformClick()
+                built = d.txtDataQry.Text
+                d.btnCancel.PerformClick()
+            End Sub)
+        SysSettings().RunToolsOption("", "Query Builder", "", 600, "")
+        Assert.Equal("SELECT [System_Holidays].IsActive FROM [System_Holidays]", built.Trim)
+    End Sub
+
+    <Fact>
     Public Sub QueryWithNoTableLeavesKeyFieldAndCalculationsAlone()
         Dim keys As New List(Of String), scriptAfter As String = "x", calc As String = "x", built As String = "x"
         Try
