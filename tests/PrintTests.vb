@@ -220,6 +220,28 @@ Public Class PrintTests
     End Sub
 
     <Fact>
+    Public Sub CalendarPrintsAndRemembersTheUserDefinedFooter()
+        Dim key As String = AddContact("Ida" & Tag, "Tulsa", "3/16/1990")
+        RememberPrintChoices("Calendars", "CalendarDateField", "Contact_Birthday", "CalendarSubjectField", "First_Name",
+                             "CalendarTitle1", "Birthdays", "CalendarFooterText", "||")
+        Dim footer As String = Nothing
+        OnForm(Of dlgPrintPreview)(
+            Sub(f)
+                footer = CType(f.Document, cPrintCalendar).FooterText
+                f.Close()
+            End Sub)
+        OnForm(Of dlgPrint)(
+            Sub(d)
+                d.cboCalF1.SelectedItem = "User-Defined"
+                d.txtCalF1.Text = "Family"
+                d.btnCalPreview.PerformClick()
+            End Sub)
+        Page("Contacts").PrintReports(key, "", "")
+        Assert.Equal("Family||", footer)
+        Assert.Equal("Family||", gPrefs.UserPrefRead("Contacts", "CalendarFooterText", False))
+    End Sub
+
+    <Fact>
     Public Sub FieldValueTextReportListsEveryFieldOfTheRecord()
         Dim key As String = AddContact("Gus" & Tag, "Omaha")
         Dim contacts As objTbl = Page("Contacts")
