@@ -54,6 +54,42 @@ Public Class ToolTests
     End Sub
 
     <Fact>
+    Public Sub ScriptManagerReportsAStatementThatChangesNoRowsAsDone()
+        Dim results As String = ""
+        OnForm(Of dlgScriptMgr)(
+            Sub(d)
+                d.txtScript.Text = "CREATE TABLE W8ScriptNew (Name TEXT)"
+                d.btnRun.PerformClick()
+                results = d.txtResults.Text
+                d.btnOK.PerformClick()
+            End Sub)
+        SysSettings().RunToolsOption("", "Script Manager", "", 600, "")
+        Assert.Equal(0L, CLng(Sql("SELECT COUNT(*) FROM W8ScriptNew")))
+        Sql("DROP TABLE W8ScriptNew")
+        Assert.Equal("0 Record(s) Affected", results)
+    End Sub
+
+    <Fact>
+    Public Sub ScriptManagerRunsEachLineOfAScriptWithBlankLinesOnce()
+        gBase.SaveSystemSetting("W8ScriptA", "before")
+        gBase.SaveSystemSetting("W8ScriptB", "before")
+        Dim results As String = ""
+        Dialogs.Answer("Yes")
+        OnForm(Of dlgScriptMgr)(
+            Sub(d)
+                d.txtScript.Text = "UPDATE System_Settings SET SystemValue = 'after' WHERE System_Settings_ID = 'W8ScriptA'" & vbCrLf & vbCrLf &
+                    "UPDATE System_Settings SET SystemValue = 'after' WHERE System_Settings_ID = 'W8ScriptB'"
+                d.btnRun.PerformClick()
+                results = d.txtResults.Text
+                d.btnOK.PerformClick()
+            End Sub)
+        SysSettings().RunToolsOption("", "Script Manager", "", 600, "")
+        Assert.Equal({"after", "after"}, {gBase.ReadSystemSetting("W8ScriptA"), gBase.ReadSystemSetting("W8ScriptB")})
+        Assert.Equal("1 Record(s) Updated." & vbCrLf & "1 Record(s) Updated." & vbCrLf, results)
+        Assert.True(Dialogs.AllAnswered)
+    End Sub
+
+    <Fact>
     Public Sub QueryBuilderBuildsFilteredQueryAndTestsItWithCustomAction()
         Dim hol = gBase.ReferenceToTableObject(False, gBase._tblSysHolidays)
         For Each name In {"W8QB Spring", "W8QB Autumn"}
