@@ -181,7 +181,7 @@ Partial Module mData
         Dim retBool As Boolean = False
 
         Try
-            If testValue < -2147483648 Or testValue > 21474886848 Then
+            If testValue < -2147483648 Or testValue > 2147483647 Then
                 retBool = True
             End If
         Catch ex As Exception
