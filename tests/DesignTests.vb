@@ -214,6 +214,26 @@ Public Class DesignTests
     End Sub
 
     <Fact>
+    Public Sub UpdateReportsKeepsADescriptionOfTwoLines()
+        MakeContacts("Lines", "Ann|Boston")
+        Dim key = MakeReport("Lines Contacts", "SELECT * FROM Contacts WHERE Last_Name = 'Lines'", "First_Name")
+        Dim pack = gData.ReadDataTable(mData.CurrentConnectionString, "SELECT * FROM System_Reports WHERE KeyID = '" & key & "'", "", "System_Reports", "", "", "", "", "", 0, False)
+        pack.Rows(0)("Report_Description") = "First line" & vbLf & "Second line"
+        Dim bdf = _work & "lines/LinesPack/Resource.bdf"
+        Directory.CreateDirectory(Path.GetDirectoryName(bdf))
+        gDataBDF.BDFCreateDatabase(bdf, True, False)
+        gDataBDF.BDFSaveDataTable(pack, gDataBDF.BDFCreateConnectionString(bdf, True), "System_Reports")
+        gFileZip.CompressFolder(_work & "lines", _work & "LinesPack.zip")
+        TypeInto("Choose Zipped Reports File", _work & "LinesPack.zip", "Open")
+        Dialogs.Answer("Yes", "OK")
+        gResource.UpdateReportsFromResourceFile()
+
+        Assert.True(Dialogs.AllAnswered)
+        Dim description = Page("System_Reports").ReadDataRow(key, "", "", False)("Report_Description").ToString
+        Assert.Equal("First line" & vbCrLf & "Second line", description)
+    End Sub
+
+    <Fact>
     Public Sub ChartDesignerCountsRowsPerCategoryAndThePrintDialogShowsIt()
         MakeContacts("Charted", "Ann|Boston", "Bob|Denver", "Cy|Denver")
         Dim ch = Page("System_ChartEx")
