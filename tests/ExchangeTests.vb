@@ -241,6 +241,20 @@ Public Class ExchangeTests
         Assert.Equal("USA", k2("Country"))
     End Sub
 
+    <Fact>
+    Public Sub RepeatedKeyWithACommaUpdatesTheRowItFirstAdded()
+        Dim tbl = gBase.ReferenceToTableObject(False, "Contacts")
+        Dim targ As DataTable = mData.CreateEmptyTable(tbl._fldNames, tbl._fldTypes, "Contacts", False)
+        Dim src As New DataTable
+        src.Columns.Add("Key") : src.Columns.Add("Name")
+        src.Rows.Add("Lee, Ann", "Lee")
+        src.Rows.Add("Lee, Ann", "Lee Two")
+        Dim dups As Integer = 0
+        Assert.Equal(2, gImport.CopyDataByFieldMaps(src, targ, dups, "KeyID = Key|Last_Name = [Name]", "KeyID"))
+        Assert.Equal(1, dups)
+        Assert.Equal("Lee Two", targ.Rows.Cast(Of DataRow).Single()("Last_Name"))
+    End Sub
+
     Private Shared Function Mail(toAddress As String) As String
         Dim outbox As String = Path.Combine(Global.Outlook.OutlookNamespace.StoreFolder, "Outbox")
         Return Directory.GetFiles(outbox, "*.eml").Select(Function(f) File.ReadAllText(f)).Single(Function(m) m.Contains("To: " & toAddress & vbCrLf))
