@@ -255,6 +255,22 @@ Public Class ExchangeTests
         Assert.Equal("Lee Two", targ.Rows.Cast(Of DataRow).Single()("Last_Name"))
     End Sub
 
+    <Fact>
+    Public Sub SQLiteExportWithNoKeyFieldGoesOnPastARowAlreadyThere()
+        Dim conn As String = mData.TempDatabaseCreate("ex")
+        Dim rows As New DataTable
+        rows.Columns.Add("KeyID") : rows.Columns.Add("Name")
+        rows.Rows.Add("K1", "Ann")
+        Assert.True(mData.TempTableCreate(rows, conn, "People"))
+        rows.Rows.Add("K2", "Bob")
+        ' as the export to SQLite saves a table when no key field was entered
+        Assert.Equal(1, gData.SaveDataTable(rows, conn, "People", "KeyID|Name", "VARCHAR|VARCHAR", True, False, "", ""))
+        Using c As New SQLiteConnection(conn)
+            c.Open()
+            Assert.Equal("Bob", New SQLiteCommand("SELECT Name FROM People WHERE KeyID = 'K2'", c).ExecuteScalar())
+        End Using
+    End Sub
+
     Private Shared Function Mail(toAddress As String) As String
         Dim outbox As String = Path.Combine(Global.Outlook.OutlookNamespace.StoreFolder, "Outbox")
         Return Directory.GetFiles(outbox, "*.eml").Select(Function(f) File.ReadAllText(f)).Single(Function(m) m.Contains("To: " & toAddress & vbCrLf))
