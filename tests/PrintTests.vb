@@ -242,6 +242,25 @@ Public Class PrintTests
     End Sub
 
     <Fact>
+    Public Sub CalendarShowsTheSubjectOnADayFirstMachine()
+        Dim key As String = AddContact("Ivy" & Tag, "Tulsa", "3/14/1990")
+        RememberPrintChoices("Calendars", "CalendarDateField", "Contact_Birthday", "CalendarSubjectField", "First_Name",
+                             "CalendarTitle1", "Birthdays", "CalendarFooterText", "||")
+        Dim shown As Func(Of String(,)) = CaptureNextPreview()
+        Dialogs.Answer("  Preview Calendar")
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            Page("Contacts").PrintReports(key, "", "")
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Dim cells As String(,) = shown()
+        Assert.NotNull(cells)
+        Assert.Contains("14" & vbCrLf & "Ivy" & Tag, cells.Cast(Of String))
+    End Sub
+
+    <Fact>
     Public Sub FieldValueTextReportListsEveryFieldOfTheRecord()
         Dim key As String = AddContact("Gus" & Tag, "Omaha")
         Dim contacts As objTbl = Page("Contacts")
