@@ -164,6 +164,20 @@ Public Class ExchangeTests
     End Sub
 
     <Fact>
+    Public Sub ExcelExportOverAnExistingFileWritesTheNewRecords()
+        Dim tbl = OpenContacts()
+        Dim file As String = _dir & "again.xlsx"
+        AddContacts(tbl, "Ed|Fox|2")
+        Export(tbl, mData.FileTypeExcel, file)
+        Dim tag = AddContacts(tbl, "Flo|Gay|3")
+        Export(tbl, mData.FileTypeExcel, file)
+        Using zip As New ZipArchive(IO.File.OpenRead(file)), r As New StreamReader(zip.GetEntry("xl/worksheets/sheet1.xml").Open())
+            Assert.Contains(tag & "Gay", r.ReadToEnd())
+        End Using
+        tbl._fPage.Close()
+    End Sub
+
+    <Fact>
     Public Sub ImportedRecordsComeBackFromXmlExcelCsvAndSQLite()
         Dim tbl = OpenContacts()
         Dim tag = AddContacts(tbl, "Cy|Day|3.25", "Di|Eng|4")
