@@ -137,6 +137,16 @@ Friend NotInheritable Class gDataSQL
         End Try
     End Sub
 
+    Private Shared Sub ClearGlobalStoredProcNames()
+        SP_READBYTBL = ""
+        SP_SUMFIELDVALUE = ""
+        SP_AVGFIELDVALUE = ""
+        SP_CNTFIELDVALUE = ""
+        SP_MINFIELDVALUE = ""
+        SP_MAXFIELDVALUE = ""
+        SP_DISTINCTFIELD = ""
+    End Sub
+
     Friend Shared Function ValidateGlobalStoredProcs(ByVal connStr As String, Optional ByVal recreateIfExists As Boolean = True) As Boolean
 
         ValidateGlobalStoredProcs = True
@@ -149,13 +159,7 @@ Friend NotInheritable Class gDataSQL
 
         Try
             'initialize stored procedures
-            SP_READBYTBL = ""
-            SP_SUMFIELDVALUE = ""
-            SP_AVGFIELDVALUE = ""
-            SP_CNTFIELDVALUE = ""
-            SP_MINFIELDVALUE = ""
-            SP_MAXFIELDVALUE = ""
-            SP_DISTINCTFIELD = ""
+            ClearGlobalStoredProcNames()
 
             'read requests
             SP_READBYTBL = gDataSQL.READBYTBL
@@ -263,13 +267,7 @@ Friend NotInheritable Class gDataSQL
                 Next
             Else
                 ValidateGlobalStoredProcs = False                                   'stored procs were not created, set SP_ to empty
-                SP_READBYTBL = ""
-                SP_SUMFIELDVALUE = ""
-                SP_AVGFIELDVALUE = ""
-                SP_CNTFIELDVALUE = ""
-                SP_MINFIELDVALUE = ""
-                SP_MAXFIELDVALUE = ""
-                SP_DISTINCTFIELD = ""
+                ClearGlobalStoredProcNames()
             End If
 
         Catch ex As Exception
