@@ -198,6 +198,7 @@ Public Class DesignTests
         pack.Rows.Add(pack.Rows(0).ItemArray)
         pack.Rows(1)("KeyID") = mData.CreateUniqueID
         pack.Rows(1)("Report_Title") = "Pack Contacts Two"
+        pack.Rows(1)("Report_Description") = "First line" & vbLf & "Second line"
         Dim bdf = _work & "pack/DesignPack/Resource.bdf"
         Directory.CreateDirectory(Path.GetDirectoryName(bdf))
         gDataBDF.BDFCreateDatabase(bdf, True, False)
@@ -210,27 +211,8 @@ Public Class DesignTests
         Assert.True(Dialogs.AllAnswered)
         Dim reports = Page("System_Reports").ReadTableData(False, 0, "Report_Title LIKE 'Pack Contacts%'", "", False, False, False).Rows.Cast(Of DataRow)
         Assert.Equal("From the pack", reports.Single(Function(row) row("KeyID").ToString = key)("Report_Description").ToString)
-        Assert.Single(reports, Function(row) row("Report_Title").ToString = "Pack Contacts Two")
-    End Sub
-
-    <Fact>
-    Public Sub UpdateReportsKeepsADescriptionOfTwoLines()
-        MakeContacts("Lines", "Ann|Boston")
-        Dim key = MakeReport("Lines Contacts", "SELECT * FROM Contacts WHERE Last_Name = 'Lines'", "First_Name")
-        Dim pack = gData.ReadDataTable(mData.CurrentConnectionString, "SELECT * FROM System_Reports WHERE KeyID = '" & key & "'", "", "System_Reports", "", "", "", "", "", 0, False)
-        pack.Rows(0)("Report_Description") = "First line" & vbLf & "Second line"
-        Dim bdf = _work & "lines/LinesPack/Resource.bdf"
-        Directory.CreateDirectory(Path.GetDirectoryName(bdf))
-        gDataBDF.BDFCreateDatabase(bdf, True, False)
-        gDataBDF.BDFSaveDataTable(pack, gDataBDF.BDFCreateConnectionString(bdf, True), "System_Reports")
-        gFileZip.CompressFolder(_work & "lines", _work & "LinesPack.zip")
-        TypeInto("Choose Zipped Reports File", _work & "LinesPack.zip", "Open")
-        Dialogs.Answer("Yes", "OK")
-        gResource.UpdateReportsFromResourceFile()
-
-        Assert.True(Dialogs.AllAnswered)
-        Dim description = Page("System_Reports").ReadDataRow(key, "", "", False)("Report_Description").ToString
-        Assert.Equal("First line" & vbCrLf & "Second line", description)
+        Dim two = Assert.Single(reports, Function(row) row("Report_Title").ToString = "Pack Contacts Two")
+        Assert.Equal("First line" & vbCrLf & "Second line", two("Report_Description").ToString)
     End Sub
 
     <Fact>

@@ -217,6 +217,20 @@ Public Class PrintTests
                    Where If(cells(r, c), "").Contains("Fay" & Tag) Select r, c).Single()
         Assert.Equal("15" & vbCrLf & "Fay" & Tag, cells(day.r, day.c))
         Assert.Equal(4, day.c) ' Thursday, with Sunday in the first column
+
+        ' the same calendar on a day-first machine
+        shown = CaptureNextPreview()
+        Dialogs.Answer("  Preview Calendar")
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            Page("Contacts").PrintReports(key, "", "")
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        cells = shown()
+        Assert.NotNull(cells)
+        Assert.Equal("15" & vbCrLf & "Fay" & Tag, cells(day.r, day.c))
     End Sub
 
     <Fact>
@@ -239,25 +253,6 @@ Public Class PrintTests
         Page("Contacts").PrintReports(key, "", "")
         Assert.Equal("Family||", footer)
         Assert.Equal("Family||", gPrefs.UserPrefRead("Contacts", "CalendarFooterText", False))
-    End Sub
-
-    <Fact>
-    Public Sub CalendarShowsTheSubjectOnADayFirstMachine()
-        Dim key As String = AddContact("Ivy" & Tag, "Tulsa", "3/14/1990")
-        RememberPrintChoices("Calendars", "CalendarDateField", "Contact_Birthday", "CalendarSubjectField", "First_Name",
-                             "CalendarTitle1", "Birthdays", "CalendarFooterText", "||")
-        Dim shown As Func(Of String(,)) = CaptureNextPreview()
-        Dialogs.Answer("  Preview Calendar")
-        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
-        Try
-            Page("Contacts").PrintReports(key, "", "")
-        Finally
-            Threading.Thread.CurrentThread.CurrentCulture = culture
-        End Try
-        Dim cells As String(,) = shown()
-        Assert.NotNull(cells)
-        Assert.Contains("14" & vbCrLf & "Ivy" & Tag, cells.Cast(Of String))
     End Sub
 
     <Fact>

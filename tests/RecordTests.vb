@@ -101,17 +101,7 @@ Public Class RecordTests
         Dialogs.Answer("Yes")
         ClickOption(inv, "Redraw Markers")
         Assert.Equal({"1", "3"}, img.MarkerInfo.Split("#"c).Select(Function(m) m.Split("|"c)(0)))
-        inv._fPage.btnCancel.PerformClick()
-    End Sub
 
-    <Fact>
-    Public Sub NewPhotoMarkerTakesANumberNoStoredMarkerHas()
-        Dim inv = Page("Inventory")
-        Dim key = NewRecord(inv, "Contacts_ID", NewContact("Bo", "Rec8", "Reno", "NV", "89501"), "Location_Name", "Den8", "Group_Title", "Rug")
-        inv._cNav.SelectNavigatorItem(key, True)
-        inv._fPage.btnEdit.PerformClick()
-        Dim img = CType(inv._cFlds.FindMyControl("Image_1"), ctrlImage)
-        img.ImageBinary = PhotoJpeg("2022:03:04 05:06:07")
         ' as stored once marker 1 was deleted, the photo reopened and marker 1 given out again
         inv._cFlds.SetImageMarkers("2|0.2|0.2#3|0.3|0.3#1|0.1|0.1", "Image_1")
         ClickPhoto(img, New Point(40, 40))

@@ -357,32 +357,7 @@ Public Class SheetTests
                                                       End Sub))
             Raise(miles, "DoubleClick")
             Assert.Equal("12", miles.Text)
-
-            Dim birthday = con._cFlds.FindMyControl("Contact_Birthday")
-            Steps.Queue(Steps.Click("Continue"))
-            Raise(birthday, "DoubleClick")
-            Assert.Equal(Date.Today, CDate(birthday.Text))
-
-            Dim comments = con._cFlds.FindMyControl("Comments")
-            Steps.Queue(Steps.OnForm(Of dlgMemoEditor)(Sub(d)
-                                                          d.TextBox1.Text = "called twice"
-                                                          d.btnOK.PerformClick()
-                                                      End Sub))
-            Raise(comments, "DoubleClick")
-            Assert.Equal("called twice", comments.Text)
-        Finally
-            con._fPage.btnCancel.PerformClick()
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub CalculatorStartsANewSumWithTheNumberTypedAfterAResult()
-        Dim key = NewContact(Tag(), "W4calc")
-        gBase.OpenNextPage("Contacts", key, False, "")
-        Dim con = Tbl("Contacts")
-        con._fPage.btnEdit.PerformClick()
-        Try
-            Dim miles = con._cFlds.FindMyControl("Distance_Miles")
+            ' a number typed after a result starts a new sum
             Steps.Queue(Steps.OnForm(Of dlgCalculator)(Sub(d)
                                                           d.Button7.PerformClick()
                                                           d.btnPlus.PerformClick()
@@ -396,6 +371,19 @@ Public Class SheetTests
                                                       End Sub))
             Raise(miles, "DoubleClick")
             Assert.Equal("4", miles.Text)
+
+            Dim birthday = con._cFlds.FindMyControl("Contact_Birthday")
+            Steps.Queue(Steps.Click("Continue"))
+            Raise(birthday, "DoubleClick")
+            Assert.Equal(Date.Today, CDate(birthday.Text))
+
+            Dim comments = con._cFlds.FindMyControl("Comments")
+            Steps.Queue(Steps.OnForm(Of dlgMemoEditor)(Sub(d)
+                                                          d.TextBox1.Text = "called twice"
+                                                          d.btnOK.PerformClick()
+                                                      End Sub))
+            Raise(comments, "DoubleClick")
+            Assert.Equal("called twice", comments.Text)
         Finally
             con._fPage.btnCancel.PerformClick()
         End Try
