@@ -74,6 +74,7 @@ Friend NotInheritable Class gPrintGrid
 
             If ConvertDataTableToBitmap(thisTbl, fldNames, fldLabels, fldTypes, fldFmts, fldVisible, fldControls, bitmapFileName, columnWidths, fontName, fontSize, showMessages) Then
                 gFiles.LaunchFile(bitmapFileName, 0, False)
+                rtnValue = True
             End If
 
         Catch excp As Exception
@@ -124,7 +125,9 @@ Friend NotInheritable Class gPrintGrid
             ' Both HDCs are released before the bitmap is saved or copied, because GDI+ cannot
             ' draw through a Graphics while its HDC is held.
             Grafx.ReleaseHdc(dc2)
+            dc2 = IntPtr.Zero
             memGrafx.ReleaseHdc(dc1)
+            dc1 = IntPtr.Zero
 
             If sFilePath.Length > 0 Then
                 bmp.Save(sFilePath, System.Drawing.Imaging.ImageFormat.Bmp)
@@ -137,6 +140,11 @@ Friend NotInheritable Class gPrintGrid
         Catch excp As Exception
             gLogs.WriteToLog(excp, showMessages, "")
         Finally
+            If dc2 <> IntPtr.Zero Then Grafx.ReleaseHdc(dc2)
+            If dc1 <> IntPtr.Zero Then memGrafx.ReleaseHdc(dc1)
+            memGrafx.Dispose()
+            bmp.Dispose()
+            Grafx.Dispose()
             Grafx = Nothing
             bmp = Nothing
             memGrafx = Nothing
@@ -198,6 +206,7 @@ Friend NotInheritable Class gPrintGrid
         Dim fldFmts As String = ""
         Dim fldVisible As String = ""
         Dim fldControls As String = ""
+        Dim fldWidths As String = ""
         Dim columnList() As String = Nothing
         Dim i As Integer = 0
 
@@ -236,7 +245,7 @@ Friend NotInheritable Class gPrintGrid
                                 ' columnList is indexed by the table's column position, so
                                 ' columnWidths entries line up with all table columns, not with
                                 ' the chosen subset.
-                                ReDim columnList(includedColumns.Count - 1)
+                                ReDim columnList(thisTbl.Columns.Count - 1)
                             Else
                                 columnList = columnWidths.Split("|")
                             End If
@@ -249,11 +258,11 @@ Friend NotInheritable Class gPrintGrid
                                 If Not includedColumns.Contains(sColumnName) Then
                                     thisTbl.Columns.Remove(sColumnName)
                                 Else
-                                    fldNames &= sColumnName & "|"
+                                    fldNames = sColumnName & "|" & fldNames
 
                                     ' Get The Data Type - Remember - Schemas Use Direct Sql So Always Translates The Value
                                     Dim sColumnType As String = mData.TranslateSystemTypeToCustom(thisTbl.Columns(i).DataType.ToString, False)
-                                    fldTypes &= sColumnType & "|"
+                                    fldTypes = sColumnType & "|" & fldTypes
 
                                     ' If no column width passed in then set a default column width
                                     If columnList(i) Is Nothing Then columnList(i) = ""
@@ -270,16 +279,18 @@ Friend NotInheritable Class gPrintGrid
                                         End Select
                                     End If
 
+                                    fldWidths = columnList(i) & "|" & fldWidths
+
                                     ' Compile Lists Needed For Properly Formatting A MultiFieldTextCtrl Display
                                     '   Field Names are never changed and should be standard in lower case, however
                                     '       field Labels may be changed such that capitals, spaces and numbers are allowed
                                     sColumnType = mData.TranslateSystemTypeToCustom(thisTbl.Columns(i).DataType.ToString, True)
-                                    fldFmts &= sColumnType & "|"
+                                    fldFmts = sColumnType & "|" & fldFmts
 
                                     ' For example, "Balance_Due" becomes the label "Balance Due".
-                                    fldLabels &= sColumnName.Replace("_", " ") & "|"
-                                    fldVisible &= "x|"
-                                    fldControls &= "txt|"
+                                    fldLabels = sColumnName.Replace("_", " ") & "|" & fldLabels
+                                    fldVisible = "x|" & fldVisible
+                                    fldControls = "txt|" & fldControls
                                 End If
                             Next i
 
@@ -290,14 +301,16 @@ Friend NotInheritable Class gPrintGrid
                             fldFmts = fldFmts.Substring(0, fldFmts.Length - 1)
                             fldVisible = fldVisible.Substring(0, fldVisible.Length - 1)
                             fldControls = fldControls.Substring(0, fldControls.Length - 1)
-                            columnWidths = String.Join("|", columnList)
+                            fldWidths = fldWidths.Substring(0, fldWidths.Length - 1)
 
                             If promptUserForFields And columnWidths.Length = 0 Then
-                                columnWidths = InputBox("Edit field column widths", "Set Column Widths", columnWidths)
+                                columnWidths = InputBox("Edit field column widths", "Set Column Widths", fldWidths)
+                            Else
+                                columnWidths = fldWidths
                             End If
 
                             If thisTbl.Columns.Count > 0 Then
-                                rtnValue = ConvertDataTableToBitmap(thisTbl, fldNames, fldLabels, fldTypes, fldFmts, fldVisible, fldControls, saveBitmapPath, columnWidths, "Arial", 9, True)
+                                rtnValue = ConvertDataTableToBitmap(thisTbl, fldNames, fldLabels, fldTypes, fldFmts, fldVisible, fldControls, saveBitmapPath, columnWidths, "Arial", 9, showMessages)
                             End If
                         End If
                     End If
@@ -322,6 +335,7 @@ Friend NotInheritable Class gPrintGrid
         Dim rtnValue As Boolean = False
         Dim activeDlg As baseDlg = New baseDlg
         Dim activeGrid As ctrlSheet = New ctrlSheet
+        Dim gridFont As Font = Nothing
         Dim i As Integer = 0
 
         Try
@@ -334,7 +348,8 @@ Friend NotInheritable Class gPrintGrid
                 ' when the dialog is enlarged below.
                 .Width = activeDlg.Width - 16
                 .Height = activeDlg.Height - 40
-                .Font = New Font(fontName, fontSize, FontStyle.Regular)
+                gridFont = New Font(fontName, fontSize, FontStyle.Regular)
+                .Font = gridFont
                 ' Not AnchorStyles.None is the complement of zero, which sets every anchor bit, so
                 ' the grid follows all four dialog edges.
                 .Anchor = Not AnchorStyles.None
@@ -366,6 +381,10 @@ Friend NotInheritable Class gPrintGrid
             End If
         Catch excp As Exception
             gLogs.WriteToLog(excp, showMessages, "")
+        Finally
+            activeDlg.Dispose()
+            activeGrid.Dispose()
+            If gridFont IsNot Nothing Then gridFont.Dispose()
         End Try
 
         Return rtnValue
@@ -391,21 +410,29 @@ Friend NotInheritable Class gPrintGrid
             ' we gather the basic span dimension for each.
             MeasureActiveGridsize(thisGrid, width, height)
             Dim bg As Graphics = thisGrid.CreateGraphics()
+            Dim gp As Graphics = Nothing
+            Dim hdc1 As IntPtr = IntPtr.Zero
+            Dim hdc2 As IntPtr = IntPtr.Zero
 
-            ' Instantiate bitmap object to proper dimension 
-            rtnValue = New Bitmap(width, height, bg)
-            Dim gp As Graphics = Graphics.FromImage(rtnValue)
-            Dim hdc1 As IntPtr = gp.GetHdc()
-            Dim hdc2 As IntPtr = bg.GetHdc()
-            BitBlt(hdc1, 0, 0, width, height, hdc2, 0, 0, SRC)
-            ' Both HDCs are released before returning, so the caller can draw on or save the
-            ' bitmap.
-            bg.ReleaseHdc(hdc2)
-            gp.ReleaseHdc(hdc1)
-            bg = Nothing
-            gp = Nothing
-            hdc1 = Nothing
-            hdc2 = Nothing
+            Try
+                ' Instantiate bitmap object to proper dimension 
+                rtnValue = New Bitmap(width, height, bg)
+                gp = Graphics.FromImage(rtnValue)
+                hdc1 = gp.GetHdc()
+                hdc2 = bg.GetHdc()
+                BitBlt(hdc1, 0, 0, width, height, hdc2, 0, 0, SRC)
+            Finally
+                ' Both HDCs are released before returning, so the caller can draw on or save the
+                ' bitmap.
+                If hdc2 <> IntPtr.Zero Then bg.ReleaseHdc(hdc2)
+                If hdc1 <> IntPtr.Zero Then gp.ReleaseHdc(hdc1)
+                If gp IsNot Nothing Then gp.Dispose()
+                bg.Dispose()
+                bg = Nothing
+                gp = Nothing
+                hdc1 = Nothing
+                hdc2 = Nothing
+            End Try
         Catch excp As Exception
             gLogs.WriteToLog(excp, showMessages, "")
         End Try
