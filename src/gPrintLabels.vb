@@ -77,7 +77,7 @@ Friend Class gPrintLabels
     Private Shared _lblRowsPerPgS6 As Integer = 3
     Private Shared _lblColsPerPgS6 As Integer = 2
 
-    Private Shared _pgTopS6 As Single = 2
+    Private Shared _pgTopS6 As Single = 0.5
     Private Shared _pgBtmS6 As Single = 0.5
     Private Shared _pgLeftS6 As Single = 0.25
     Private Shared _pgRightS6 As Single = 0.25
@@ -358,7 +358,7 @@ Friend Class gPrintLabels
                     marginLeftInches = _pgLeftR60
                     marginRightInches = _pgRightR60
 
-                Case "shipping (10)"
+                Case "shipping (10)", "shipping"
                     labelWidthInches = _lblWidthS
                     labelHeightInches = _lblHeightS
                     rowsPerPage = _lblRowsPerPgS
@@ -431,21 +431,24 @@ Friend Class gPrintLabels
                     .MarginLeftInches = marginLeftInches
                     .MarginRightInches = marginRightInches
 
-                    ' An empty name leaves PrinterSettings untouched.
-                    If printerName.Length > 0 Then .PrinterSettings.PrinterName = printerName
+                    Try
+                        ' An empty name leaves PrinterSettings untouched.
+                        If printerName.Length > 0 Then .PrinterSettings.PrinterName = printerName
 
-                    If showPrintPreview Then
-                        .PrintPreview()
-                    Else
-                        .Print()
-                    End If
-
-                    .Dispose()
+                        If showPrintPreview Then
+                            .PrintPreview()
+                        Else
+                            .Print()
+                        End If
+                    Finally
+                        .Dispose()
+                    End Try
                 End With
-                dgView.Dispose()
             End If
         Catch ex As Exception
             gLogs.WriteToLog(ex, True, "")
+        Finally
+            dgView.Dispose()
         End Try
     End Sub
 
