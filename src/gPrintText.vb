@@ -36,6 +36,8 @@ Friend NotInheritable Class gPrintText
 
         Catch ex As Exception
             WriteToLog(ex, True, "")
+        Finally
+            tmpFont.Dispose()
         End Try
     End Sub
 
@@ -76,6 +78,7 @@ Friend NotInheritable Class gPrintText
                         tmpFinalText = .Rtf
                     End If
 
+                    .Dispose()
                     tmpRTF = Nothing
                 End With
             Else
