@@ -217,8 +217,8 @@ Friend NotInheritable Class gReplication
                 _repTbl = gData.ReadDataTable(mData.CurrentConnectionString, "SELECT " &
                     "Setting_Name, Setting_Value FROM " & gBase._tblSysRep &
                     " WHERE " & mData.FILTER_ACTIVE, "", gBase._tblSysRep, "", "", "", "", "", 0, False)
-                VerifyRepSettings = (_repTbl IsNot Nothing)
             End If
+            VerifyRepSettings = (_repTbl IsNot Nothing)
         Catch ex As Exception : VerifyRepSettings = False : WriteToRepLogs(ex.Message & vbCrLf & ex.ToString)
         End Try
     End Function
@@ -236,7 +236,7 @@ Friend NotInheritable Class gReplication
                 Next
             End If
         Catch ex As Exception
-            RepSettingByName = CStr(False)
+            RepSettingByName = ""
         End Try
     End Function
 
@@ -267,6 +267,7 @@ Friend NotInheritable Class gReplication
                     ReDim allPkgNames(0)
                     tableLoop = -1
                     For pkgLoop = 0 To lstPkg.GetUpperBound(0)
+                        If lstPkg(pkgLoop).Length = 0 Then Continue For
                         Dim fils() As String = Directory.GetFiles(lstPkg(pkgLoop))
                         If fils IsNot Nothing Then
                             For Each fil In fils
@@ -333,6 +334,7 @@ Friend NotInheritable Class gReplication
                 _repIsBusy = False
             End If
         Catch ex As Exception
+            _repIsBusy = False
             WriteToRepLogs(ex.Message & vbCrLf & ex.ToString)
         Finally
             lstPkg = Nothing
@@ -408,12 +410,12 @@ Friend NotInheritable Class gReplication
                                         Else
                                             'No file is listed... (LH#1316)
                                             str = ReadItemFromInfoFile(lstFiles(fileIndex), Info_IsEmptyPackage)
-                                            ' An empty package ends validation at once with True,
-                                            ' leaving the remaining folder entries as they are.
+                                            ' An empty package ends the checks for its own folder
+                                            ' and keeps its folder entry.
                                             If str = "1" Then
                                                 'Empty rep package, jump out, do not delete
                                                 PartnerValidateAllFilesAreIn = True
-                                                GoTo Cleanup
+                                                Exit For
                                             End If
                                             str = ReadItemFromInfoFile(lstFiles(fileIndex), Info_FileNames)
                                             If str.Length > 0 Then
@@ -449,6 +451,7 @@ Friend NotInheritable Class gReplication
                     End If
                 End If
             Next
+            PartnerValidateAllFilesAreIn = False
             For fldrIndex = 0 To fldrList.GetUpperBound(0)
                 If fldrList(fldrIndex).Length > 0 Then
                     PartnerValidateAllFilesAreIn = True
@@ -460,7 +463,6 @@ Friend NotInheritable Class gReplication
             lstFiles = Nothing
             lstFileNames = Nothing
         End Try
-Cleanup:
     End Function
 
     Friend Shared Sub PartnerSendPackage(ByVal isSendingManually As Boolean, Optional clientReturnDate As String = "", Optional clientSendDate As String = "",
@@ -694,11 +696,12 @@ Cleanup:
         Dim xCounter As Integer = 0
         Try
             zipSize.Sort()
-            For counter = zipSize.Count - 1 To 0 Step -1
+            For counter = 0 To zipSize.Count - 1
                 For xCounter = 0 To zipKeys.Count - 1
                     If zipKeys(xCounter).ToString.EndsWith("-" & zipSize(counter).ToString) Then
                         sortZipFiles.Add(zipFiles(xCounter))
                         sortZipSize.Add(zipSize(counter))
+                        zipKeys(xCounter) = ""
                         Exit For
                     End If
                 Next
@@ -968,14 +971,13 @@ Cleanup:
                             If showProgressBar Then gWait.ShowProgressBar("Processing " &
                                            tableName.Replace("_", " ") & "...")
                             Dim readSql As String = "SELECT * FROM " & tableName
-                            If tableFilter.Length > 0 Then readSql &= (" WHERE " & tableFilter)
 
                             Dim fltr As String = tableFilter
                             If tableFilter.Length > 0 Then
                                 Dim allFlds As ArrayList = gBase.ReadFieldList(tableName, "", "", "", True, True)
                                 Dim allFltr() As String = Nothing
                                 If fltr.Contains(" OR ") Then
-                                    allFltr = fltr.Split(" ")
+                                    allFltr = fltr.Split(New String() {" OR "}, StringSplitOptions.None)
                                 Else
                                     ReDim allFltr(0)
                                     allFltr(0) = fltr
@@ -1014,10 +1016,10 @@ Cleanup:
                             End If
 
                             If fltr.Length > 0 Then
-                                If readSql.Length > 0 Then
+                                If readSql.Contains(" WHERE ") Then
                                     readSql &= " AND (" & fltr & ")"
                                 Else
-                                    readSql = " WHERE " & fltr
+                                    readSql &= " WHERE (" & fltr & ")"
                                 End If
                             End If
 
@@ -1025,11 +1027,11 @@ Cleanup:
                             dscFlds.Clear()
 
                             ' Non-system tables read from a non-BDF source are fetched in sixteen
-                            ' slices by the first character of the key field, 0–9 then A–F,
-                            ' instead of in one query. System tables and BDF sources are always
+                            ' slices by the first character of the key field, 0–9 then A–F, and
+                            ' a last slice for every other key, instead of in one query. System tables and BDF sources are always
                             ' read in a single query with an empty section tag.
                             If Not sysTblNames.Contains("|" & tableName & "|") And Not isSrcBDF Then
-                                For index1 = 0 To 15
+                                For index1 = 0 To 16
                                     If showProgressBar Then gWait.ShowProgressBar("Please wait... reading " &
                                                             tableName & ", Section " & index1.ToString & "+")
 
@@ -1048,10 +1050,11 @@ Cleanup:
                                     ' statement already has a WHERE, otherwise it adds its own
                                     ' WHERE.
                                     Dim select2 = readSql
+                                    Dim keyFilter As String = If(index1 = 16, mData.KeyNotHexFilter(defFldName), defFldName & " LIKE '" & tmpStr & "%'")
                                     If readSql.Contains(" WHERE ") Then
-                                        select2 &= " AND " & defFldName & " LIKE '" & tmpStr & "%'"
+                                        select2 &= " AND " & keyFilter
                                     Else
-                                        select2 &= " WHERE " & defFldName & " LIKE '" & tmpStr & "%'"
+                                        select2 &= " WHERE " & keyFilter
                                     End If
 
                                     dscTbls.Add(select2)
