@@ -498,6 +498,10 @@ Friend Class gResource
             gLogs.WriteToLog(ex, promptUser, "")
             recsAdded = -1
         Finally
+            If Not tableObj Is Nothing Then
+                tableObj._isImporting = False
+                tableObj._checkDuplicates = True
+            End If
             gWait.ShowProgressBar("")
             dtData = Nothing
             fldList = Nothing
@@ -574,8 +578,8 @@ Friend Class gResource
     Friend Shared Sub ResourceFolderCleanup()
         On Error Resume Next
         Dim resFilePath As String = gFiles.ResourceFolder & _resourceDB
-        Dim resZip As String = _resourceDB.Replace(".dll", ".zip")
         Dim tempFolder As String = gFiles.GetTempDirectory()
+        Dim resZip As String = tempFolder & _resourceDB.Replace(".dll", ".zip")
         Dim tempFile As String = tempFolder & "TempResDLL\"
         If resZip.Length > 0 Then
             If IO.File.Exists(resZip) Then
