@@ -218,7 +218,7 @@ Friend NotInheritable Class gSystemDesigns
                     Visible = "|x|x||||x|x|x|x|x|x|x|x|x|x|||"
                     ' Edit_Year and Edit_Year_Month are calculated from Edit_Date_Time and are not
                     ' visible; Edit_Year_Month leads the record ID.
-                    Calcs = "|@DEFAULT(Yes)|@DEFAULT(No)|@DEFAULT(Yes)|@EDITOR|@EDITDATENUM|||@EDITDATE([Edit_Date_Time])||||||||@YEAR([Edit_Date_Time])|@YEAR-MONTH([Edit_Date_Time])|[Edit_Year_Month]:  [Table_Name] - [Editor_Name] [Edit_Action] ([[Edit_Date_Time]) [Reference_No]"
+                    Calcs = "|@DEFAULT(Yes)|@DEFAULT(No)|@DEFAULT(Yes)|@EDITOR|@EDITDATENUM|||@EDITDATE([Edit_Date_Time])||||||||@YEAR([Edit_Date_Time])|@YEAR-MONTH([Edit_Date_Time])|[Edit_Year_Month]:  [Table_Name] - [Editor_Name] [Edit_Action] ([Edit_Date_Time]) [Reference_No]"
                     Controls = "txt|chktxt|chktxt|txt|txt|txt|txt|txt|txt-ro|txt|txt|txt|txt|txt|txt-script-8|txt-mm|txt|txt|txt"
                     Buttons = "||||||||||||||||||"
                     Widths = "1|1|1|1|1|1|1|1|1|1.33|1.16|1.51|1.75|1.25|1|1|1|1|1"
@@ -240,7 +240,7 @@ Friend NotInheritable Class gSystemDesigns
                     crossLinkFld = ""
                     column2Fld = ""
                     defSort = "Edit_Date_Time ASC, Table_Name ASC, Editor_Name ASC"
-                    filterFlds = "IsActive|Parent_Table_Name"
+                    filterFlds = "IsActive|Table_Name"
                     typeAheadFlds = ""
                     cFmt = ""
                     parentTable = ""
