@@ -343,10 +343,10 @@ Friend NotInheritable Class gText
                         wrkVal = "Related Table (Grid)"
                     Case controlType.StartsWith("ctrllinks")
                         wrkVal = "Jump! Links"
-                    Case controlType.StartsWith("ctrltable")
-                        wrkVal = "Related Table (List)"
                     Case controlType.StartsWith("ctrltablegc")
                         wrkVal = "Related Table (Subform)"
+                    Case controlType.StartsWith("ctrltable")
+                        wrkVal = "Related Table (List)"
                     Case controlType.StartsWith("ctrltextlist")
                         wrkVal = "List of Items"
                     Case controlType.StartsWith("time")
@@ -545,10 +545,10 @@ Friend NotInheritable Class gText
                 If File.Exists(tempFile) Then
                     Dim tempRTF As String = gFiles.CreateTempDirTempFile(".rtf", "", "")
                     If gMSWord.ConvertHTMLDocToRTF(tempFile, tempRTF) Then
-                        Dim thisRTB As New RichTextBox
-                        thisRTB.LoadFile(tempRTF)
-                        wrkVal = thisRTB.Rtf
-                        thisRTB = Nothing
+                        Using thisRTB As New RichTextBox
+                            thisRTB.LoadFile(tempRTF)
+                            wrkVal = thisRTB.Rtf
+                        End Using
                     End If
                 End If
             End If
@@ -736,7 +736,7 @@ Friend NotInheritable Class gText
                 thisValue = curPropItem.Id
                 Select Case thisValue
                     Case 36867
-                        wrkForm = System.Text.Encoding.ASCII.GetString(curPropItem.Value())
+                        wrkForm = System.Text.Encoding.ASCII.GetString(curPropItem.Value()).TrimEnd(ControlChars.NullChar)
                         Exit For
                     Case Else
                 End Select
@@ -776,6 +776,7 @@ Friend NotInheritable Class gText
         Finally
             ' This clears any progress message the caller is showing.
             gWait.ShowProgressBar("")
+            thisImg.Dispose()
         End Try
 
         Return wrkForm
@@ -872,6 +873,7 @@ Friend NotInheritable Class gText
 
         Dim wrkVal As Boolean = True
         Dim thisProc As New Process
+        Dim procStarted As Boolean = False
 
         Try
             thisProc.StartInfo.FileName = filePath
@@ -899,7 +901,7 @@ Friend NotInheritable Class gText
 
             End If
 
-            thisProc.Start()
+            procStarted = thisProc.Start()
 
         Catch ex As Exception
             ' A missing association is detected from the message text. For a .png, the file is
@@ -919,7 +921,7 @@ Friend NotInheritable Class gText
             End If
         Finally
             ' When printing, waits until the printing program is idle, then closes its window.
-            If intOption = 1 Then
+            If intOption = 1 And procStarted Then
                 If thisProc.HasExited = False Then
                     thisProc.WaitForInputIdle()
                     thisProc.CloseMainWindow()
@@ -976,30 +978,51 @@ Friend NotInheritable Class gText
             Select Case e.KeyCode
                 Case Keys.NumPad0, Keys.D0
                     convCode = "0"
-                Case Keys.NumPad1, Keys.D1, Keys.OemSemicolon
+                Case Keys.NumPad1, Keys.D1
                     convCode = "1"
                     If e.Shift Then convCode = "!"
-                Case Keys.NumPad2, Keys.D2, Keys.OemQuestion
+                Case Keys.NumPad2, Keys.D2
                     convCode = "2"
                     If e.Shift Then convCode = "@"
-                Case Keys.NumPad3, Keys.D3, Keys.Oemtilde
+                Case Keys.NumPad3, Keys.D3
                     convCode = "3"
                     If e.Shift Then convCode = "#"
-                Case Keys.NumPad4, Keys.D4, Keys.OemOpenBrackets
+                Case Keys.NumPad4, Keys.D4
                     convCode = "4"
                     If e.Shift Then convCode = "$"
-                Case Keys.NumPad5, Keys.D5, Keys.OemPipe
+                Case Keys.NumPad5, Keys.D5
                     convCode = "5"
                     If e.Shift Then convCode = "%"
-                Case Keys.NumPad6, Keys.D6, Keys.OemCloseBrackets
+                Case Keys.NumPad6, Keys.D6
                     convCode = "6"
                     If e.Shift Then convCode = "^"
-                Case Keys.NumPad7, Keys.D7, Keys.OemQuotes
+                Case Keys.NumPad7, Keys.D7
                     convCode = "7"
                     If e.Shift Then convCode = "&"
-                Case Keys.NumPad8, Keys.D8, Keys.Oem8
+                Case Keys.NumPad8, Keys.D8
                     convCode = "8"
                     If e.Shift Then convCode = "*"
+                Case Keys.OemSemicolon
+                    convCode = ";"
+                    If e.Shift Then convCode = ":"
+                Case Keys.OemQuestion
+                    convCode = "/"
+                    If e.Shift Then convCode = "?"
+                Case Keys.Oemtilde
+                    convCode = "`"
+                    If e.Shift Then convCode = "~"
+                Case Keys.OemOpenBrackets
+                    convCode = "["
+                    If e.Shift Then convCode = "{"
+                Case Keys.OemPipe
+                    convCode = "\"
+                    If e.Shift Then convCode = "|"
+                Case Keys.OemCloseBrackets
+                    convCode = "]"
+                    If e.Shift Then convCode = "}"
+                Case Keys.OemQuotes
+                    convCode = "'"
+                    If e.Shift Then convCode = """"
                 Case Keys.NumPad9, Keys.D9
                     convCode = "9"
                     If e.Shift Then convCode = "("
@@ -1023,7 +1046,7 @@ Friend NotInheritable Class gText
                     convCode = "back"
                 Case Keys.Cancel, Keys.Clear, Keys.ShiftKey, Keys.End, Keys.Home, Keys.Left, Keys.Up, Keys.Right, Keys.Down, Keys.Select, Keys.Print, Keys.Execute
                     convCode = ""
-                Case Keys.F1, Keys.F2, Keys.F3, Keys.F4, Keys.F6, Keys.F7, Keys.F8, Keys.F9, Keys.F10, Keys.F11, Keys.F12
+                Case Keys.F1, Keys.F2, Keys.F3, Keys.F4, Keys.F5, Keys.F6, Keys.F7, Keys.F8, Keys.F9, Keys.F10, Keys.F11, Keys.F12
                     convCode = ""
                 Case Keys.F13, Keys.F14, Keys.F15, Keys.F16, Keys.F17, Keys.F18, Keys.F19, Keys.F20, Keys.F21, Keys.F22, Keys.F23, Keys.F24, Keys.NumLock, Keys.Scroll, Keys.Control
                     convCode = ""
@@ -1657,6 +1680,7 @@ Friend NotInheritable Class gText
                                 txtAry(rowIdx) = txtAry(rowIdx).Trim
                             Else
                                 newValue = txtAry(rowIdx).Trim
+                                txtAry(rowIdx) = ""
                             End If
 
                             cellAry(rowIdx, colIdx) = newValue
@@ -1762,11 +1786,11 @@ Friend NotInheritable Class gText
                 Case "date", "shortdate", "d"
                     wrkVal = "d"
                 Case "longdate"
-                    wrkVal = "dd"
+                    wrkVal = "D"
                 Case "time", "shorttime", "t", "short time"
                     wrkVal = "t"
                 Case "longtime", "long time"
-                    wrkVal = "tt"
+                    wrkVal = "T"
                 Case "shortdatetime", "dt"
                     wrkVal = "MM/dd/yyyy  hh:mm:ss tt"
                 Case "number", "n"
@@ -2045,7 +2069,7 @@ Friend NotInheritable Class gText
                 itemValue = newText
                 newText = itemValue.Substring(0, 3)
                 If useParentheses Then
-                    newText &= "(" & itemValue.Substring(3, 3) & ") "
+                    newText = "(" & newText & ") " & itemValue.Substring(3, 3)
                 Else
                     newText &= "-" & itemValue.Substring(3, 3)
                 End If
@@ -3075,7 +3099,7 @@ Friend NotInheritable Class gText
                                 wrkMo = fieldValue.Substring(0, 1)
                                 wrkDy = fieldValue.Substring(1, 1)
                             Else
-                                wrkYr = fieldValue.Substring(fieldValue.Length - 2)
+                                wrkYr = Date.Today.Year.ToString.Substring(0, 2) & fieldValue.Substring(fieldValue.Length - 2)
                                 wrkMo = fieldValue.Substring(0, 2)
                                 wrkDy = fieldValue.Substring(2, 2)
                             End If
