@@ -34,6 +34,11 @@ Friend NotInheritable Class gTextSearch
 				worksheet = gData.ReadDataTable(connString, tsSql, "", tableName, "", "", "", "", "", 0, False)
 				If worksheet IsNot Nothing Then
 					If worksheet.Rows.Count > 0 Then
+						' LIKE also reads "_" and "%" in the text as wildcards, so rows without the
+						' literal text are dropped.
+						For i = worksheet.Rows.Count - 1 To 0 Step -1
+							If Not worksheet.Rows(i).ItemArray.Any(Function(v) v.ToString.ToLower.Contains(textToFind.ToLower)) Then worksheet.Rows.RemoveAt(i)
+						Next
 						If Not returnAllFields Then
 							'remove fields not in the navFields string
 							navFields = "|" & navFields & "|"
