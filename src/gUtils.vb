@@ -266,9 +266,10 @@ Friend NotInheritable Class gUtils
     ''' example, 12 points at 96 DPI gives 16 pixels.
     ''' </summary>
     Friend Shared Function PointsToPixels(ByRef thisControl As Control, points As Single) As Single
-        Dim g As Graphics = thisControl.CreateGraphics
-        Dim dpi As Single = g.DpiY
-        Return (points * (dpi / 72))
+        Using g As Graphics = thisControl.CreateGraphics
+            Dim dpi As Single = g.DpiY
+            Return (points * (dpi / 72))
+        End Using
     End Function
     ''' <summary>
     ''' Keeps pumping window messages so the UI stays responsive while waiting. Zero or a negative
@@ -352,6 +353,7 @@ Friend NotInheritable Class gUtils
         Finally
             ' Clears the progress bar whether or not reading succeeded.
             gWait.ShowProgressBar("")
+            pic.Dispose()
         End Try
         Return dateTakenText
     End Function
@@ -508,8 +510,7 @@ Friend NotInheritable Class gUtils
         Dim successfull As Boolean = False
         Dim bookMarkName As String
         Dim bookMarkUrl As String
-        Dim userName As String = Environment.UserName
-        Dim folderBase As String = "C:\Users\" & userName & "\Favorites\"
+        Dim folderBase As String = Environment.GetFolderPath(Environment.SpecialFolder.Favorites) & "\"
         Try
             ' The lists are replaced before any reading starts, so the caller always gets new
             ' lists, even empty or partial ones on failure.
@@ -633,9 +634,9 @@ Friend NotInheritable Class gUtils
         Try
             If listText.Length > 0 Then
                 If listText.Contains(vbCrLf) Then
-                    separatedEmails = listText.Split(vbCr)
-                ElseIf listText.Contains(vbCrLf) Then
-                    separatedEmails = listText.Split(vbCr)
+                    separatedEmails = listText.Split(New String() {vbCrLf}, StringSplitOptions.None)
+                ElseIf listText.Contains(vbLf) Then
+                    separatedEmails = listText.Split(vbLf)
                 ElseIf listText.Contains(";") Then
                     listText = listText.Replace("; ", ";")
                     separatedEmails = listText.Split(";")
@@ -678,7 +679,7 @@ Friend NotInheritable Class gUtils
     Friend Shared Sub SendEmailNote(emailTo As String, emailSubject As String, emailBody As String)
         ' Create a new process
         ' Set the email options
-        Dim htmlLink As String = "mailto:" & emailTo & " " & "?subject=" & emailSubject & " " & "&body=" & emailBody
+        Dim htmlLink As String = "mailto:" & emailTo & "?subject=" & Uri.EscapeDataString(emailSubject) & "&body=" & Uri.EscapeDataString(emailBody)
         Dim psi As New System.Diagnostics.ProcessStartInfo
         Try
             psi.FileName = htmlLink
@@ -856,8 +857,9 @@ Friend NotInheritable Class gUtils
                             aryList(y) = 0
                         Next
                     ElseIf aryList.Length < values.Length Then
+                        Dim oldLen As Integer = aryList.Length
                         ReDim Preserve aryList(values.GetUpperBound(0))
-                        For y = 0 To aryList.GetUpperBound(0)
+                        For y = oldLen To aryList.GetUpperBound(0)
                             aryList(y) = 0
                         Next
                     End If
