@@ -72,6 +72,7 @@ Friend NotInheritable Class gWait
       ' This must be set before Close, or CloseThisForm cancels the close and only hides the form.
       _allowClose = True
       frm.Close()
+      _allowClose = False
       frm = Nothing
       _formIsCreated = False
     End If
@@ -102,15 +103,15 @@ Friend NotInheritable Class gWait
 
       Select Case loc
         Case "Top Left" : left = workArea.Left + 10 : top = workArea.Top + 10
-        Case "Top Middle" : left = (workArea.Width / 2) - (frm.Width / 2) : top = workArea.Top + 10
-        Case "Top Right" : left = workArea.Width - (frm.Width + 20) : top = workArea.Top + 10
-        Case "Center Screen" : left = (workArea.Width / 2) - (frm.Width / 2) : top = (workArea.Height / 2) - (frm.Height / 2)
-        Case "Bottom Left" : left = workArea.Left + 10 : top = workArea.Height - (frm.Height + 20)
-        Case "Bottom Middle" : left = (workArea.Width / 2) - (frm.Width / 2) : top = workArea.Height - (frm.Height + 20)
+        Case "Top Middle" : left = workArea.Left + (workArea.Width / 2) - (frm.Width / 2) : top = workArea.Top + 10
+        Case "Top Right" : left = workArea.Right - (frm.Width + 20) : top = workArea.Top + 10
+        Case "Center Screen" : left = workArea.Left + (workArea.Width / 2) - (frm.Width / 2) : top = workArea.Top + (workArea.Height / 2) - (frm.Height / 2)
+        Case "Bottom Left" : left = workArea.Left + 10 : top = workArea.Bottom - (frm.Height + 20)
+        Case "Bottom Middle" : left = workArea.Left + (workArea.Width / 2) - (frm.Width / 2) : top = workArea.Bottom - (frm.Height + 20)
         ' Any other preference, including an empty one, places the form bottom right. Halves are
         ' Doubles rounded to Integer, e.g. width 1365 and form 350 give 682.5 - 175 = 507.5,
         ' stored as 508.
-        Case Else : left = workArea.Width - (frm.Width + 20) : top = workArea.Height - (frm.Height + 20)
+        Case Else : left = workArea.Right - (frm.Width + 20) : top = workArea.Bottom - (frm.Height + 20)
       End Select
 
       frm.Location = New System.Drawing.Point(left, top)
@@ -145,6 +146,7 @@ Friend NotInheritable Class gWait
           .TopMost = True
           .Text = "Please Wait..."
 
+          ProgressBar1 = New ProgressBar
           With ProgressBar1
             .Size = New System.Drawing.Size(newWidth - 15, 22)
             .Location = New Point(3, 1)
