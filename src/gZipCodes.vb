@@ -198,6 +198,7 @@ Friend NotInheritable Class gZipCodes
                     For tmpStop = 0 To .Rows.Count - 1
                         If .Rows(tmpStop) IsNot Nothing Then
                             testZip = .Rows(tmpStop).Item("Zip_Code").ToString.Trim
+                            If testZip.Length > 5 Then testZip = testZip.Substring(0, 5)
                             gWait.ShowProgressBar("Checking " & testZip & "...")
                             ' Contacts in the searched zip itself are listed at distance 0 without
                             ' a coordinate lookup.
