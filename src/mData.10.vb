@@ -133,6 +133,8 @@ Partial Module mData
 
                             Next intI
 
+                        Else
+                            Exit Try
                         End If
 
                     End If
@@ -252,7 +254,8 @@ Partial Module mData
                     Dim varTempArray() As String = tmpTempFld.Split(CChar(fldDelim))
                     If varNumOrigFlds IsNot Nothing Then
                         For intZ = 0 To varNumOrigFlds.GetUpperBound(0)
-                            fldValue(intZ) = dataTbl.Rows(intI).Item(varNumOrigFlds(intZ))
+                            If dataTbl.Columns.Contains(varNumOrigFlds(intZ)) Then fldValue(intZ) = dataTbl.Rows(intI).Item(varNumOrigFlds(intZ))
+                            If IsDBNull(fldValue(intZ)) Then fldValue(intZ) = 0
                         Next intZ
                     End If
 
@@ -280,6 +283,7 @@ Partial Module mData
                             ' 3.
                             divisor = varTempArray.Length
                             For intZ = 0 To varNumOrigFlds.GetUpperBound(0)
+                                If dataTbl.Columns.Contains(varNumOrigFlds(intZ)) = False Then Continue For
                                 newNumFld = 0
                                 Select Case varNumNewFlds(intZ)
                                     Case FLDTYPE_INT
