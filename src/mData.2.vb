@@ -436,7 +436,7 @@ Partial Module mData
                     If useSQLServer Then
                         Dim svrList As String = SQLServerList
                         If svrList.Length > 0 Then
-                            If Not svrList.Contains(svrName) Then
+                            If Array.IndexOf(svrList.Split("|"c), svrName) < 0 Then
                                 svrList &= "|" & svrName
                             End If
                         Else
@@ -444,7 +444,7 @@ Partial Module mData
                         End If
                         Dim tmpList As String = SQLDatabaseList
                         If tmpList.Length > 0 Then
-                            If Not tmpList.Contains(databaseName) Then
+                            If Array.IndexOf(tmpList.Split("|"c), databaseName) < 0 Then
                                 tmpList &= "|" & databaseName
                             End If
                         Else
@@ -471,7 +471,7 @@ Partial Module mData
                             If svrName.Length > 0 Then
                                 UserPrefSave(_sectionKey, "LastSQLServer", svrName, False)
                                 If tmpName.Length > 0 Then
-                                    UserPrefSave(tmpName, "LastSQLDatabase", tmpName, False)
+                                    UserPrefSave(_sectionKey, "LastSQLDatabase", tmpName, False)
                                 End If
                             End If
 
@@ -600,6 +600,7 @@ exitSub:
                             Else
                                 retDB = ValidateDatabase(connString, fileName, False, "", "", False, True)
                             End If
+                            If retDB.Length > 0 Then Exit Do
 
                             ' An invalid pick offers removal from the list, then the list is shown
                             ' again.
