@@ -28,18 +28,20 @@ Partial Module mData
                                 gWait.ShowProgressBar("Updating " & tblName & "...")
                                 gBase.CloseAllAppObjects(False)
                                 Dim objWasOpen As Boolean = False
+                                Dim rebuilt As Boolean = True
                                 Dim indx As objTbl = Nothing
                                 If (dbType = FileTypeSQLite) Then
                                     'Must Rename original table to Orphan and create new Table, then copy records from both
                                     'Create TMP table as new name and confirm validity
                                     Dim tblNameTMP As String = tblName & "_TMP"
                                     Dim isValid As Boolean = False
+                                    rebuilt = False
                                     indx = gBase.ReferenceToTableObject(objWasOpen, tblName)
                                     ' SQLite tables are rebuilt rather than altered. A _TMP table
                                     ' is built from the design's names, types and lengths. Only
                                     ' the design's fields are copied into it, so any column not in
                                     ' the design is left behind when the original is dropped.
-                                    If gDataSQLite.ValidateTable(isValid, _currentConnString, tblNameTMP, indx._fldNames, indx._fldTypes, indx._fldLengths, True, False) Then
+                                    If indx IsNot Nothing AndAlso gDataSQLite.ValidateTable(isValid, _currentConnString, tblNameTMP, indx._fldNames, indx._fldTypes, indx._fldLengths, True, False) Then
                                         'copy records from original to TMP Table
                                         Dim fldNames As String = indx._fldNames.Replace("|", ", ")
                                         Dim cmd As String = "INSERT INTO " & tblNameTMP & " (" & fldNames & " ) SELECT " & fldNames & " FROM " & tblName
@@ -60,6 +62,7 @@ Partial Module mData
                                                     ' table is looked up again by its original name.
                                                     If gData.TableExists(_currentConnString, tblName) Then
                                                         'Great - done
+                                                        rebuilt = True
                                                     Else
                                                         'Need to review this table - we should not have gotten to this point
                                                     End If
@@ -73,10 +76,14 @@ Partial Module mData
                                     indx = gBase.ReferenceToTableObject(objWasOpen, tblName)
                                 End If
 
-                                ' A table is listed as updated whenever a table object reference
-                                ' was obtained, whatever the SQLite statements returned.
+                                ' A table is listed as updated when a table object reference
+                                ' was obtained and, for SQLite, the rebuild completed.
                                 If (indx Is Nothing = False) Then
-                                    msgUpdate &= tblName & "; "
+                                    If (rebuilt) Then
+                                        msgUpdate &= tblName & "; "
+                                    Else
+                                        msgNoUpdate &= tblName & "; "
+                                    End If
                                     ' Only objects this routine opened are closed. Objects the
                                     ' user already had open stay open.
                                     If (objWasOpen = False) Then
@@ -150,13 +157,14 @@ Partial Module mData
                                     ' BDF files are removed through the data layer. Every other
                                     ' type gets a plain DROP TABLE.
                                     Case FileTypeBDF
-                                        tableResults = CInt(gData.DeleteTable(connString, FileTypeBDF, tName))
+                                        tableResults = If(gData.DeleteTable(connString, FileTypeBDF, tName), 1, -1)
                                     Case Else
                                         tableResults = gData.ExecuteUpdateQuery(connString, "DROP TABLE " & tName, False, False)
                                 End Select
-                                ' This counts every table a removal was issued for, whatever
-                                ' tableResults returned.
-                                found += 1
+                                ' A removal is counted only when it returned above -1.
+                                If (tableResults > -1) Then
+                                    found += 1
+                                End If
                             End If
                         End If
                     Next
