@@ -348,6 +348,7 @@ Partial Module mData
             If tObj IsNot Nothing Then
                 tObj._isImporting = False
                 tObj._isBatchEditing = False
+                tObj._checkDuplicates = True
                 If Not returnObject Then gBase.CloseAppObject(tblToUpdate)
             End If
         End Try
@@ -433,6 +434,7 @@ Partial Module mData
                         fldNames = ""
                         fldTypes = ""
                         fldFormats = ""
+                        fldLengths = ""
                         Dim rtfFld As String = ""
 
                         For x = 0 To allFldNames.GetUpperBound(0)
@@ -586,7 +588,7 @@ Partial Module mData
                         'copy the zipped table packages into the backup folder...
                         For utIdx = 0 To zipArray.Count - 1
                             Dim saveTo As String = saveToFolder & Path.GetFileName(zipArray(utIdx))
-                            File.Copy(zipArray(utIdx), saveTo)
+                            File.Copy(zipArray(utIdx), saveTo, True)
                         Next
 
                     End If
