@@ -172,7 +172,7 @@ Partial Module mData
                                 parsedMonth = fieldValue.Substring(0, 1)
                                 parsedDay = fieldValue.Substring(1, 1)
                             Else
-                                parsedYear = fieldValue.Substring(fieldValue.Length - 2)
+                                parsedYear = Date.Today.Year.ToString.Substring(0, 2) & fieldValue.Substring(fieldValue.Length - 2)
                                 parsedMonth = fieldValue.Substring(0, 2)
                                 parsedDay = fieldValue.Substring(2, 2)
                             End If
@@ -465,9 +465,9 @@ Leave:
                     If originalDataQry.Contains("].") Or originalDataQry.ToUpper.Contains(" * FROM") Then
                         Dim haveTableName As Boolean = False
                         If originalDataQry.ToUpper.Contains(" * FROM") Then
-                            ' IndexOf is case-sensitive while the test above is not, so a query
-                            ' with a lower-case " from " throws here and the call returns False.
-                            Dim tableName0 As String = originalDataQry.Substring(originalDataQry.IndexOf(" FROM ")).Trim
+                            ' The keyword is located in upper-cased text, like the test above, so
+                            ' a lower-case " from " is found as well.
+                            Dim tableName0 As String = originalDataQry.Substring(originalDataQry.ToUpper.IndexOf(" FROM ")).Trim
                             tableName0 = tableName0.Substring("FROM".Length + 1).Trim
                             If tableName0.IndexOf(" ") > 0 Then tableName0 = tableName0.Substring(0, tableName0.IndexOf(" ")).Trim
                             qryTables.Add(tableName0)
