@@ -200,10 +200,19 @@ Partial Module mData
                     ' case-sensitive, as is the " WHERE " test above.
                     For x = allWords.GetUpperBound(0) To 0 Step -1
                         If allWords(x) = "WHERE" Then
-                            ' The new condition goes first and the existing ones follow the AND.
+                            ' The new condition goes first and the existing ones follow the AND,
+                            ' in parentheses up to any GROUP BY or ORDER BY.
                             ' "SELECT * FROM T WHERE A=1" plus "B=2" gives "SELECT * FROM T WHERE
-                            ' B=2 AND  A=1"; the double space comes from Join.
-                            allWords(x) = "WHERE " & moreQuery & " AND "
+                            ' B=2 AND ( A=1 )"; each parenthesis stays a word of its own, so a '@TEXT' prompt is still found.
+                            allWords(x) = "WHERE " & moreQuery & " AND ("
+                            Dim endPos As Integer = allWords.GetUpperBound(0)
+                            For z As Integer = x + 1 To allWords.GetUpperBound(0)
+                                If allWords(z) = "GROUP" Or allWords(z) = "ORDER" Then
+                                    endPos = z - 1
+                                    Exit For
+                                End If
+                            Next
+                            allWords(endPos) &= " )"
                             Exit For
                         End If
                     Next
@@ -211,8 +220,15 @@ Partial Module mData
                     returnQry = String.Join(" ", allWords)
                     allWords = Nothing
                 Else
-                    ' Without a WHERE the condition is appended to the end of the text.
-                    returnQry = currentQuery & " WHERE " & moreQuery
+                    ' Without a WHERE the condition is placed before any GROUP BY or ORDER BY,
+                    ' otherwise appended to the end of the text.
+                    Dim clausePos As Integer = currentQuery.IndexOf(" GROUP BY ")
+                    If clausePos < 0 Then clausePos = currentQuery.IndexOf(" ORDER BY ")
+                    If clausePos >= 0 Then
+                        returnQry = currentQuery.Substring(0, clausePos) & " WHERE " & moreQuery & currentQuery.Substring(clausePos)
+                    Else
+                        returnQry = currentQuery & " WHERE " & moreQuery
+                    End If
                 End If
             End If
 
@@ -397,6 +413,7 @@ Partial Module mData
                         Dim fName As String = beforeFromText(b).ToUpper.Trim
                         If fName.StartsWith("SELECT TOP") Then
                             fName = beforeFromText(b).Substring(10).Trim
+                            fName = fName.Substring(fName.IndexOf(" ") + 1).Trim
                         ElseIf fName.StartsWith("SELECT") Then
                             fName = beforeFromText(b).Substring(6).Trim
                         Else
@@ -620,7 +637,7 @@ Partial Module mData
         Dim x As Integer = 0
 
         Try
-            dataSource = UserPrefRead("ReadDataSource", "LastDataSource", False)
+            dataSource = UserPrefRead("ReadDataSource", "LastImport", False)
             dataPath = ShowListBox(ImportTypesAll, dataSource, "Choose Data Source", True, False, False, False)
             If dataPath.Length = 0 Then Exit Sub
             UserPrefSave("ReadDataSource", "LastImport", dataPath, False)
