@@ -205,7 +205,13 @@ Partial Module mData
         End Get
         Set(ByVal Value As String)
             If Value.Length > 0 Then
-                If Value.Contains(SQL_DELIM) Then Value = Value.Substring(Value.IndexOf(SQL_DELIM) + SQL_DELIM.Length)
+                If Value.Contains(SQL_DELIM) Then
+                    Dim dbs() As String = Value.Split("|"c)
+                    For i As Integer = 0 To dbs.GetUpperBound(0)
+                        If dbs(i).Contains(SQL_DELIM) Then dbs(i) = dbs(i).Substring(dbs(i).IndexOf(SQL_DELIM) + SQL_DELIM.Length)
+                    Next
+                    Value = String.Join("|", dbs)
+                End If
                 If Value.Length > 0 Then
                     gBase.SaveSystemSetting("SQLDatabaseList", Value, True)
                     UserPrefSave(_sqlSectionKey, "SQLDatabaseList", Value, True)
@@ -326,7 +332,7 @@ Partial Module mData
                             Dim tSource As Object(,) = gData.ReadFieldNames(srcConnStr, tblName, True, True)
                             If tSource IsNot Nothing Then
                                 For i = 0 To tSource.GetUpperBound(0)
-                                    If validFieldsForDB.Contains(tSource(i, 1).ToString) Then
+                                    If validFieldsForDB.Contains("|" & tSource(i, 1).ToString & "|") Then
                                         fldNames &= tSource(i, 1).ToString & "|"
                                         fldTypes &= tSource(i, 2).ToString & "|"
                                         fldWidths &= tSource(i, 3).ToString & "|"
@@ -476,7 +482,7 @@ Partial Module mData
                             Dim sSQLRead As String = "SELECT * FROM " & tblName
                             If fldForKey.Length > 0 Then
                                 Dim section As Integer = 0
-                                For section = 0 To 15
+                                For section = 0 To 16
                                     gWait.ShowProgressBar("Please wait... reading " & tblName & ", Section " & section.ToString & "+")
                                     Dim searchVal As String = section.ToString
                                     '   change 10s to A-F
@@ -494,7 +500,7 @@ Partial Module mData
                                         Case 15
                                             searchVal = "F"
                                     End Select
-                                    Dim whereClause As String = sSQLRead & " WHERE " & fldForKey & " LIKE '" & searchVal & "%'"
+                                    Dim whereClause As String = sSQLRead & " WHERE " & If(section = 16, KeyNotHexFilter(fldForKey), fldForKey & " LIKE '" & searchVal & "%'")
                                     ' read the data from the source database (should be 1000+ records)
                                     Dim t As DataTable = gData.ReadDataTable(srcDBName, whereClause,
                                                                "", tblName, "", "", "", "", "", 0, False)
@@ -562,7 +568,7 @@ Partial Module mData
             If tblsToReplicate.Count = 0 Then Exit Sub
             '   export field from each table is the ID field
             ' ask the user for an ID field to distribute the search results by first letter
-            Dim fldForKey As String = InputBox("Does each table have a Key (id) field? If so, enter it here", "Define ID Field", "KeyID OR GuidID")
+            Dim fldForKey As String = InputBox("Does each table have a Key (id) field? If so, enter it here", "Define ID Field", "KeyID")
             fldForKey = fldForKey.Trim
             Dim sqlFilter As String = InputBox("Do you want to add a 'read' filter for these tables?  EACH TABLE MUST BE ABLE TO USE THIS SAME FILTER.", "Add Filter?", "")
             For s = 0 To tblsToReplicate.Count - 1
@@ -592,7 +598,7 @@ Partial Module mData
                             Dim sSQLRead As String = "SELECT * FROM " & tblName
                             If fldForKey.Length > 0 Then
                                 Dim section As Integer = 0
-                                For section = 0 To 15
+                                For section = 0 To 16
                                     gWait.ShowProgressBar("Please wait... reading " & tblName & ", Section " & section.ToString & "+")
                                     Dim searchVal As String = section.ToString
                                     '   change 10s to A-F
@@ -610,7 +616,7 @@ Partial Module mData
                                         Case 15
                                             searchVal = "F"
                                     End Select
-                                    Dim whereClause As String = sSQLRead & " WHERE " & fldForKey & " LIKE '" & searchVal & "%'"
+                                    Dim whereClause As String = sSQLRead & " WHERE " & If(section = 16, KeyNotHexFilter(fldForKey), fldForKey & " LIKE '" & searchVal & "%'")
                                     If sqlFilter.Length > 0 Then whereClause &= " AND " & sqlFilter
                                     ' read the data from the source database (should be 1000+ records)
                                     Dim t As DataTable = gData.ReadDataTable(srcDBName, whereClause,
@@ -649,6 +655,16 @@ Partial Module mData
 
     End Sub
 #End Region
+
+    ' rows whose key does not start with 0-9 or A-F (or has no key)
+    Friend Function KeyNotHexFilter(ByVal fldForKey As String) As String
+        Dim hexFilter As String = ""
+        For Each c As Char In "0123456789ABCDEF"
+            If hexFilter.Length > 0 Then hexFilter &= " OR "
+            hexFilter &= fldForKey & " LIKE '" & c & "%'"
+        Next
+        Return "(NOT (" & hexFilter & ") OR " & fldForKey & " IS NULL)"
+    End Function
 
     Friend Sub ShowDeveloperUtilities(ByVal currentConnection As String, Optional ByVal requireBackdoorPwd As Boolean = True)
         Dim isOK As Boolean = True
