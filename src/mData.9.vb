@@ -149,6 +149,7 @@ Partial Module mData
                 Else
                     MessageBox.Show("No records found for '" & textToFind & "'", "No Matches", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
+                successful = True
             End If
 
         Catch ex As Exception
@@ -643,6 +644,7 @@ Partial Module mData
                                         'add to _#
                                         If (I + J) < dataTbl.Rows.Count Then
                                             For K = 0 To fldNamesArr2.Count - 1
+                                                If fldNamesArr2(K).Length = 0 Then Continue For
                                                 Dim aNameC As String = fldNamesArr2(K) & "_" & (J + 1).ToString
                                                 ' The value from row I+J goes into the column with
                                                 ' suffix J+1. The second row of a group fills name_2
@@ -790,8 +792,9 @@ Partial Module mData
                 For I = 0 To argsArr.GetUpperBound(0)
 
                     tmpStr = argsArr(I)
+                    nextNow = 20 + nextChk
 
-                    'really, only want to do this ONE TIME - when i = 0;
+                    'do this for every entry;
                     'keep shrinking the runs of up to 20 extra spaces down to the minimum spacing
                     While nextNow <> nextChk
                         Dim extraSpaces As String = Space(nextNow)
