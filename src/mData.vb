@@ -659,7 +659,7 @@ Partial Module mData
                 ' lists. Nothing here removes entries, so the lists only grow.
                 delimitedValues = SQLServerList
                 If delimitedValues.Length > 0 Then
-                    If Not delimitedValues.Contains(serverName) Then delimitedValues = delimitedValues & "|" & serverName
+                    If Not ("|" & delimitedValues & "|").Contains("|" & serverName & "|") Then delimitedValues = delimitedValues & "|" & serverName
                 Else
                     delimitedValues = serverName
                 End If
@@ -667,7 +667,7 @@ Partial Module mData
 
                 delimitedValues = SQLDatabaseList
                 If delimitedValues.Length > 0 Then
-                    If Not delimitedValues.Contains(databaseName) Then delimitedValues = delimitedValues & "|" & databaseName
+                    If Not ("|" & delimitedValues & "|").Contains("|" & databaseName & "|") Then delimitedValues = delimitedValues & "|" & databaseName
                 Else
                     delimitedValues = databaseName
                 End If
