@@ -341,9 +341,9 @@ Friend Class objContactNotes
                                 ' Clipboard.GetText returns an empty string when the clipboard
                                 ' holds no text, so nothing is parsed in that case.
                                 If msgText.Length > 0 Then
-                                    ' The fields are overwritten only when parsing succeeds. Note
-                                    ' that the sender's address goes into Person_Name and the
-                                    ' sender's name goes into Contact_Subject.
+                                    ' The fields are overwritten only when parsing succeeds. The
+                                    ' sender's name goes into Person_Name and the subject goes
+                                    ' into Contact_Subject.
                                     If gMSOutlook.ParseOutlookMessage(subj, senderName, emailAddress, msgDate, notes, msgText, contactKeyID, _tableName, tempDirectoryPath, _parentTable, customerName) Then
                                         _cFlds.SetFieldValue("Email", "Communication_Type", "")
                                         _cFlds.SetFieldValue(subj, fieldName, "")
@@ -373,6 +373,7 @@ Friend Class objContactNotes
                     Dim pFld As String = fieldName
             End Select
         Catch ex As Exception
+            gLogs.WriteToLog(ex, True, "")
             response = False
         End Try
         Return response
