@@ -773,7 +773,7 @@ Friend Class objContacts
     Private _defSortEx As String = "Contacts_ID ASC"
     Private _formTitleEx As String = "Contacts: People & Places"
     Private _filterFieldsEx As String = "IsActive|State_Name|County|Country|Country_State|Customer_Year|" +
-                                "Industry_Type|Region|Territory_ID|Sales_Tax_Exempt|Contact_Type|Needs_Attention"
+                                "Industry_Type|Region_Name|Territory_ID|Sales_Tax_Exempt|Contact_Type|Needs_Attention"
     Private _typeAheadFieldsEx As String = "City_Name"  'ONLY ONE!
     Private _condFmtValueFieldEX As String = ""
     Friend _usingCustomOptions As Boolean = True
@@ -911,7 +911,7 @@ Friend Class objContacts
                 _childTablesEx = "Contact_Notes"
                 If IsInventory Then
                     _colorFieldsEx = _colorFieldsEx.Replace("|Industry_Type", "")
-                    _filterFieldsEx = _filterFieldsEx.Replace("Industry_Type|Region|Territory_ID|Sales_Tax_Exempt|", "")
+                    _filterFieldsEx = _filterFieldsEx.Replace("Industry_Type|Region_Name|Territory_ID|Sales_Tax_Exempt|", "")
                     ' Replace only removes text that matches exactly, including the "//" or "/"
                     ' marker and the trailing "|". If an option's wording in _optionBtnsEx
                     ' changes, these calls silently stop removing it.
@@ -920,7 +920,7 @@ Friend Class objContacts
                                 "-|", "")
                     _optionBtnsEx = _optionBtnsEx.Replace("|Sales Tax Rates+", "")
                 Else
-                    _filterFieldsEx = _filterFieldsEx.Replace("Region|Territory_ID|", "")
+                    _filterFieldsEx = _filterFieldsEx.Replace("Region_Name|Territory_ID|", "")
                     _optionBtnsEx = _optionBtnsEx.Replace("Add Customer from Clipboard/|" +
                                 "-|", "")
                 End If
@@ -1308,6 +1308,7 @@ Friend Class objContacts
             End Select
 
         Catch ex As Exception
+            gLogs.WriteToLog(ex, True, "")
             success = False
         End Try
         Return success
