@@ -347,7 +347,7 @@ Class objDesign
                                                     ' changes nothing.
                                                     If vl.Contains(newValue) = False Then
                                                         val = String.Join("|", vl)
-                                                        val = val & "|" & newValue
+                                                        If val.Length > 0 Then val = val & "|" & newValue Else val = newValue
                                                         val = val.Replace("|", "; ")
                                                         _cFlds.SetFieldValue(val, fieldName)
                                                     End If
@@ -378,7 +378,7 @@ Class objDesign
                                                         ' doubled separator it leaves is collapsed.
                                                         vl(0) = ""
                                                         val = String.Join("|", vl)
-                                                        val = val.Replace("||", "|")
+                                                        val = val.Replace("||", "|").TrimStart("|"c)
                                                         val = val.Replace("|", "; ")
                                                         _cFlds.SetFieldValue(val, fieldName)
                                                     End If
@@ -422,7 +422,7 @@ Class objDesign
             End If
 
         Catch ex As Exception
-            ' Errors here are not logged; the caller only sees False.
+            WriteToLog(ex)
             success = False
         End Try
 
@@ -521,8 +521,9 @@ Class objDesign
                     Dim sFld As String = SystemFieldUpdateQry()
                     ' Single quotes are doubled for the SQL literal, so "O'Brien" becomes
                     ' "O''Brien".
-                    Dim stmt As String = "UPDATE Contacts SET " & sFld & ", Sales_Tax_Rate_1 = " & CStr(rate1) & ", Sales_Tax_Rate_2 = " & CStr(rate2) & " WHERE State_Name = '" & stateName.Replace("'", "''") & "' "
-                    If stateAbr.Length > 0 Then stmt = stmt & " OR State_Name = '" & stateAbr.Replace("'", "''") & "' AND IsDeleted = 'No'"
+                    Dim stmt As String = "UPDATE Contacts SET " & sFld & ", Sales_Tax_Rate_1 = " & rate1.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", Sales_Tax_Rate_2 = " & rate2.ToString(System.Globalization.CultureInfo.InvariantCulture) & " WHERE (State_Name = '" & stateName.Replace("'", "''") & "' "
+                    If stateAbr.Length > 0 Then stmt = stmt & " OR State_Name = '" & stateAbr.Replace("'", "''") & "'"
+                    stmt = stmt & ") AND IsDeleted = 'No'"
 
                     ' The count of rows changed decides which result message is shown.
                     Dim cnt As Integer = ExecuteUpdateQuery(_connString, stmt)
