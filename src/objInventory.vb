@@ -16,7 +16,7 @@ Friend Class objInventory
     Dim _fldFormatsEx As String = "sys|sys|sys|sys|sys|sys|||||||||n0|n2|||image-m|||||||"
     Dim _fldRequiredEx As String = "||||||xnh|xnh||xnh||||nh|nh|nh|||nh|||||||"
     Dim _fldVisibleEx As String = "|x|x||||x|x|x|x|x|x|x|x|x|x|x|x|x|||||||"
-    Dim _fldCalcsEx As String = "|@DEFAULT(Yes)|@DEFAULT(No)|@DEFAULT(Yes)|@EDITOR|@EDITDATENUM||||@DEFAULT(Start Here)||@DEFAULT(Not Started)|@PHOTODATETIME(Image_1)||SELECT SUM(Item_Quantity) AS Results FROM Inventory_Items WHERE Inventory_KeyID = '[KeyID]' AND IsDeleted = 'No'|SELECT SUM(Item_Value) AS Results FROM Inventory_Items WHERE Inventory_KeyID = '[KeyID]' AND IsDeleted = 'No'||||||[Photo_Title] - [Reference_No]|||@LEFTDASH([Contacts_ID])|@TEXT([Owner_Name]: [Location_Name] - [Group_Title] ([Reference_No]))"
+    Dim _fldCalcsEx As String = "|@DEFAULT(Yes)|@DEFAULT(No)|@DEFAULT(Yes)|@EDITOR|@EDITDATENUM||||@DEFAULT(Start Here)||@DEFAULT(Not Started)|@PHOTODATETIME(Image_1)||SELECT SUM(Item_Quantity) AS Results FROM Inventory_Items WHERE Inventory_KeyID = '[KeyID]' AND IsDeleted = 'No'|SELECT SUM(Item_Value) AS Results FROM Inventory_Items WHERE Inventory_KeyID = '[KeyID]' AND IsDeleted = 'No'||||||[Group_Title] - [Reference_No]|||@LEFTDASH([Contacts_ID])|@TEXT([Owner_Name]: [Location_Name] - [Group_Title] ([Reference_No]))"
     Dim _fldControlsEx As String = "txt|chktxt|chktxt|txt|txt|txt|cbo-refresh|cbo-as|cbo-as|txt|txt-m|cbo-as|txt|txt-ro|txt-ro|txt-ro|cbo-refresh|txt-mmm|image|txt|txt-img-m|txt|txt|txt|txt|txt"
     Dim _fldButtonsEx As String = "|||||||||||||||||||||||||"
     Dim _fldWidthsEx As String = "1|1|1|1|1|1|1|1|1|1|1|1|1|1|1|1|1|1|1|1|1|1|1|1|1|1"
@@ -282,9 +282,13 @@ Friend Class objInventory
                                 Case _parentNavFld  ' Inventory_ID
                                     table = _parentTable
                                     keyFld = _parentKeyFld
-                                Case "Contacts_ID", "InsurerID"
+                                Case "Contacts_ID"
                                     table = _tblContacts
                                     keyFld = "Contacts_KeyID"
+                                    navFld = "Contacts_ID"
+                                Case "InsurerID"
+                                    table = _tblContacts
+                                    keyFld = "InsurerKeyID"
                                     navFld = "Contacts_ID"
                                 Case Else
                                     GoTo Done
@@ -323,9 +327,12 @@ Friend Class objInventory
                             Dim addNew As Boolean = fieldValue.Length = 0
                             Dim keyID As String = ""
                             Select Case fieldName
-                                Case "Contacts_ID", "InsurerID"
+                                Case "Contacts_ID"
                                     table = _tblContacts
                                     keyFld = "Contacts_KeyID"
+                                Case "InsurerID"
+                                    table = _tblContacts
+                                    keyFld = "InsurerKeyID"
                                 Case Else
                                     GoTo Done
                             End Select
@@ -333,8 +340,8 @@ Friend Class objInventory
                             selValue = gBase.AddEditRecord(keyID, addNew, False, False, table, "", "")
                             If selValue.Length > 0 Then
                                 _cFlds.SetFieldValue(selValue, fieldName, "")
-                                If addNew And fieldValue.Length > 0 Then ' We need to update the KeyID value after adding a new record
-                                    keyID = ReadKeyByNavigatorValue(table, fieldName, fieldValue, False)
+                                If addNew Then ' We need to update the KeyID value after adding a new record
+                                    keyID = ReadKeyByNavigatorValue(table, "Contacts_ID", selValue, False)
                                     _cFlds.SetFieldValue(keyID, keyFld, "")
                                 End If
                             End If
@@ -367,6 +374,7 @@ Friend Class objInventory
 
             End Select
         Catch ex As Exception
+            gLogs.WriteToLog(ex, True, "")
             returnValue = False
         End Try
 

@@ -155,7 +155,7 @@ Public Class SheetTests
         Dim results = FormTitled("Search Results For '" & t & "'")
         Assert.NotNull(results)
         Dim rows = results.Controls.OfType(Of ctrlSheet).First().DataGridView1.Rows.Cast(Of DataGridViewRow)
-        Assert.Equal({"Group_Description", "Group_Title", "Inventory_ID"}, rows.Select(Function(r) r.Cells("Field_Name").Value.ToString).OrderBy(Function(s) s).ToArray())
+        Assert.Equal({"Display_Value", "Group_Description", "Group_Title", "Inventory_ID"}, rows.Select(Function(r) r.Cells("Field_Name").Value.ToString).OrderBy(Function(s) s).ToArray())
     End Sub
 
     <Fact>
