@@ -29,7 +29,7 @@ Friend Class objLedger
     ''' -40.00 give 60.00 on the second row. It counts only rows whose IsActive and IsDeleted hold
     ''' exactly 'Yes' and 'No', the defaults set at the start of this list.
     ''' </summary>
-    Private _fldCalcsEx As String = "|@DEFAULT(Yes)|@DEFAULT(No)|@DEFAULT(Yes)|@EDITOR|@EDITDATENUM|||||||||@NUMBER([Amount_In] - [Amount_Out])|@VERSION([Transaction_Date])|@SELECT SUM(Amount_Balance) FROM System_Ledger WHERE IsActive = 'Yes' AND IsDeleted = 'No' AND Account_Name = '[Account_Name]' AND Transaction_Date_No <= [Transaction_Date_No] AND Reference_No <= [Reference_No]|@YEAR([Transaction_Date])|@YEAR-MONTH([Transaction_Date])|@TEXT([Account_Name]:  [Transaction_Date] - ([Reference_No]) - [Transaction_Name])"
+    Private _fldCalcsEx As String = "|@DEFAULT(Yes)|@DEFAULT(No)|@DEFAULT(Yes)|@EDITOR|@EDITDATENUM|||||||||@NUMBER([Amount_In] - [Amount_Out])|@VERSION([Transaction_Date])|@SELECT SUM(Amount_Balance) FROM System_Ledger WHERE IsActive = 'Yes' AND IsDeleted = 'No' AND Account_Name = '[Account_Name]' AND (Transaction_Date_No < [Transaction_Date_No] OR (Transaction_Date_No = [Transaction_Date_No] AND Reference_No <= [Reference_No]))|@YEAR([Transaction_Date])|@YEAR-MONTH([Transaction_Date])|@TEXT([Account_Name]:  [Transaction_Date] - ([Reference_No]) - [Transaction_Name])"
     Private _fldControlsEx As String = "txt|chktxt|chktxt|txt|txt|txt|cbo-add|txt|txt|txt|cbo-add|txt-mmm|txt|txt|txt-ro|txt|txt-ro|ttx|txt|txt"
     Private _fldButtonsEx As String = "|||||||||||||||||||"
     Private _fldWidthsEx As String = "1|1|1|1|1|1|1|1|1|1|1|1|0.5|0.5|0.5|1|0.5|1|1|1"
@@ -395,6 +395,7 @@ Friend Class objLedger
 
             End Select
         Catch ex As Exception
+            gLogs.WriteToLog(ex, True, "")
             result = False
         End Try
 NoActionTaken:
