@@ -316,8 +316,10 @@ Friend Class objSysAttach
                             End Select
                     End Select
             End Select
+            isOK = True
         Catch ex As Exception
             isOK = False
+            gLogs.WriteToLog(ex, True)
         End Try
         Return isOK
     End Function
@@ -327,11 +329,12 @@ Friend Class objSysAttach
         Dim parTable As String = ""
         Dim parKeyID As String = ""
         Try
-            ' Every call sets SourceKeyID and SourceTable from the stored context, which is empty
-            ' when none is set. Parent fields are only overwritten by non-empty lookup results.
-            curRow("SourceKeyID") = _srcKeyID
-            curRow("SourceTable") = _srcTable
-            If _srcKeyID.Length > 0 And _srcTable.Length > 0 Then
+            ' SourceKeyID and SourceTable are set from the stored context only when a context is
+            ' set and the row has no source yet. Parent fields are only overwritten by non-empty
+            ' lookup results.
+            If _srcKeyID.Length > 0 And _srcTable.Length > 0 And curRow("SourceKeyID").ToString.Length = 0 Then
+                curRow("SourceKeyID") = _srcKeyID
+                curRow("SourceTable") = _srcTable
                 gBase.ParentTableAndKeyBySourceKey(parTable, parKeyID, _srcKeyID, _srcTable)
                 If parTable.Length > 0 Then curRow("Parent_Table") = parTable
                 If parKeyID.Length > 0 Then curRow("Parent_KeyID") = parKeyID
@@ -1255,7 +1258,7 @@ Friend Class objSysAttach
                                 ' With compareDateTime False the file is read back whatever its
                                 ' write time. Otherwise its current LastWriteTime text is compared
                                 ' with the text recorded when it was opened.
-                                If compareDateTime Then reattachFile = fi.LastWriteTime.ToString >= _openFileLastEdit(i).ToString
+                                If compareDateTime Then reattachFile = fi.LastWriteTime >= Date.Parse(_openFileLastEdit(i).ToString)
                                 If reattachFile Then
                                     'selected file has been modified. Reattach the attachment to the record
                                     Dim popRow As DataRow = ReadDataRow(keyID, , , True)
@@ -1396,10 +1399,10 @@ Friend Class objSysAttach
                                     ' with one.
                                     fName2 = writeToFolder & fName2
                                     fName1 = Path.GetFileNameWithoutExtension(fName2)
+                                    pad = 0
                                     Do Until File.Exists(fName2) = False
                                         pad += 1
-                                        fName1 &= "_" & pad.ToString.PadLeft(3, "0") & ".pdf"
-                                        fName2 = writeToFolder & fName1
+                                        fName2 = writeToFolder & fName1 & "_" & pad.ToString.PadLeft(3, "0") & ".pdf"
                                     Loop
                                     ' Only Word, Excel and PDF attachments produce a file in the
                                     ' list. Others are detached to temp and left out.
@@ -1516,7 +1519,7 @@ Friend Class objSysAttach
                             ' tested here, is reused as it stands. Edits made in it are then not
                             ' overwritten by the stored copy.
                             If _openFiles(inc).EndsWith("\" & sName) Then
-                                If _openFileKeys(inc) = sourceKeyID Then
+                                If _openFileKeys(inc).ToString = keyID Then
                                     If File.Exists(CStr(_openFiles(inc))) Then
                                         fileName = CStr(_openFiles(inc)) 'use existing file and dont resave
                                         fileExists = True
