@@ -388,7 +388,7 @@ Class objSysReports
                                         list = Nothing
                                     ElseIf buttonText.ToLower = "delete" Then
                                         ' On an empty list RemoveAt throws; the outer Catch
-                                        ' swallows it and the list stays as it was.
+                                        ' logs it and the list stays as it was.
                                         fldList.RemoveAt(0)
                                         _cFlds.FillComboListBox(fldList, fieldName, True, False, False)
                                     End If
@@ -441,8 +441,10 @@ Class objSysReports
                             End Select
                     End Select
             End Select
+            success = True
         Catch ex As Exception
             success = False
+            WriteToLog(ex, False, "")
         End Try
 
         Return success
@@ -1759,8 +1761,8 @@ Class objSysReports
                                 msg &= " Please contact support for assistance."
                             End If
                             MessageBox.Show(msg, "Incompatible Data Source", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                            Exit Try
                         End If
+                        Exit Try
                 End Select
 
                 reportID = row("Report_Title").ToString
