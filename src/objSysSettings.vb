@@ -345,9 +345,11 @@ Friend Class objSysSettings
                 Case "Open Replication Settings"
                     Call gBase.OpenNextPage(gBase._tblSysRep, "", False, "")
             End Select
+            success = True
 
         Catch ex As Exception
             success = False
+            gLogs.WriteToLog(ex, True, "")
         End Try
         Return success
     End Function
@@ -550,7 +552,7 @@ Friend Class objSysSettings
                     _origRow = dRow.Table.NewRow
                     _origRow.ItemArray = dRow.ItemArray
                     dRow.BeginEdit()
-                    dRow(_imageFld) = Nothing
+                    dRow(_imageFld) = DBNull.Value
                     dRow.EndEdit()
                 End If
             End If
@@ -692,6 +694,10 @@ Friend Class objSysSettings
                     If tbl.Length > 0 Then
                         Dim wasOpen As Boolean = False
                         Dim tmpTbl As baseTalvelia.objTbl = gBase.ReferenceToTableObject(wasOpen, tbl)
+                        If tmpTbl Is Nothing Then
+                            failedTables &= tbl & "; "
+                            Continue For
+                        End If
                         Dim navflds As String = tmpTbl._navFlds
                         'rebuild stored procedures
                         If gData.ValidateTableStoredProcs(_connString, navflds, tbl, True) Then
@@ -700,6 +706,7 @@ Friend Class objSysSettings
                             If Not wasOpen Then gBase.CloseAppObject(tbl)
                         Else
                             failedTables &= tbl & "; "
+                            If Not wasOpen Then gBase.CloseAppObject(tbl)
                         End If
                     End If
                 Next
