@@ -217,9 +217,8 @@ Partial Friend Class objTbl
                         ' every VARCHAR field; a non-numeric entry throws and ends the loop for
                         ' all remaining rows.
                         Dim maxLen As Integer = CInt(lengths(i))
-                        ' Text is cut to one less than the declared length. Example: length 50
-                        ' keeps the first 49 characters.
-                        maxLen = maxLen - 1
+                        ' Text is cut to the declared length. Example: length 50
+                        ' keeps the first 50 characters.
                         Dim cellText As String = dRow(names(i)).ToString()
                         If cellText.Length > maxLen Then
                             cellText = cellText.Substring(0, maxLen)
@@ -299,15 +298,15 @@ Partial Friend Class objTbl
                                 _cNav.SelectNavigatorItem(_lastRecordKey, True)
                             End If
                         Else
-                            ' This filter is shared by both sheets. Clearing it for _sheet also
-                            ' leaves _altSheet unfiltered, even when _altSheet is a child
-                            ' worksheet.
+                            ' The filter is rebuilt for _altSheet, so clearing it for _sheet
+                            ' does not leave a child _altSheet unfiltered.
                             Dim parentFilter As String = _parentKeyFld & " = '" & _parentRecordKeyID.Replace("'", "''") & "'"
                             If _sheet IsNot Nothing Then
                                 If Not _sheet._isChildWorksheet Then parentFilter = ""
                                 _sheet.LoadDataByParent(parentFilter)
                             End If
                             If _altSheet IsNot Nothing Then
+                                parentFilter = _parentKeyFld & " = '" & _parentRecordKeyID.Replace("'", "''") & "'"
                                 If Not _altSheet._isChildWorksheet Then parentFilter = ""
                                 _altSheet.LoadDataByParent(parentFilter)
                             End If
