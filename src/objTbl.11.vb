@@ -104,7 +104,7 @@ Partial Friend Class objTbl
                 For Each tmps As String In sortText.Split(",")
                     tmps = tmps.Replace("ASC", "").Trim
                     tmps = tmps.Replace("DESC", "").Trim
-                    If Not qryText.Contains(tmps) Then
+                    If Not Array.Exists(qryText.Substring(7).Split(","), Function(f) String.Equals(f.Trim, tmps, StringComparison.OrdinalIgnoreCase)) Then
                         qryText = qryText & ", " & tmps
                     End If
                 Next
@@ -143,7 +143,7 @@ Partial Friend Class objTbl
                             Dim sepChr As String = ";"
                             If Not tmps.Contains(sepChr) And tmps.Contains("|") Then
                                 sepChr = "|"
-                            ElseIf tmps.Contains(",") Then
+                            ElseIf Not tmps.Contains(sepChr) And tmps.Contains(",") Then
                                 sepChr = ","
                             End If
 
@@ -207,6 +207,7 @@ Partial Friend Class objTbl
                 fldNames = ""
                 fldTypes = ""
                 fldFormts = ""
+                fldLengths = ""
 
                 For X = 0 To fld.GetUpperBound(0)
                     If vis(X).Length > 0 Then
@@ -505,7 +506,7 @@ Partial Friend Class objTbl
                         ConditionalFormattingUpdated(tmps, tmpValVal, tmpFldVal, _condFmtFieldValues)
                         _condFormattingEnabled = Not clrsDis
 
-                        Dim fArray As String() = _condFmtFieldValues.Split("|")
+                        Dim fArray As String() = tmpValVal.Split("|")
                         Dim cc As Integer = 0
                         For cc = 0 To fArray.GetUpperBound(0)
                             fArray(cc) = _condFmtValueField
@@ -547,7 +548,7 @@ Partial Friend Class objTbl
 
             If StorageFolderVerify(showMessage) Then
 
-                Dim gPath As String = _storageFolder & _tableName & "\"
+                Dim gPath As String = Path.Combine(_storageFolder, _tableName) & "\"
                 If Not Directory.Exists(gPath) Then Directory.CreateDirectory(gPath)
 
                 If Directory.Exists(gPath) Then
