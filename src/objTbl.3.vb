@@ -149,7 +149,7 @@ Partial Friend Class objTbl
                             Dim _fCtrls() As String = _fldControls.Split("|")
                             Dim _fLabels() As String = _fldLabels.Split("|")
                             ' The scan runs from the last field to the first and stops at a
-                            ' link-type navigator field.
+                            ' link-type navigator field when no storage field is set.
                             For i = _fNames.GetUpperBound(0) To 0 Step -1
                                 If _fNames(i) = _navigatorFld Then
                                     If _fCalcs(i).Length > 0 Then
@@ -167,7 +167,7 @@ Partial Friend Class objTbl
                                     ' itself uses a link list control.
                                     If _fCtrls(i) = "lst-link" Or _fCtrls(i) = "lst-link-lg" Then
                                         _crossLinkFld = _fNames(i)
-                                        Exit For
+                                        If _storageField.Length = 0 Then Exit For
                                     End If
                                 End If
                                 If _storageField.Length > 0 Then
