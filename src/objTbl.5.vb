@@ -288,7 +288,7 @@ Partial Friend Class objTbl
                                         ' For a label like "Part No / Ref" with no label on the
                                         ' next field, this field gets "Part No". The text after "/
                                         ' " is trimmed to "Ref" and written back into slot i.
-                                        If tmpFldLabels(i + 1).Length = 0 Then
+                                        If i + 1 > tmpFldLabels.GetUpperBound(0) OrElse tmpFldLabels(i + 1).Length = 0 Then
                                             'no label was entered for field i+1, so use the one stored in field i
                                             '(label may still be null if neither field has a label entered
                                             tmpLabel = tmpFldLabels(i).Substring(0, tmpFldLabels(i).IndexOf(" / ")).Trim
@@ -476,10 +476,9 @@ Partial Friend Class objTbl
 
             'set data from the record on form
             ShowRowOnForm(_cFlds, tmpRow)
-            ' _lastRecordID still holds the previously loaded record's ID here, because it is only
-            ' updated further down, so BeforeFormShow is told about the prior record rather than
-            ' the one just read.
-            BeforeFormShow(_cFlds, (_lastRecordID.Length = 0))
+            ' _lastRecordID is only updated further down, so the new-record flag is taken from the
+            ' row just read; with no row, the previously loaded record's ID is used.
+            BeforeFormShow(_cFlds, (If(tmpRow Is Nothing, _lastRecordID, tmpRow.Item(_navigatorFld).ToString).Length = 0))
             _fPage.CurrentRecordKey = ""
 
             ' Field names are switched back off whenever a new row is shown, and the flag is reset
