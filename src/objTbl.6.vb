@@ -128,7 +128,8 @@ Partial Friend Class objTbl
                             ' if have a field name & a check box name, set width to the smaller value & BLANK out the other....
                             Dim w1 As Double = CDbl(fldWds(i))
                             Dim w2 As Double = CDbl(fldWds(i - 1))
-                            Dim w3 As Double = CDbl(fldWds(i + 1))
+                            Dim w3 As Double = w1
+                            If i < fldWds.GetUpperBound(0) Then w3 = CDbl(fldWds(i + 1))
                             If w2 < w1 Then w1 = w2
                             If w3 < w1 Then w1 = w3
                             fldWds(i) = CStr(w1)
