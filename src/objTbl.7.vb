@@ -763,12 +763,20 @@ Partial Friend Class objTbl
 
     End Sub
 
-    Private Sub _sheet__RequestPrintReports(recordKeyID As String, tableName As String) Handles _sheet._RequestPrintReports, _altSheet._RequestPrintReports, _splitSheet._RequestPrintReports
+    Private Sub _sheet__RequestPrintReports(recordKeyID As String, tableName As String) Handles _sheet._RequestPrintReports
 
         ' this uses report designs
         ' pfilter, porder
         PrintReports(recordKeyID, _sheet.CurrentFilter, _sheet.CurrentSortOrder)
 
+    End Sub
+
+    Private Sub _altSheet__RequestPrintReports(recordKeyID As String, tableName As String) Handles _altSheet._RequestPrintReports
+        PrintReports(recordKeyID, _altSheet.CurrentFilter, _altSheet.CurrentSortOrder)
+    End Sub
+
+    Private Sub _splitSheet__RequestPrintReports(recordKeyID As String, tableName As String) Handles _splitSheet._RequestPrintReports
+        PrintReports(recordKeyID, _splitSheet.CurrentFilter, _splitSheet.CurrentSortOrder)
     End Sub
 
     Private Sub _sheet__RequestTextSearch() Handles _sheet._RequestTextSearch, _altSheet._RequestTextSearch, _splitSheet._RequestTextSearch
