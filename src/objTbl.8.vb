@@ -284,7 +284,7 @@ Partial Friend Class objTbl
                                 dRow.Item(_autoNumField) = nextNum
                             End If
                         Else
-                            If CLng(dRow.Item(_autoNumField)) = 0 Then
+                            If dRow.IsNull(_autoNumField) OrElse CLng(dRow.Item(_autoNumField)) = 0 Then
                                 If _autoNumFieldType = mData.FLDTYPE_INT Then
                                     dRow.Item(_autoNumField) = CInt(nextNum)
                                 Else
@@ -377,10 +377,10 @@ Partial Friend Class objTbl
                     End If
                 End If
                 'Override check-duplicates value if aplhanav is being archived
-                If gBase.IsArchivingData Then _checkDuplicates = False
-                ' Once archiving has been seen, _checkDuplicates stays False on this object.
-                ' Nothing here sets it back.
-                If saveRow And _checkDuplicates Then
+                Dim checkDuplicates As Boolean = _checkDuplicates
+                If gBase.IsArchivingData Then checkDuplicates = False
+                ' The override applies to this save only; _checkDuplicates keeps its value.
+                If saveRow And checkDuplicates Then
                     Dim fld As String = ""
                     'validate uniques fields; check for duplicate record
                     If _isChildTable Then fld = _parentKeyFld 'Check duplicates record for child table only - same parent key
@@ -635,8 +635,8 @@ Partial Friend Class objTbl
             _reloadGrid = False
             If filterText.Length > 0 Then
                 targRow = ReadDataRowByFilter(filterText, False, False)
-                _origRow = targRow.Table.NewRow
                 If targRow IsNot Nothing Then
+                    _origRow = targRow.Table.NewRow
                     Dim autoNum As String = ""
                     If _autoNumField.Length > 0 Then
                         ' The next auto-number here is taken across all non-deleted rows, not per
@@ -673,13 +673,14 @@ Partial Friend Class objTbl
                             Dim keyID As String = _newTbl.Rows(0).Item(_keyFld).ToString
                             retVal = _newTbl.Rows(0).Item(_navigatorFld).ToString
                             Dim newParentKeyList As New ArrayList
+                            newParentKeyList.Add(keyID)
 
                             'now copy child records, if applicable
                             If _isParentTable Then
                                 'recursively iterate through child tables; copy child tables records
                                 For Each tblName As String In _childTbls
                                     gWait.ShowProgressBar("Copying " & tblName & " records...")
-                                    savedValue = gBase.ChildCopyRecords(tblName, keyID, newParentKeyList)
+                                    savedValue = gBase.ChildCopyRecords(tblName, targRow.Item(_keyFld).ToString, newParentKeyList)
                                     If savedValue > -1 Then x += savedValue
                                 Next
                                 gWait.ShowProgressBar("")
@@ -716,8 +717,9 @@ Partial Friend Class objTbl
             If selectedKey.Length > 0 Then
                 'retrieve selected row from database:
                 targRow = ReadDataRow(selectedKey, "", "", False)
-                _origRow = targRow.Table.NewRow
+                noRowCheck = targRow Is Nothing
                 If targRow IsNot Nothing Then
+                    _origRow = targRow.Table.NewRow
                     Dim nextAutoNum As String = ""
                     'set auto-number, if applicable:
                     If _autoNumField.Length > 0 Then
@@ -750,7 +752,7 @@ Partial Friend Class objTbl
                             If saveSuccess > 0 Then
                                 If _cNav IsNot Nothing Then
                                     If _cNav.UpdateNavigatorWithChange(_newTbl.Rows(c), True, False) = False Then
-                                        noRowCheck = False
+                                        noRowCheck = True
                                     End If
                                 End If
                                 ' After a child copy, each sheet is reloaded by the current
@@ -762,8 +764,7 @@ Partial Friend Class objTbl
                                     'if sheet.inUse, then reload sheet; if altSheet.inUse, then reload altSheet
                                     'If not inUse when user selects other item record in nav, the sheets will refresh by default.
                                     If _sheet IsNot Nothing Then
-                                        If Not _sheet._isChildWorksheet Then chngFilter = ""
-                                        _sheet.LoadDataByParent(chngFilter)
+                                        _sheet.LoadDataByParent(If(_sheet._isChildWorksheet, chngFilter, ""))
                                     End If
                                     If _altSheet IsNot Nothing Then
                                         If Not _altSheet._isChildWorksheet Then chngFilter = ""
