@@ -103,7 +103,7 @@ Partial Friend Class objTbl
 										"' AND ( Record1_KeyID = '" & selectedKey.Replace("'", "''") &
 										"' OR Record2_KeyID = '" & selectedKey.Replace("'", "''") & "' ) "
 
-									recs = ExecuteUpdateQuery(_connString, sSql, False, False)
+									Dim linkRecs As Integer = ExecuteUpdateQuery(_connString, sSql, False, False)
 								End If
 							End If
 						End If
@@ -333,8 +333,7 @@ endDeleteRecord:
 
 						Dim keyWord = _parentKeyFld & " = '" & Replace(_parentRecordKeyID, "'", "''") & "'"
 						If _sheet IsNot Nothing Then
-							If Not _sheet._isChildWorksheet Then keyWord = ""
-							_sheet.LoadDataByParent(keyWord)
+							_sheet.LoadDataByParent(If(_sheet._isChildWorksheet, keyWord, ""))
 						End If
 
 						If _altSheet IsNot Nothing Then
