@@ -141,6 +141,11 @@ Public Class SheetTests
             Steps.Queue(Steps.Type(t & " zebra"))
             inv._fPage.btnSearch.PerformClick()
             Assert.Equal({Value("Inventory", chair, "Inventory_ID")}, nav.NavigatorList().Cast(Of String).ToArray())
+
+            ' an underscore in the searched text is matched as itself, not as any character
+            Steps.Queue(Steps.Type(t & "_lamp"))
+            inv._fPage.btnSearch.PerformClick()
+            Assert.Empty(nav.NavigatorList())
         Finally
             gPrefs.UserFilterClearByTable("Inventory")
         End Try
