@@ -198,6 +198,7 @@ Public Class RecordTests
         NewRecord(c, "First_Name", "Cy", "Last_Name", "Zip10", "City_Name", "Cambridge", "State_Name", "MA", "Zip_Code", "02139", "Country", "USA")
         NewRecord(c, "First_Name", "Di", "Last_Name", "Zip10", "City_Name", "Providence", "State_Name", "RI", "Zip_Code", "02903", "Country", "USA")
         NewRecord(c, "First_Name", "Ed", "Last_Name", "Zip10", "City_Name", "Reno", "State_Name", "NV", "Zip_Code", "89501", "Country", "USA")
+        NewRecord(c, "First_Name", "Fay", "Last_Name", "Zip10", "City_Name", "Cambridge", "State_Name", "MA", "Zip_Code", "02139-4307", "Country", "USA")
         gPrefs.UserPrefSave("LocatorSettings", "LocatorZip", "02108", False)
         gPrefs.UserPrefSave("LocatorSettings", "LocatorDistance", "50", False)
         Dim result As String = ""
@@ -208,6 +209,7 @@ Public Class RecordTests
                                    End Sub)
         ClickOption(c, "Search by Zip Code")
         Assert.Contains("Cambridge, MA 02139", result)
+        Assert.Contains("Fay Zip10", result)
         Assert.True(result.IndexOf("Cambridge") < result.IndexOf("Providence"), result)
         Assert.DoesNotContain("Reno", result)
     End Sub
