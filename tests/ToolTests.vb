@@ -244,6 +244,7 @@ Public Class ToolTests
         Assert.Equal("2033: W8LS 12", Sql("SELECT System_Holidays_ID FROM System_Holidays WHERE KeyID = '" & keys(1) & "'"))
         For Each k In keys
             Assert.Equal("New|New Record|root", Sql("SELECT Edit_Action || '|' || Field_Changes || '|' || Editor_Name FROM System_Listener WHERE Table_Name = 'System_Holidays' AND Record_KeyID = '" & k & "'"))
+            Assert.DoesNotContain("([", Sql("SELECT System_Listener_ID FROM System_Listener WHERE Table_Name = 'System_Holidays' AND Record_KeyID = '" & k & "'"))
         Next
     End Sub
 
