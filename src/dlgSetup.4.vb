@@ -32,6 +32,7 @@ Partial Friend Class dlgSetup
         Dim recCnt As Integer = 0
         Dim intRec As Integer = 0
         Dim fldCnt As Integer = 0
+        Dim tblObj As objTbl = Nothing
 
         Try
             ' The import stops here unless the company contact passes validation. The contact IDs
@@ -166,7 +167,7 @@ Partial Friend Class dlgSetup
                                     If dt IsNot Nothing Then
 
                                         Dim tblHasLookups As Boolean = False
-                                        Dim tblObj As objTbl = gBase.ReferenceToTableObject(tblHasLookups, iTable)
+                                        tblObj = gBase.ReferenceToTableObject(tblHasLookups, iTable)
                                         If tblObj IsNot Nothing Then
                                             ' The importing flag stays set while rows are saved
                                             ' into this table object and is cleared before the
@@ -349,6 +350,7 @@ Partial Friend Class dlgSetup
         Catch ex As Exception
             gLogs.WriteToLog(ex, True, "")
         Finally
+            If tblObj IsNot Nothing Then tblObj._isImporting = False
             dbPrev = Nothing
             gWait.ShowProgressBar("")
         End Try
