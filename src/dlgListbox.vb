@@ -917,42 +917,42 @@ Friend Class dlgListbox
                     End If
             End Select
 
-            ' The second Select runs after the first and wins for every key it lists. Number keys,
-            ' keypad keys and the Oem keys named here end up as the digit or its shifted symbol,
-            ' not the text set above.
+            ' The second Select runs after the first and wins for every key it lists. Number keys
+            ' and keypad keys end up as the digit or its shifted symbol, and the Oem keys named
+            ' here as their own character, not the text set above.
             Select Case e.KeyCode
                 Case Keys.D0, Keys.NumPad0
                     sKey = "0"
 
-                Case Keys.D1, Keys.NumPad1, Keys.OemSemicolon
+                Case Keys.D1, Keys.NumPad1
                     sKey = "1"
                     If e.Shift Then sKey = "!"
 
-                Case Keys.D2, Keys.NumPad2, Keys.OemQuestion
+                Case Keys.D2, Keys.NumPad2
                     sKey = "2"
                     If e.Shift Then sKey = "@"
 
-                Case Keys.D3, Keys.NumPad3, Keys.Oemtilde
+                Case Keys.D3, Keys.NumPad3
                     sKey = "3"
                     If e.Shift Then sKey = "#"
 
-                Case Keys.D4, Keys.NumPad4, Keys.OemOpenBrackets
+                Case Keys.D4, Keys.NumPad4
                     sKey = "4"
                     If e.Shift Then sKey = "$"
 
-                Case Keys.D5, Keys.NumPad5, Keys.OemPipe
+                Case Keys.D5, Keys.NumPad5
                     sKey = "5"
                     If e.Shift Then sKey = "%"
 
-                Case Keys.D6, Keys.NumPad6, Keys.OemCloseBrackets
+                Case Keys.D6, Keys.NumPad6
                     sKey = "6"
                     If e.Shift Then sKey = "^"
 
-                Case Keys.D7, Keys.NumPad7, Keys.OemQuotes
+                Case Keys.D7, Keys.NumPad7
                     sKey = "7"
                     If e.Shift Then sKey = "&"
 
-                Case Keys.D8, Keys.NumPad8, Keys.Oem8
+                Case Keys.D8, Keys.NumPad8
                     sKey = "8"
                     If e.Shift Then sKey = "*"
 
@@ -966,6 +966,13 @@ Friend Class dlgListbox
                 Case Keys.Subtract : sKey = "-"
                 Case Keys.Decimal : sKey = "."
                 Case Keys.Divide : sKey = "/"
+                Case Keys.OemSemicolon : sKey = If(e.Shift, ":", ";")
+                Case Keys.OemQuestion : sKey = If(e.Shift, "?", "/")
+                Case Keys.Oemtilde : sKey = If(e.Shift, "~", "`")
+                Case Keys.OemOpenBrackets : sKey = If(e.Shift, "{", "[")
+                Case Keys.OemPipe : sKey = If(e.Shift, "|", "\")
+                Case Keys.OemCloseBrackets : sKey = If(e.Shift, "}", "]")
+                Case Keys.OemQuotes : sKey = If(e.Shift, """", "'")
 
                 Case Keys.A To Keys.Z
                     'stay with just key value
