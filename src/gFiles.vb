@@ -424,6 +424,7 @@ Friend NotInheritable Class gFiles
                                       Optional minimizeOpenFile As Boolean = False) As Boolean
         Dim fileOpened As Boolean = True
         Dim fOpen As New Process
+        Dim procStarted As Boolean = False
         Try
             fOpen.StartInfo.FileName = filePath
             If intOption = 0 Then
@@ -456,7 +457,7 @@ Friend NotInheritable Class gFiles
                 If Type.GetType("Mono.Runtime") IsNot Nothing Then fOpen.StartInfo = New ProcessStartInfo("lp", """" & filePath.Replace("\"c, Path.DirectorySeparatorChar) & """") With {.UseShellExecute = False}
             End If
 
-            fOpen.Start()
+            procStarted = fOpen.Start()
         Catch ex As Exception
             ' The match is on message text, so it depends on the system's language. Other messages
             ' fall through to the logging branch.
@@ -477,7 +478,7 @@ Friend NotInheritable Class gFiles
         Finally
             'NOTE: If the option is PRINT AND the process HAS NOT EXITED then CLOSE THE WINDOW 
             '        or it is LEFT OPEN after printing is done (i.e. won't do JPEG printing cleanly)
-            If intOption = 1 Then
+            If intOption = 1 And procStarted Then
                 'Print only
                 ' lp has no window to close; closing it on Mono would end it before the job is queued.
                 If fOpen.StartInfo.FileName = "lp" Then fOpen.WaitForExit()
