@@ -87,7 +87,7 @@ Friend NotInheritable Class gImages
                 Select Case propItem.Id
                     ' EXIF DateTimeOriginal is stored as ASCII "YYYY:MM:DD hh:mm:ss".
                     Case &H9003 ' Property tag for "Date created"
-                        datePictureWasTaken = System.Text.Encoding.ASCII.GetString(propItem.Value)
+                        datePictureWasTaken = System.Text.Encoding.ASCII.GetString(propItem.Value).TrimEnd(ControlChars.NullChar)
                         Exit For
                 End Select
             Next
@@ -122,6 +122,7 @@ Friend NotInheritable Class gImages
         Finally
             ' This runs on every exit, including when the tag is absent and the result is "".
             gWait.ShowProgressBar("")
+            thisPhoto.Dispose()
         End Try
         Return datePictureWasTaken
     End Function
