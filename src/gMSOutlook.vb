@@ -110,7 +110,7 @@ Friend NotInheritable Class gMSOutlook
       ' The search runs only until a path is found. The path is then kept for the rest of the
       ' process.
       If (_outlookExePath.Length = 0) Then
-        Dim docPaths As String = "C:\Users\" & Environment.UserName & "\AppData\Local\Microsoft\WindowsApps\|" &
+        Dim docPaths As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\Microsoft\WindowsApps\|" &
             "C:\Program Files\Microsoft Office\|C:\Program Files (x86)\Microsoft Office\"
         Dim docList() As String = docPaths.Split("|"c)
         Dim upper As Integer = docList.GetUpperBound(0)
