@@ -254,6 +254,10 @@ Public Class SheetTests
         Steps.Queue(onlyColumn("Group_Description"), Steps.Type("blue"), Steps.Type("red"))
         sheet.miFindReplace.PerformClick()
         Assert.Equal("red cup", Value("Inventory", keys(1), "Group_Description"))
+        gData.ExecuteUpdateQuery(mData.CurrentConnectionString, "UPDATE Inventory SET Group_Description = '555.123.4567' WHERE KeyID = '" & keys(0) & "'", False, False)
+        Steps.Queue(onlyColumn("Group_Description"))
+        sheet.miFormatPhoneParen.PerformClick()
+        Assert.Equal("(555) 123-4567", Value("Inventory", keys(0), "Group_Description"))
 
         sheet.SelectRowByKey(keys(1), False)
         Steps.Queue(Steps.Click("Yes"))
