@@ -211,6 +211,8 @@ Public Class SheetTests
         Dim sheet = OpenSheet("Inventory", "Group_Title LIKE '" & t & "%'")
         Assert.True(sheet.DataGridView1.Columns.Contains("Group_Title"))
         Assert.Equal(keys.OrderBy(Function(k) k), SheetKeys(sheet).OrderBy(Function(k) k))
+        Raise(sheet.DataGridView1, "KeyDown", New KeyEventArgs(Windows.Forms.Keys.OemQuotes))
+        Assert.Equal("'", sheet.lblMessage.Text)
 
         sheet.SelectRowByKey(keys(0), False)
         sheet.miToggleActive.PerformClick()
