@@ -240,11 +240,12 @@ Public Class ExchangeTests
         src.Rows.Add("K1", "Gil", "12.5", "2.5", "")
         src.Rows.Add("K2", "Hal", "n/a", "41", "3/4/1990")
         src.Rows.Add("K1", "Gil Two", "1", "1", "")
+        src.Rows.Add("K3", "Ida", "1", "1", "031524")
         Dim dups As Integer = 0
         Dim n As Integer = gImport.CopyDataByFieldMaps(src, targ, dups, "KeyID = Key|Last_Name = [Name]|Distance_Miles = Dist|Contact_Age = Age|Contact_Birthday = Born|Country = {USA}", "KeyID")
-        Assert.Equal(3, n)
+        Assert.Equal(4, n)
         Assert.Equal(1, dups)
-        Assert.Equal(2, targ.Rows.Count)
+        Assert.Equal(3, targ.Rows.Count)
         Dim k1 = targ.Rows(0)
         Dim k2 = targ.Rows(1)
         Assert.Equal({"Gil Two", "Hal"}, {k1("Last_Name"), k2("Last_Name")})
@@ -252,6 +253,7 @@ Public Class ExchangeTests
         Assert.Equal({1, 41}, {k1("Contact_Age"), k2("Contact_Age")})
         Assert.Equal(DBNull.Value, k1("Contact_Birthday"))
         Assert.Equal(New Date(1990, 3, 4), k2("Contact_Birthday"))
+        Assert.Equal(New Date(2024, 3, 15), targ.Rows(2)("Contact_Birthday"))
         Assert.Equal("USA", k2("Country"))
     End Sub
 
