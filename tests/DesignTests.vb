@@ -152,6 +152,13 @@ Public Class DesignTests
         Dim pdf = PdfPages(_work & "single/Single Contact.pdf").Single()
         Assert.Contains("(Bob)", pdf)
         Assert.DoesNotContain("(Ann)", pdf)
+        ' a query whose WHERE holds an OR still prints only the record asked for
+        MakeContacts("Solo", "Cy|Austin")
+        Dim either = MakeReport("Single Or Solo", "SELECT * FROM Contacts WHERE Last_Name = 'Single' OR Last_Name = 'Solo'", "First_Name")
+        CType(Page("System_Reports"), objSysReports).PrintReportByKey(either, bob, "Contacts", 1, False, True, _work & "single/", False, True)
+        pdf = PdfPages(_work & "single/Single Or Solo.pdf").Single()
+        Assert.Contains("(Bob)", pdf)
+        Assert.DoesNotContain("(Cy)", pdf)
     End Sub
 
     <Fact>
