@@ -352,6 +352,7 @@ Friend Class objAppSettings
                     End Select
             End Select
         Catch ex As Exception
+            gLogs.WriteToLog(ex, True, "")
             bResult = False
         End Try
 
