@@ -419,7 +419,7 @@ Friend Class objSystemRep
             End Select
 
         Catch ex As Exception
-            ' This catch does not log. A failed action is simply reported as not processed.
+            gLogs.WriteToLog(ex)
             success = False
         End Try
 
