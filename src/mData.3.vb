@@ -167,7 +167,7 @@ Partial Module mData
         ' number, days since 30 Dec 1899, so noon gives a .5 fraction.
         Dim retStr As String = "IsEdited = 'Yes', " &
                 "Editor = '" & gBase.UserKeyID() & "', " &
-                "EditDate = " & Date.Now.ToUniversalTime.ToOADate.ToString
+                "EditDate = " & Date.Now.ToUniversalTime.ToOADate.ToString(System.Globalization.CultureInfo.InvariantCulture)
         Return retStr
     End Function
 
