@@ -14,6 +14,7 @@ Public Class RecordTests
     <Fact>
     Public Sub InventoryRecordsAreAddedEditedCopiedDeletedUndeletedAndPurged()
         Dim owner = NewContact("Ida", "Rec5", "Reno", "NV", "89501")
+        Dim insurer = NewRecord(Page("Contacts"), "First_Name", "Ike", "Last_Name", "Rec5", "City_Name", "Reno", "State_Name", "NV", "Zip_Code", "89501", "Contact_Type", "Insurer")
         Dim inv = Page("Inventory")
         Dialogs.Answer("OK")
         NewRecord(inv, "Group_Title", "Ownerless5")
@@ -21,7 +22,8 @@ Public Class RecordTests
         inv._fPage.btnCancel.PerformClick()
         Assert.Equal(0, Rows("Inventory", "Group_Title = 'Ownerless5'").Count)
 
-        Dim desk = NewRecord(inv, "Contacts_ID", owner, "Location_Name", "Den5", "Group_Title", "Desk")
+        Dim desk = NewRecord(inv, "Contacts_ID", owner, "InsurerID", Row("Contacts", insurer)("Contacts_ID").ToString, "Location_Name", "Den5", "Group_Title", "Desk")
+        Assert.Equal({Rows("Contacts", "Contacts_ID = '" & owner & "'").Single()("KeyID").ToString, insurer}, {Row("Inventory", desk)("Contacts_KeyID").ToString, Row("Inventory", desk)("InsurerKeyID").ToString})
         Dim shelf = NewRecord(inv, "Contacts_ID", owner, "Location_Name", "Den5", "Group_Title", "Shelf")
         Assert.Equal(CInt(Row("Inventory", desk)("Reference_No")) + 1, CInt(Row("Inventory", shelf)("Reference_No")))
 
@@ -232,6 +234,19 @@ Public Class RecordTests
         c = Page("Contacts")
         Dim added = NewRecord(c, "First_Name", "Hal", "Last_Name", "Tax11", "City_Name", "Worcester", "State_Name", "MA", "Zip_Code", "01608")
         Assert.Equal(0.0625, CDbl(Row("Contacts", added)("Sales_Tax_Rate_1")))
+
+        ' as on a machine whose decimal separator is a comma
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            tax._cFlds.SetFieldValue("7,25%", "Sales_Tax_Rate_1", "")
+            tax._cFlds.SetFieldValue("1,5%", "Sales_Tax_Rate_2", "")
+            Dialogs.Answer("Yes", "OK")
+            ClickOption(tax, "Update Tax Rates")
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Assert.Equal({0.0725, 0.015}, {CDbl(Row("Contacts", inState)("Sales_Tax_Rate_1")), CDbl(Row("Contacts", inState)("Sales_Tax_Rate_2"))})
     End Sub
 
     <Fact>
