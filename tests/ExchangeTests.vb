@@ -181,6 +181,8 @@ Public Class ExchangeTests
     Public Sub ImportedRecordsComeBackFromXmlExcelCsvAndSQLite()
         Dim tbl = OpenContacts()
         Dim tag = AddContacts(tbl, "Cy|Day|3.25", "Di|Eng|4")
+        ' a city of the field's full length, 20 characters, comes back whole
+        gData.ExecuteUpdateQuery(mData.CurrentConnectionString, "UPDATE Contacts SET City_Name = 'North Las Vegas East' WHERE Last_Name = '" & tag & "Eng'", False, False)
         Dim sources As New Dictionary(Of String, String) From {
             {_dir & "rt.xml", mData.FileTypeXML}, {_dir & "rt.xlsx", mData.FileTypeExcel}, {_dir & "rt.csv", mData.FileTypeCSV}}
         For Each src In sources
@@ -205,6 +207,7 @@ Public Class ExchangeTests
             Assert.Equal({"Cy", "Di"}, rows.Rows.Cast(Of DataRow).Select(Function(r) r("First_Name").ToString))
             Assert.Equal({3.25, 4.0}, rows.Rows.Cast(Of DataRow).Select(Function(r) CDbl(r("Distance_Miles"))))
             Assert.Equal("di@" & tag.ToLower & ".example.com", rows.Rows(1)("Main_Email_Address"))
+            Assert.Equal("North Las Vegas East", rows.Rows(1)("City_Name"))
         Next
         tbl._fPage.Close()
     End Sub
