@@ -148,6 +148,25 @@ Public Class PrintTests
     End Sub
 
     <Fact>
+    Public Sub PrintButtonOfTheAlternateWorksheetPreviewsTheReport()
+        Dim key As String = AddContact("Jon" & Tag, "Tampa")
+        Dim title As String = "Sheet Contacts " & Tag
+        AddReport(title, False)
+        Dim contacts As objTbl = Page("Contacts")
+        ' a worksheet opened as a child tab's Worksheet button opens one, with no main worksheet open
+        contacts.OpenAlternateWorksheet("First_Name = 'Jon" & Tag & "'")
+        Try
+            contacts._altSheet.SelectRowByKey(key, False)
+            RememberPrintChoices("Reports", "AllReports", title, "SingleReports", "")
+            Dialogs.Answer("  Preview Reports")
+            contacts._altSheet.btnPrint.PerformClick()
+            Assert.Contains(PreviewRowsAndClose(), Function(r) r(0) = "Jon" & Tag AndAlso r(1) = "Tampa")
+        Finally
+            contacts._altSheet.btnClose.PerformClick() : Application.DoEvents()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ReportListsKeepSingleAndInactiveReportsApart()
         Dim annKey As String = AddContact("Cid" & Tag, "Salem")
         AddContact("Dot" & Tag, "Provo")
