@@ -494,6 +494,8 @@ Public Class SheetTests
         Assert.Equal(t & " paid in full", IO.File.ReadAllText(opened))
         Threading.Thread.Sleep(1100)
         IO.File.WriteAllText(opened, t & " paid, with tip")
+        ' opening it again while it is being edited keeps the edited copy
+        opt("Open File").PerformClick()
         att._fPage.btnEdit.PerformClick()
         opt("Re-Attach File").PerformClick()
         att._fPage.btnSave.PerformClick()
