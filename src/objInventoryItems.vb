@@ -184,8 +184,10 @@ Friend Class objInventoryItems
                     _cFlds.FillComboListBox(arrFldlist, fieldName, True, True, False)
                     arrFldlist.Clear()
             End Select
+            response = True
         Catch ex As Exception
             response = False
+            gLogs.WriteToLog(ex, True, "")
         End Try
         Return response
     End Function
