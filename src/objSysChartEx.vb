@@ -530,9 +530,11 @@ Class objSysChartEx
 							End Select
 					End Select
 			End Select
+			res = True
 
 		Catch ex As Exception
 			res = False
+			WriteToLog(ex, True, "")
 
 		Finally
 		End Try
