@@ -323,7 +323,9 @@ Friend Class objSysSecurity
                             End Select
                     End Select
             End Select
+            RunToolsOption = True
         Catch ex As Exception
+            gLogs.WriteToLog(ex, True, "")
             Return False
         End Try
     End Function
