@@ -86,8 +86,7 @@ Friend Class dlgReplicate
             ' if not my own address, try and set host address
             If sReadMe <> txtMyEmail.Text Then
                 If _dtRep IsNot Nothing Then
-                    Dim sHostEmailReq As String = RepSettingByName("Host Email Required")
-                    If sHostEmailReq = "Yes" Then
+                    If chkHostAddress.Checked Then
                         If sHostAddr.Length > 0 Then
                             sReadMe = sHostAddr
                             txtPartnerEmail.ReadOnly = True

@@ -1028,8 +1028,9 @@ Friend NotInheritable Class gReplication
 
                             ' Non-system tables read from a non-BDF source are fetched in sixteen
                             ' slices by the first character of the key field, 0–9 then A–F, and
-                            ' a last slice for every other key, instead of in one query. System tables and BDF sources are always
-                            ' read in a single query with an empty section tag.
+                            ' a last slice for every other key, instead of in one query. System
+                            ' tables and BDF sources are always read in a single query with an
+                            ' empty section tag.
                             If Not sysTblNames.Contains("|" & tableName & "|") And Not isSrcBDF Then
                                 For index1 = 0 To 16
                                     If showProgressBar Then gWait.ShowProgressBar("Please wait... reading " &

@@ -298,15 +298,13 @@ Partial Friend Class objTbl
                                 _cNav.SelectNavigatorItem(_lastRecordKey, True)
                             End If
                         Else
-                            ' The filter is rebuilt for _altSheet, so clearing it for _sheet
-                            ' does not leave a child _altSheet unfiltered.
+                            ' The filter is left out for _sheet without clearing it, so a child
+                            ' _altSheet still gets it.
                             Dim parentFilter As String = _parentKeyFld & " = '" & _parentRecordKeyID.Replace("'", "''") & "'"
                             If _sheet IsNot Nothing Then
-                                If Not _sheet._isChildWorksheet Then parentFilter = ""
-                                _sheet.LoadDataByParent(parentFilter)
+                                _sheet.LoadDataByParent(If(_sheet._isChildWorksheet, parentFilter, ""))
                             End If
                             If _altSheet IsNot Nothing Then
-                                parentFilter = _parentKeyFld & " = '" & _parentRecordKeyID.Replace("'", "''") & "'"
                                 If Not _altSheet._isChildWorksheet Then parentFilter = ""
                                 _altSheet.LoadDataByParent(parentFilter)
                             End If

@@ -103,7 +103,7 @@ Partial Friend Class objTbl
 										"' AND ( Record1_KeyID = '" & selectedKey.Replace("'", "''") &
 										"' OR Record2_KeyID = '" & selectedKey.Replace("'", "''") & "' ) "
 
-									Dim linkRecs As Integer = ExecuteUpdateQuery(_connString, sSql, False, False)
+									ExecuteUpdateQuery(_connString, sSql, False, False)
 								End If
 							End If
 						End If
