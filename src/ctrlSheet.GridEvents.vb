@@ -85,12 +85,12 @@ Partial Friend Class ctrlSheet
         '     SET DEFAULT COLUMN WIDTHS BASED ON COLUMN TYPES
         '	NOTE:   DO NOT REORDER COLUMNS HERE (AFTER GRID LOADED) OR ELSE EVENTS UPDATING VIEW WILL FIRE
         ' ================================================================================
-        Dim dfs() As String = Nothing
+        Dim colAligns() As String = Nothing
         Dim ret As Boolean = True
 
         '   #### shouldn't need to update column order info   
         Dim colAlignStr As String = ""
-        Dim hideMe As String = ""
+        Dim hiddenCols As String = ""
         Dim i As Integer = 0
         Dim fIdx As Integer = 0
         Dim vIdx As Integer = 0
@@ -104,11 +104,11 @@ Partial Friend Class ctrlSheet
             '   #### RETRIEVE COLUMN ALIGN AND HIDDEN FLAGS   ####
             _settingColAlign = gPrefs.UserPrefRead(_userPrefsKey, "SheetColAlign", False)
             _settingColsHidden = gPrefs.UserPrefRead(_userPrefsKey, "HiddenColumns", False)
-            hideMe = _settingColsHidden
+            hiddenCols = _settingColsHidden
             ' Wrapping the list in pipes makes Contains match whole names only. For example
             ' "Notes|Cost" becomes "|Notes|Cost|", which matches "|Cost|" but not "|Co|". An empty
             ' list stays empty, so it hides nothing.
-            If hideMe.Length > 0 Then hideMe = "|" & hideMe & "|"
+            If hiddenCols.Length > 0 Then hiddenCols = "|" & hiddenCols & "|"
 
             With DataGridView1
 
@@ -119,11 +119,11 @@ Partial Friend Class ctrlSheet
 
                     ' #### SET COLUMN ALIGN BASED ON DATA TYPE OF FIELD  ####
                     If _settingColAlign.Length > 0 Then
-                        dfs = _settingColAlign.Split("|"c)
+                        colAligns = _settingColAlign.Split("|"c)
                     Else
-                        ReDim dfs(.Columns.Count - 1)
-                        For i = 0 To dfs.GetUpperBound(0)
-                            dfs(i) = ""
+                        ReDim colAligns(.Columns.Count - 1)
+                        For i = 0 To colAligns.GetUpperBound(0)
+                            colAligns(i) = ""
                         Next i
                     End If
 
@@ -152,7 +152,7 @@ Partial Friend Class ctrlSheet
 
                             Else
                                 '   THEN FORMAT/HIDE THIS COLUMN
-                                If (_visF(fIdx) = "" OrElse fld = "IsDeleted") OrElse hideMe.Contains("|" & fld & "|") Then
+                                If (_visF(fIdx) = "" OrElse fld = "IsDeleted") OrElse hiddenCols.Contains("|" & fld & "|") Then
 
                                     ' A column is hidden when its visibility flag is empty, when
                                     ' it is IsDeleted, or when it is named in the hidden list. Any
@@ -243,9 +243,9 @@ Partial Friend Class ctrlSheet
                                 ' matching "CostCenter#". Only the first matching entry is used,
                                 ' and a non-numeric value is ignored.
                                 Dim chk As String = .Columns(fld).Name & "#"
-                                ' The all-empty dfs built when no alignment is saved never reaches
+                                ' The all-empty colAligns built when no alignment is saved never reaches
                                 ' this loop, because the setting must contain "#".
-                                For Each strng As String In dfs
+                                For Each strng As String In colAligns
                                     If strng.StartsWith(chk) Then
                                         colAlignStr = strng.Substring(strng.IndexOf("#") + 1)
                                         If IsNumeric(colAlignStr) Then
@@ -307,7 +307,7 @@ Partial Friend Class ctrlSheet
             ret = False
             gLogs.WriteToLog(ex, True, "")
         Finally
-            dfs = Nothing
+            colAligns = Nothing
             ' Order changes are allowed again even when formatting failed.
             _allowOrderChange = True
         End Try

@@ -593,7 +593,7 @@ Partial Friend Class ctrlSheet
     ''' hidden.
     ''' </summary>
     Private Sub miShowAllFields_Click(sender As Object, e As EventArgs) Handles miShowAllFields.Click
-        Dim mnuMe As ToolStripMenuItem = sender
+        Dim menuItem As ToolStripMenuItem = sender
         Try
             If Not _showAllColumns Then
                 With DataGridView1
@@ -603,10 +603,10 @@ Partial Friend Class ctrlSheet
                     Next
                 End With
                 _showAllColumns = True
-                mnuMe.Text = "Restore Hidden Columns"
+                menuItem.Text = "Restore Hidden Columns"
             Else
                 _showAllColumns = False
-                mnuMe.Text = "Show All Columns"
+                menuItem.Text = "Show All Columns"
                 FormatDataGrid()
             End If
         Catch ex As Exception

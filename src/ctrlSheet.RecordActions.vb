@@ -8,8 +8,8 @@ Partial Friend Class ctrlSheet
 	''' _keyField value. Returns an empty string when nothing was selected.
 	''' </summary>
 	Friend Function SelectNextRow(ByVal recordKeyID As String, Optional ByVal raiseClickEvent As Boolean = True) As String
-		Dim intJunk As Integer = -1
-		Dim strJunk As String = ""
+		Dim nextRowIdx As Integer = -1
+		Dim selectedKey As String = ""
 		Dim strNavKeyFld As String = ""
 		Dim i As Integer = 0
 		Try
@@ -20,7 +20,7 @@ Partial Friend Class ctrlSheet
 						' _keyField. A cell with no value throws here; the Catch logs it and an
 						' empty string is returned.
 						If .Rows(i).Cells(0).Value.ToString = recordKeyID Then
-							intJunk = i + 1
+							nextRowIdx = i + 1
 							Exit For
 						End If
 					Next
@@ -28,8 +28,8 @@ Partial Friend Class ctrlSheet
 				' Wraps to the first row after the last one. With 5 rows and the key on row 4, the
 				' next index 5 becomes 0. An empty or unmatched key leaves the index at -1, and
 				' nothing is selected.
-				If intJunk > .Rows.Count - 1 Then intJunk = 0
-				If intJunk > -1 Then
+				If nextRowIdx > .Rows.Count - 1 Then nextRowIdx = 0
+				If nextRowIdx > -1 Then
 					If .SelectedRows.Count > 0 Then
 						' Walks the selection backwards because each deselected row drops out of
 						' SelectedRows.
@@ -37,21 +37,21 @@ Partial Friend Class ctrlSheet
 							.Rows(.SelectedRows(i).Index).Selected = False
 						Next
 					End If
-					.Rows(intJunk).Selected = True
-					strJunk = .Rows(intJunk).Cells(_keyField).Value.ToString
-					SetDisplayedRowIndex(intJunk)
+					.Rows(nextRowIdx).Selected = True
+					selectedKey = .Rows(nextRowIdx).Cells(_keyField).Value.ToString
+					SetDisplayedRowIndex(nextRowIdx)
 
 					If raiseClickEvent And _isLoaded Then
-						If _navKeyFld.Length > 0 Then strNavKeyFld = .Rows(intJunk).Cells(_navKeyFld).Value.ToString
+						If _navKeyFld.Length > 0 Then strNavKeyFld = .Rows(nextRowIdx).Cells(_navKeyFld).Value.ToString
 					End If
-					_currentRecordKeyID = .Rows(intJunk).Cells(0).Value.ToString
-					_lastKeyIndex = intJunk
+					_currentRecordKeyID = .Rows(nextRowIdx).Cells(0).Value.ToString
+					_lastKeyIndex = nextRowIdx
 				End If
 			End With
 		Catch ex As Exception
 			gLogs.WriteToLog(ex, True, "")
 		End Try
-		Return strJunk
+		Return selectedKey
 	End Function
 
 #Region "CONTROL KEY PRESS CODE (Ctrl+N = New; Ctrl+E = Edit; Ctrl+C = Copy; Delete Key = Delete)"
@@ -538,16 +538,16 @@ Partial Friend Class ctrlSheet
 					listCols.Add(fldDesc(x) & Space(maxLen - fldDesc(x).Length) & "(" & flds(x) & ")")
 				Next
 
-				Dim strJunk As String = ShowListBox(listCols, "", "Choose Column to Go To", True, False, True, False)
-				If strJunk.Length > 0 Then
+				Dim colName As String = ShowListBox(listCols, "", "Choose Column to Go To", True, False, True, False)
+				If colName.Length > 0 Then
 					' The column name is read back as the text after the last "(", with ")"
 					' removed.
-					strJunk = strJunk.Substring(strJunk.LastIndexOf("(") + 1)
-					strJunk = strJunk.Replace(")", "").Trim
+					colName = colName.Substring(colName.LastIndexOf("(") + 1)
+					colName = colName.Replace(")", "").Trim
 					' A hidden column is made visible before scrolling to it.
-					.Columns(strJunk).Visible = True
-					.Columns(strJunk).DefaultCellStyle.BackColor = _selectionBackClr
-					.FirstDisplayedScrollingColumnIndex = .Columns(strJunk).Index
+					.Columns(colName).Visible = True
+					.Columns(colName).DefaultCellStyle.BackColor = _selectionBackClr
+					.FirstDisplayedScrollingColumnIndex = .Columns(colName).Index
 				End If
 			End With
 		Catch ex As Exception

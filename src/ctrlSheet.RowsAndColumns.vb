@@ -75,8 +75,8 @@ Partial Class ctrlSheet
 
             ToggleGridWordWrap(True)
             'We need to show the grid to bitmap it, so we will show its form off screen
-            Dim printAgent As System.Windows.Forms.Form = Me.ParentForm()
-            With printAgent
+            Dim parentFrm As System.Windows.Forms.Form = Me.ParentForm()
+            With parentFrm
                 ' The grid must be shown before it can be drawn. Its form is moved 100 px below
                 ' the working area so the user does not see it.
                 .Top = My.Computer.Screen.WorkingArea.Height + 100

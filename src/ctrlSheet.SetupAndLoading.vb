@@ -339,11 +339,11 @@ Partial Friend Class ctrlSheet
                 ' The grid's window is made before any binding: Mono rebinds a grid when its window is made and then drops the columns it generated.
                 Dim gridHandle As IntPtr = DataGridView1.Handle
 
-                Dim _gType As Type = DataGridView1.GetType
+                Dim gridType As Type = DataGridView1.GetType
                 ' DoubleBuffered is not public on DataGridView, so reflection is the only way to
                 ' turn it on.
-                Dim _pInfo As Reflection.PropertyInfo = _gType.GetProperty("DoubleBuffered", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-                _pInfo.SetValue(DataGridView1, True, Nothing)
+                Dim propInfo As Reflection.PropertyInfo = gridType.GetProperty("DoubleBuffered", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                propInfo.SetValue(DataGridView1, True, Nothing)
 
                 With DataGridView1
                     .Location = New Point(3, ToolStrip1.Height + 8)
@@ -461,15 +461,15 @@ Partial Friend Class ctrlSheet
         'remove the extra NewItem options added for each worksheet
         Dim newOptItems(btnNewOpts.DropDownItems.Count - 1) As ToolStripItem
         btnNewOpts.DropDownItems.CopyTo(newOptItems, 0)
-        For Each tto As ToolStripItem In newOptItems
-            Select Case tto.Name
+        For Each optItem As ToolStripItem In newOptItems
+            Select Case optItem.Name
                 Case Is = "miNewItem", Is = "sepNewItem"
 
                 Case Else
                     Continue For
             End Select
 
-            btnNewOpts.DropDownItems.Remove(tto)
+            btnNewOpts.DropDownItems.Remove(optItem)
         Next
 
         CloseConditionalFormatting()
@@ -583,7 +583,7 @@ Partial Friend Class ctrlSheet
     ''' </summary>
     Private Sub DataGridView1_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles DataGridView1.CellFormatting
         Dim fieldList As Integer = 0
-        Dim _DGV As DataGridView
+        Dim grid As DataGridView
         Dim row As DataGridViewRow
         Dim condFmtFieldName As String
         Dim condFmtFieldvalue As String
@@ -591,8 +591,8 @@ Partial Friend Class ctrlSheet
 
         Try
             If _isLoaded And _condFmtEnabled Then
-                _DGV = DataGridView1
-                For Each row In _DGV.Rows
+                grid = DataGridView1
+                For Each row In grid.Rows
                     '___row colors persist between rows, color when false must be default black
                     row.DefaultCellStyle.ForeColor = Color.Black
                     row.DefaultCellStyle.BackColor = Color.White
@@ -622,7 +622,7 @@ Partial Friend Class ctrlSheet
                     Next
                 Next
 
-                _DGV = Nothing
+                grid = Nothing
             End If
 
         Catch ex As Exception
