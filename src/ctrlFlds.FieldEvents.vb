@@ -678,13 +678,13 @@ Partial Friend Class ctrlFlds
                         pic.BackgroundImage.Dispose()
                         pic.BackgroundImage = Nothing
                     End If
-                    Dim image As String = GetFieldValue(_attachFldImg)
-                    If image = "Yes" Or image = "1" Then
+                    Dim imageFlag As String = GetFieldValue(_attachFldImg)
+                    If imageFlag = "Yes" Or imageFlag = "1" Then
                         Dim tag As Object = GetFieldTag(_attachFld)
-                        Dim federated As String = GetFieldValue(_attachFldComp)
+                        Dim compressed As String = GetFieldValue(_attachFldComp)
                         Dim filList As String = GetFieldValue(_attachFldFile)
                         Dim keyId As String = GetFieldValue(FLD_KEYID)
-                        Dim path As String = DetachAttachment(tag, "", filList, federated = "Yes", False, False, True, "", True, False, keyId)
+                        Dim path As String = DetachAttachment(tag, "", filList, compressed = "Yes", False, False, True, "", True, False, keyId)
                         ' If detaching yields no existing file, the picture stays blank because
                         ' the old image was already cleared.
                         If IO.File.Exists(path) Then

@@ -419,8 +419,8 @@ Partial Friend Class ctrlFlds
                         Else
                             If fLabels(i).Length > 0 Then
                                 '**************************** Add the label at lblLeft
-                                Dim adj8 As Boolean = (fControls(i) = "txt-alert-ro")
-                                AddLabelNew(fNames(i), fLabels(i), ctrlTop, lblLeft, adj8)
+                                Dim isAlertLabel As Boolean = (fControls(i) = "txt-alert-ro")
+                                AddLabelNew(fNames(i), fLabels(i), ctrlTop, lblLeft, isAlertLabel)
                             End If
                         End If
                     End If
@@ -656,8 +656,8 @@ Partial Friend Class ctrlFlds
 
                                     ElseIf ctrlMode.StartsWith("lst") Then      'if we are in create form -> add would be true
                                         Dim addMode As Boolean = True
-                                        ' ns is True when "-ns" is absent.
-                                        Dim ns As Boolean = Not ctrlMode.Contains("-ns")
+                                        ' sortList is True when "-ns" is absent.
+                                        Dim sortList As Boolean = Not ctrlMode.Contains("-ns")
                                         ctrlMode = ctrlMode.Replace("-ns", "")
                                         If ctrlMode.Contains("-ndef") Then
                                             addMode = False     'in create form (add) - default is on (addmode = true)
@@ -695,7 +695,7 @@ Partial Friend Class ctrlFlds
                                                 End If
                                             End If
                                             img_Lth = _defaultHt * CInt(lstH)
-                                            AddListBox(fNames(i), img_Lth, ctrlWidth, ctrlTop, ctrlLeft, maxHelpID, fButtons(i), doScript, scriptBtn, doDisp, ns,
+                                            AddListBox(fNames(i), img_Lth, ctrlWidth, ctrlTop, ctrlLeft, maxHelpID, fButtons(i), doScript, scriptBtn, doDisp, sortList,
                                                        gapAdj, doAdd, addMode)
 
                                         End If
