@@ -45,7 +45,7 @@ Partial Friend Class ctrlFlds
                 '   if found, strip from that position and save; save new text accumulator as new array item
 
                 'cycle thru each letter
-                For i = 0 To CInt(labelText.Length - 1)
+                For i = 0 To labelText.Length - 1
                     accumulator &= labelText.Substring(i, 1)
                     textLength = MeasureTextLength(accumulator, Me.Font)
                     ' A row is broken only at a space. A single word wider than maxLength keeps

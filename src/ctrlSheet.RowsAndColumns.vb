@@ -354,7 +354,7 @@ Partial Class ctrlSheet
                     ' example, with _maxColWidth at 500, widths of 100 and 900 give
                     ' "KeyID#100|Desc#500|".
                     Dim fldName As String = .Columns(idx).Name & "#"
-                    Dim fldSize As Integer = CInt(.Columns(idx).Width)
+                    Dim fldSize As Integer = .Columns(idx).Width
                     If fldSize > _maxColWidth Then
                         fldSize = _maxColWidth
                     End If
@@ -381,7 +381,7 @@ Partial Class ctrlSheet
             With DataGridView1
                 For idx = 0 To .Columns.Count - 1
                     Dim fldName As String = .Columns(idx).Name & "#"
-                    Dim fldSize As Integer = CInt(.Columns(idx).Width)
+                    Dim fldSize As Integer = .Columns(idx).Width
                     Dim colIDX As Integer = .Columns(idx).DisplayIndex
 
                     ' DisplayIndex is padded to six digits so that the string sort matches numeric
