@@ -498,8 +498,7 @@ Partial Friend Class ctrlFlds
             If myFld IsNot Nothing Then
                 ' Returns Nothing for a missing field or any other control type.
                 If TypeOf myFld Is TextBox Then
-                    Dim fld = DirectCast(myFld, TextBox)
-                    retVal = fld
+                    retVal = DirectCast(myFld, TextBox)
                 End If
             End If
         Catch ex As Exception
@@ -515,8 +514,7 @@ Partial Friend Class ctrlFlds
             Dim myFld As Control = FindMyControl(fieldName)
             If myFld IsNot Nothing Then
                 If TypeOf myFld Is ComboBox Then
-                    Dim fld = DirectCast(myFld, ComboBox)
-                    retVal = fld
+                    retVal = DirectCast(myFld, ComboBox)
                 End If
             End If
         Catch ex As Exception
