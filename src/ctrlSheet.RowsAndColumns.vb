@@ -7,7 +7,7 @@ Partial Class ctrlSheet
     Inherits System.Windows.Forms.UserControl
 
     Private Sub ToggleGridWordWrap(enableWordWrap As Boolean)
-        Dim STR_WORDWRAPOFF As String = "Word Wrap is OFF"
+        Dim wordWrapTip As String = "Word Wrap is OFF"
         Try
             If DataGridView1 IsNot Nothing Then
                 With DataGridView1
@@ -17,7 +17,7 @@ Partial Class ctrlSheet
                         .DefaultCellStyle.WrapMode = DataGridViewTriState.True
                         gPrefs.UserPrefSave(_userPrefsKey, "WordWrap", "1", False)
                         _settingWordWrap = "1"
-                        STR_WORDWRAPOFF = "Word Wrap is ON"
+                        wordWrapTip = "Word Wrap is ON"
                         miWordWrap.Checked = True
                         lblWordWrap.Font = New Font(Me.Font.Name, Me.Font.Size, FontStyle.Bold)
                         lblWordWrap.ForeColor = Color.Red
@@ -41,7 +41,7 @@ Partial Class ctrlSheet
             End If
             ' The tooltip is set even when there is no grid. It reads "OFF" unless the turn-on
             ' branch ran.
-            lblWordWrap.ToolTipText = STR_WORDWRAPOFF
+            lblWordWrap.ToolTipText = wordWrapTip
 
         Catch ex As Exception
             gLogs.WriteToLog(ex, True, "")

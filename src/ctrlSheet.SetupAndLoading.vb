@@ -582,7 +582,7 @@ Partial Friend Class ctrlSheet
     ''' one.
     ''' </summary>
     Private Sub DataGridView1_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles DataGridView1.CellFormatting
-        Dim fieldList As Integer = 0
+        Dim ruleIdx As Integer = 0
         Dim grid As DataGridView
         Dim row As DataGridViewRow
         Dim condFmtFieldName As String
@@ -597,17 +597,17 @@ Partial Friend Class ctrlSheet
                     row.DefaultCellStyle.ForeColor = Color.Black
                     row.DefaultCellStyle.BackColor = Color.White
 
-                    For fieldList = 0 To (_condFmtFields.Count - 1)
-                        condFmtFieldName = _condFmtFields(fieldList).ToString
-                        condFmtFieldvalue = _condFmtValues(fieldList).ToString
+                    For ruleIdx = 0 To (_condFmtFields.Count - 1)
+                        condFmtFieldName = _condFmtFields(ruleIdx).ToString
+                        condFmtFieldvalue = _condFmtValues(ruleIdx).ToString
                         ' The match is an exact, case-sensitive string comparison. A DBNull cell
                         ' gives "" and so matches an empty rule value. A field name missing from
                         ' the grid throws, is logged, and ends this formatting pass.
                         If row.Cells(condFmtFieldName).Value.ToString = condFmtFieldvalue Then
-                            If _condFmtColors(fieldList).ToString.Length > 0 Then
+                            If _condFmtColors(ruleIdx).ToString.Length > 0 Then
                                 ' Colours are stored as ARGB integers in string form. An empty
                                 ' colour entry makes the rule match without colouring anything.
-                                condFmtFieldColor = CInt(_condFmtColors(fieldList).ToString)
+                                condFmtFieldColor = CInt(_condFmtColors(ruleIdx).ToString)
 
                                 For Each curCell As DataGridViewCell In row.Cells
                                     If _condFmtColorsBackground Then
