@@ -265,12 +265,12 @@ Partial Class ctrlFlds
 
                     Dim lblCtrl As Control = FindMyControl("lbl" & fieldName)
                     If Not lblCtrl Is Nothing Then
-                        Dim arrSplit As String = lblCtrl.Text
+                        Dim lblText As String = lblCtrl.Text
                         ' Anything after " : " is cut off first, so repeated zooms replace the
                         ' percent suffix instead of stacking it, as in "Notes : 110%" to "Notes :
                         ' 120%". A label whose own text holds " : " loses the part after it.
-                        If arrSplit.Contains(" : ") Then arrSplit = arrSplit.Substring(0, arrSplit.IndexOf(" : ")).Trim
-                        lblCtrl.Text = arrSplit & " : " & tmpZoom.ToString & "%"
+                        If lblText.Contains(" : ") Then lblText = lblText.Substring(0, lblText.IndexOf(" : ")).Trim
+                        lblCtrl.Text = lblText & " : " & tmpZoom.ToString & "%"
                     End If
                 End If
             End If
