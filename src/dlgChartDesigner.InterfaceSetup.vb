@@ -8,7 +8,7 @@ Partial Friend Class dlgChartDesigner
     '************************************************************************************************************
 
     Private Sub SetupInterface()
-        Dim fldTypes() As String = Nothing
+        Dim choiceList() As String = Nothing
         Dim i As Integer = 0
         Try
             'hide font panel until called
@@ -65,39 +65,39 @@ Partial Friend Class dlgChartDesigner
             End With
 
 
-            fldTypes = "Top Left|Top Center|Top Right|Bottom Left|Bottom Center|Bottom Right|Left Center|Right Center".Split("|")
+            choiceList = "Top Left|Top Center|Top Right|Bottom Left|Bottom Center|Bottom Right|Left Center|Right Center".Split("|")
             With Legend_Location        'Chart_Legend_Location
                 .Items.Clear()
                 .Sorted = False
                 .Items.Add("")
-                For Each choice In fldTypes
+                For Each choice In choiceList
                     .Items.Add(choice)
                 Next
             End With
 
-            fldTypes = Nothing
-            fldTypes = "1 Column, Multiple Rows|Multiple Columns, 1 Row|Multiple Columns & Rows".Split("|")
+            choiceList = Nothing
+            choiceList = "1 Column, Multiple Rows|Multiple Columns, 1 Row|Multiple Columns & Rows".Split("|")
             With Legend_Alignment
                 .Items.Clear()
                 .Sorted = False
                 .Items.Add("")
-                For Each choice In fldTypes
+                For Each choice In choiceList
                     .Items.Add(choice)
                 Next
             End With
 
-            fldTypes = Nothing
-            fldTypes = "Default|Cylinder|Emboss|Wedge".Split("|")
+            choiceList = Nothing
+            choiceList = "Default|Cylinder|Emboss|Wedge".Split("|")
             With Bar_Column_Style
                 .Items.Clear()
                 .Sorted = False
                 .Items.Add("")
-                For Each choice In fldTypes
+                For Each choice In choiceList
                     .Items.Add(choice)
                 Next
             End With
 
-            fldTypes = Nothing
+            choiceList = Nothing
             With Bar_Column_Width
                 .Items.Clear()
                 .Sorted = False
@@ -108,12 +108,12 @@ Partial Friend Class dlgChartDesigner
                 Next
             End With
 
-            fldTypes = "Text|Date|Number-0|Number-1|Number-2|Currency-0|Currency-2|Percent-0|Percent-1|Percent-2".Split("|")
+            choiceList = "Text|Date|Number-0|Number-1|Number-2|Currency-0|Currency-2|Percent-0|Percent-1|Percent-2".Split("|")
             With cboFontFormat
                 .Items.Clear()
                 .Sorted = False
                 .Items.Add("")
-                For Each choice In fldTypes
+                For Each choice In choiceList
                     .Items.Add(choice)
                 Next
             End With
@@ -127,39 +127,39 @@ Partial Friend Class dlgChartDesigner
                 Next
             End With
 
-            fldTypes = "Solid|Dash|Dash-Dot|Dash-Dot-Dot|Dot".Split("|")
+            choiceList = "Solid|Dash|Dash-Dot|Dash-Dot-Dot|Dot".Split("|")
             With Line_Border_Style
                 .Items.Clear()
                 .Sorted = False
                 .Items.Add("")
-                For Each choice In fldTypes
+                For Each choice In choiceList
                     .Items.Add(choice)
                 Next
             End With
 
-            fldTypes = Nothing
-            fldTypes = "Default|Concave".Split("|")
+            choiceList = Nothing
+            choiceList = "Default|Concave".Split("|")
             With Pie_Style
                 .Items.Clear()
                 .Sorted = False
                 .Items.Add("")
-                For Each choice In fldTypes
+                For Each choice In choiceList
                     .Items.Add(choice)
                 Next
             End With
 
-            fldTypes = Nothing
-            fldTypes = "Inside|Outside|Disabled".Split("|")
+            choiceList = Nothing
+            choiceList = "Inside|Outside|Disabled".Split("|")
             With Pie_Label_Location
                 .Items.Clear()
                 .Sorted = False
                 .Items.Add("")
-                For Each choice In fldTypes
+                For Each choice In choiceList
                     .Items.Add(choice)
                 Next
             End With
 
-            fldTypes = Nothing
+            choiceList = Nothing
             With Pie_Horizontal_LineSize
                 .Items.Clear()
                 .Sorted = False
@@ -169,17 +169,17 @@ Partial Friend Class dlgChartDesigner
                 Next
             End With
 
-            fldTypes = "None|Diamond|Circle|Cross|Square|Star10|Star4|Star5|Star6|Triangle".Split("|")
+            choiceList = "None|Diamond|Circle|Cross|Square|Star10|Star4|Star5|Star6|Triangle".Split("|")
             With Point_Marker_Style
                 .Items.Clear()
                 .Sorted = False
                 .Items.Add("")
-                For Each choice In fldTypes
+                For Each choice In choiceList
                     .Items.Add(choice)
                 Next
             End With
 
-            fldTypes = Nothing
+            choiceList = Nothing
             With Point_Marker_Size
                 .Items.Clear()
                 .Sorted = False
@@ -190,29 +190,29 @@ Partial Friend Class dlgChartDesigner
                 Next
             End With
 
-            fldTypes = "Berry|Bright|Bright Pastel|Chocolate|Earth Tones|Excel|Fire|Grayscale|Light|None|Pastel|Sea Green|Semi Transparent".Split("|")
+            choiceList = "Berry|Bright|Bright Pastel|Chocolate|Earth Tones|Excel|Fire|Grayscale|Light|None|Pastel|Sea Green|Semi Transparent".Split("|")
             With Chart_Color_Palette
                 .Items.Clear()
                 ' Sorted like the font list; the blank entry still sorts first.
                 .Sorted = True
                 .Items.Add("")
-                For Each choice In fldTypes
+                For Each choice In choiceList
                     .Items.Add(choice)
                 Next
             End With
 
-            fldTypes = Nothing
-            fldTypes = "None|Center|LeftRight|TopBottom|DiagonalLeft|DiagonalRight|HorizontalCenter|VerticalCenter".Split("|")
+            choiceList = Nothing
+            choiceList = "None|Center|LeftRight|TopBottom|DiagonalLeft|DiagonalRight|HorizontalCenter|VerticalCenter".Split("|")
             With Chart_Color_Gradient
                 .Items.Clear()
                 .Sorted = False
                 .Items.Add("")
-                For Each choice In fldTypes
+                For Each choice In choiceList
                     .Items.Add(choice)
                 Next
             End With
 
-            fldTypes = Nothing
+            choiceList = Nothing
             With Stripline_Offset
                 .Items.Clear()
                 .Sorted = False

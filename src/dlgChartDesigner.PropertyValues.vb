@@ -13,8 +13,8 @@ Partial Class dlgChartDesigner
             ' Only direct children of pnlProps1 are read. Controls nested inside them are not
             ' visited.
             For Each ctrl As Windows.Forms.Control In Me.pnlProps1.Controls
-                Dim tctrl = ""
-                Dim tpropertyName = ctrl.Name
+                Dim propLine = ""
+                Dim propName = ctrl.Name
 
                 Select Case True
                     Case TypeOf ctrl Is Label
@@ -33,7 +33,7 @@ Partial Class dlgChartDesigner
                                 _fontItalicX = fntItalic = "Yes"
                                 _fontBoldX = fntBold = "Yes"
                                 _fontColorX = Font_Name_X.ForeColor
-                                tctrl = "Font_Name_X = " & _fontNameX & "|Font_Size_X = " & _fontSizeX & "|Font_Bold_X = " & fntBold & "|Font_Italic_X = " & fntItalic & "|Font_Color_X = " & _fontColorX.ToArgb().ToString()
+                                propLine = "Font_Name_X = " & _fontNameX & "|Font_Size_X = " & _fontSizeX & "|Font_Bold_X = " & fntBold & "|Font_Italic_X = " & fntItalic & "|Font_Color_X = " & _fontColorX.ToArgb().ToString()
 
                             Case Font_Name_Y.Name
                                 _fontNameY = Font_Name_Y.Font.Name
@@ -41,7 +41,7 @@ Partial Class dlgChartDesigner
                                 _fontItalicY = fntItalic = "Yes"
                                 _fontBoldY = fntBold = "Yes"
                                 _fontColorY = Font_Name_Y.ForeColor
-                                tctrl = "Font_Name_Y = " & _fontNameY & "|Font_Size_Y = " & _fontSizeY & "|Font_Bold_Y = " & fntBold & "|Font_Italic_Y = " & fntItalic & "|Font_Color_Y = " & _fontColorY.ToArgb().ToString()
+                                propLine = "Font_Name_Y = " & _fontNameY & "|Font_Size_Y = " & _fontSizeY & "|Font_Bold_Y = " & fntBold & "|Font_Italic_Y = " & fntItalic & "|Font_Color_Y = " & _fontColorY.ToArgb().ToString()
 
                             Case Legend_Title_Font_Name.Name
                                 _legendTitleFontName = Legend_Title_Font_Name.Font.Name
@@ -49,7 +49,7 @@ Partial Class dlgChartDesigner
                                 _legendTitleFontItalic = fntItalic = "Yes"
                                 _legendTitleFontBold = fntBold = "Yes"
                                 _titleFontColor = Legend_Title_Font_Name.ForeColor
-                                tctrl = "Legend_Title_Font_Name = " & _legendTitleFontName & "|Legend_Title_Font_Size = " & _legendTitleFontSize & "|Legend_Title_Font_Bold = " & fntBold & "|Legend_Title_Font_Italic = " & fntItalic & "|Legend_Title_Font_Color = " & _titleFontColor.ToArgb().ToString()
+                                propLine = "Legend_Title_Font_Name = " & _legendTitleFontName & "|Legend_Title_Font_Size = " & _legendTitleFontSize & "|Legend_Title_Font_Bold = " & fntBold & "|Legend_Title_Font_Italic = " & fntItalic & "|Legend_Title_Font_Color = " & _titleFontColor.ToArgb().ToString()
 
                             Case Legend_Font_Name.Name
                                 _legendFontName = Legend_Font_Name.Font.Name
@@ -57,7 +57,7 @@ Partial Class dlgChartDesigner
                                 _legendFontItalic = fntItalic = "Yes"
                                 _legendFontBold = fntBold = "Yes"
                                 _legendColor = Legend_Font_Name.ForeColor
-                                tctrl = "Legend_Font_Name = " & _legendFontName & "|Legend_Font_Size = " & _legendFontSize & "|Legend_Font_Bold = " & fntBold & "|Legend_Font_Italic = " & fntItalic & "|Legend_Font_Color = " & _legendColor.ToArgb().ToString()
+                                propLine = "Legend_Font_Name = " & _legendFontName & "|Legend_Font_Size = " & _legendFontSize & "|Legend_Font_Bold = " & fntBold & "|Legend_Font_Italic = " & fntItalic & "|Legend_Font_Color = " & _legendColor.ToArgb().ToString()
 
                             Case Data_Font_Name.Name
                                 _dataFontName = Data_Font_Name.Font.Name
@@ -65,7 +65,7 @@ Partial Class dlgChartDesigner
                                 _dataFontItalic = fntItalic = "Yes"
                                 _dataFontBold = fntBold = "Yes"
                                 _dataColor = Data_Font_Name.ForeColor
-                                tctrl = "Data_Font_Name = " & _dataFontName & "|Data_Font_Size = " & _dataFontSize & "|Data_Font_Bold = " & fntBold & "|Data_Font_Italic = " & fntItalic & "|Data_Font_Color = " & _dataColor.ToArgb().ToString()
+                                propLine = "Data_Font_Name = " & _dataFontName & "|Data_Font_Size = " & _dataFontSize & "|Data_Font_Bold = " & fntBold & "|Data_Font_Italic = " & fntItalic & "|Data_Font_Color = " & _dataColor.ToArgb().ToString()
 
                             Case LblXY_Font_Name.Name
                                 _lblXYFontName = LblXY_Font_Name.Font.Name
@@ -73,48 +73,48 @@ Partial Class dlgChartDesigner
                                 _lblXYFontItalic = fntItalic = "Yes"
                                 _lblXYFontBold = fntBold = "Yes"
                                 _lblXYColor = LblXY_Font_Name.ForeColor
-                                tctrl = "LblXY_Font_Name = " & _lblXYFontName & "|LblXY_Font_Size = " & _lblXYFontSize & "|LblXY_Font_Bold = " & fntBold & "|LblXY_Font_Italic = " & fntItalic & "|LblXY_Font_Color = " & _lblXYColor.ToArgb().ToString()
+                                propLine = "LblXY_Font_Name = " & _lblXYFontName & "|LblXY_Font_Size = " & _lblXYFontSize & "|LblXY_Font_Bold = " & fntBold & "|LblXY_Font_Italic = " & fntItalic & "|LblXY_Font_Color = " & _lblXYColor.ToArgb().ToString()
 
                             Case Else
 
                         End Select
 
                     Case TypeOf (ctrl) Is TextBox
-                        tctrl = tpropertyName & " = " & ctrl.Text
+                        propLine = propName & " = " & ctrl.Text
 
                     Case TypeOf (ctrl) Is ComboBox
-                        tctrl = tpropertyName & " = " & ctrl.Text
+                        propLine = propName & " = " & ctrl.Text
 
                     Case TypeOf (ctrl) Is CheckBox
                         ' Defaults to "No", and only "Yes" turns the box on when the design is
                         ' applied.
-                        tctrl = tpropertyName & " = No"
+                        propLine = propName & " = No"
                         Dim chk = DirectCast(ctrl, CheckBox)
-                        If chk.Checked Then tctrl = tpropertyName & " = Yes"
+                        If chk.Checked Then propLine = propName & " = Yes"
 
                     Case TypeOf (ctrl) Is CheckedListBox
-                        Dim chg = DirectCast(ctrl, CheckedListBox)
+                        Dim chkList = DirectCast(ctrl, CheckedListBox)
                         Dim itemCount = 0
-                        With chg
+                        With chkList
                             If .CheckedItems.Count > 0 Then
                                 For itemCount = 0 To .CheckedItems.Count - 1
-                                    tctrl &= .CheckedItems(itemCount).ToString() & ";"
+                                    propLine &= .CheckedItems(itemCount).ToString() & ";"
                                 Next
-                                tctrl = tctrl.TrimEnd(";")
+                                propLine = propLine.TrimEnd(";")
                             End If
                         End With
                         ' The name is always prefixed, so a list with no checked items still
                         ' writes "Name = ".
-                        tctrl = tpropertyName & " = " & tctrl
+                        propLine = propName & " = " & propLine
 
                     Case Else
 
                 End Select
 
-                ' Labels with other names and control types not listed leave tctrl empty and add
+                ' Labels with other names and control types not listed leave propLine empty and add
                 ' nothing to the design.
-                If tctrl.Length > 0 Then
-                    chartDesign &= tctrl & "|"
+                If propLine.Length > 0 Then
+                    chartDesign &= propLine & "|"
                 End If
 
             Next
@@ -163,118 +163,118 @@ Partial Class dlgChartDesigner
                 For i = 0 To count
                     ' Removes the LF left behind by the CR-only split, then trims the spaces
                     ' around the line.
-                    Dim croItem = strArr(i).Replace(vbLf, "").Trim()
+                    Dim line = strArr(i).Replace(vbLf, "").Trim()
                     ' A line with an empty value, such as "Name = ", loses its trailing space to
                     ' Trim and no longer contains " = ". It is skipped, so that control keeps its
                     ' current text or checks.
-                    If croItem.Contains(" = ") Then
+                    If line.Contains(" = ") Then
                         ' The key is the text before the first " = ", so a value may itself
                         ' contain " = ".
-                        Dim tpropertyName As String = croItem.Substring(0, croItem.IndexOf(" = ")).Trim()
-                        If tpropertyName.Length > 0 Then
-                            Dim tpropvalue As String = croItem.Substring(croItem.IndexOf(" = ") + 3).Trim
+                        Dim propName As String = line.Substring(0, line.IndexOf(" = ")).Trim()
+                        If propName.Length > 0 Then
+                            Dim propValue As String = line.Substring(line.IndexOf(" = ") + 3).Trim
                             ' Looks up the panel child whose Name matches the key. An unknown key
                             ' gives Nothing and the line is ignored.
-                            Dim ctrl = pnlProps1.Controls(tpropertyName)
+                            Dim ctrl = pnlProps1.Controls(propName)
                             If ctrl IsNot Nothing Then
                                 Select Case True
                                     Case TypeOf ctrl Is Label
                                         Select Case ctrl.Name
                                             Case "Font_Name_X"
-                                                _fontNameX = tpropvalue
+                                                _fontNameX = propValue
                                             Case "Font_Size_X"
-                                                _fontSizeX = tpropvalue
+                                                _fontSizeX = propValue
                                             Case "Font_Bold_X"
-                                                _fontBoldX = tpropvalue
+                                                _fontBoldX = propValue
                                             Case "Font_Italic_X"
-                                                _fontItalicX = tpropvalue
+                                                _fontItalicX = propValue
                                             Case "Font_Color_X"
                                                 _fontColorX = Color.Black
                                                 ' The value is the signed ToArgb integer; opaque
                                                 ' black is -16777216. Non-numeric text falls back to
                                                 ' black.
-                                                If IsNumeric(tpropvalue) Then _fontColorX = Color.FromArgb(tpropvalue)
+                                                If IsNumeric(propValue) Then _fontColorX = Color.FromArgb(propValue)
 
                                             Case "Font_Name_Y"
-                                                _fontNameY = tpropvalue
+                                                _fontNameY = propValue
                                             Case "Font_Size_Y"
-                                                _fontSizeY = tpropvalue
+                                                _fontSizeY = propValue
                                             Case "Font_Bold_Y"
-                                                _fontBoldY = tpropvalue
+                                                _fontBoldY = propValue
                                             Case "Font_Italic_Y"
-                                                _fontItalicY = tpropvalue
+                                                _fontItalicY = propValue
                                             Case "Font_Color_Y"
                                                 _fontColorY = Color.Black
-                                                If IsNumeric(tpropvalue) Then _fontColorY = Color.FromArgb(tpropvalue)
+                                                If IsNumeric(propValue) Then _fontColorY = Color.FromArgb(propValue)
 
                                             Case "Legend_Title_Font_Name"
-                                                _legendTitleFontName = tpropvalue
+                                                _legendTitleFontName = propValue
                                             Case "Legend_Title_Font_Size"
-                                                _legendTitleFontSize = tpropvalue
+                                                _legendTitleFontSize = propValue
                                             Case "Legend_Title_Font_Bold"
-                                                _legendTitleFontBold = tpropvalue
+                                                _legendTitleFontBold = propValue
                                             Case "Legend_Title_Font_Italic"
-                                                _legendTitleFontItalic = tpropvalue
+                                                _legendTitleFontItalic = propValue
                                             Case "Legend_Title_Font_Color"
                                                 _titleFontColor = Color.Black
-                                                If IsNumeric(tpropvalue) Then _titleFontColor = Color.FromArgb(tpropvalue)
+                                                If IsNumeric(propValue) Then _titleFontColor = Color.FromArgb(propValue)
 
                                             Case "Legend_Font_Name"
-                                                _legendFontName = tpropvalue
+                                                _legendFontName = propValue
                                             Case "Legend_Font_Color"
                                                 _legendColor = Color.Black
-                                                If IsNumeric(tpropvalue) Then _legendColor = Color.FromArgb(tpropvalue)
+                                                If IsNumeric(propValue) Then _legendColor = Color.FromArgb(propValue)
 
                                             Case "Data_Font_Name"
-                                                _dataFontName = tpropvalue
+                                                _dataFontName = propValue
                                             Case "Data_Title_Font_Size"
-                                                _dataFontSize = tpropvalue
+                                                _dataFontSize = propValue
                                             Case "Data_Title_Font_Bold"
-                                                _dataFontBold = tpropvalue
+                                                _dataFontBold = propValue
                                             Case "Data_Title_Font_Italic"
-                                                _dataFontItalic = tpropvalue
+                                                _dataFontItalic = propValue
                                             Case "Data_Font_Color"
                                                 _dataColor = Color.Black
-                                                If IsNumeric(tpropvalue) Then _dataColor = Color.FromArgb(tpropvalue)
+                                                If IsNumeric(propValue) Then _dataColor = Color.FromArgb(propValue)
 
                                             Case "LblXY_Font_Name"
-                                                _lblXYFontName = tpropvalue
+                                                _lblXYFontName = propValue
                                             Case "LblXY_Font_Size"
-                                                _lblXYFontSize = tpropvalue
+                                                _lblXYFontSize = propValue
                                             Case "LblXY_Font_Bold"
-                                                _lblXYFontBold = tpropvalue
+                                                _lblXYFontBold = propValue
                                             Case "LblXY_Font_Italic"
-                                                _lblXYFontItalic = tpropvalue
+                                                _lblXYFontItalic = propValue
                                             Case "LblXY_Font_Color"
                                                 _lblXYColor = Color.Black
-                                                If IsNumeric(tpropvalue) Then _lblXYColor = Color.FromArgb(tpropvalue)
+                                                If IsNumeric(propValue) Then _lblXYColor = Color.FromArgb(propValue)
 
                                             Case Else
                                         End Select
                                     Case TypeOf (ctrl) Is TextBox
-                                        ctrl.Text = tpropvalue
+                                        ctrl.Text = propValue
 
                                     Case TypeOf (ctrl) Is ComboBox
                                         Dim cbo = DirectCast(ctrl, ComboBox)
                                         ' Adds the saved value if it is missing, so the combo has
                                         ' an entry that matches the text set next.
-                                        If Not cbo.Items.Contains(tpropvalue) Then cbo.Items.Add(tpropvalue)
-                                        cbo.Text = tpropvalue
+                                        If Not cbo.Items.Contains(propValue) Then cbo.Items.Add(propValue)
+                                        cbo.Text = propValue
 
                                     Case TypeOf (ctrl) Is CheckBox
                                         Dim chk = DirectCast(ctrl, CheckBox)
-                                        chk.Checked = (tpropvalue = "Yes")
+                                        chk.Checked = (propValue = "Yes")
 
                                     Case TypeOf (ctrl) Is CheckedListBox
-                                        Dim chg = DirectCast(ctrl, CheckedListBox)
+                                        Dim chkList = DirectCast(ctrl, CheckedListBox)
                                         Dim itemCount = 0
-                                        If tpropvalue.Length > 0 Then
-                                            Dim checkedItems = tpropvalue.Split(";")
-                                            With chg
+                                        If propValue.Length > 0 Then
+                                            Dim checkedItems = propValue.Split(";")
+                                            With chkList
                                                 ' The reordering applies only to unsorted lists,
                                                 ' because a sorted list puts items back in sort
                                                 ' order however they are added.
-                                                If Not chg.Sorted Then
+                                                If Not chkList.Sorted Then
                                                     Dim ictr = 0
                                                     Dim lstSort As New List(Of String)
                                                     For itemCount = 0 To .Items.Count - 1
