@@ -115,12 +115,10 @@ Partial Friend Class dlgChartDesigner
     End Function
 
     Private Sub dlgChartDesigner_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-        Dim tmpStr As String
         ' A failed preference save is ignored so it can never block closing.
         On Error Resume Next
 
-        tmpStr = SplitContainer1.SplitterDistance.ToString
-        gPrefs.UserPrefSave(_sectionKey, "SplitterDistance", tmpStr, False)
+        gPrefs.UserPrefSave(_sectionKey, "SplitterDistance", SplitContainer1.SplitterDistance.ToString, False)
 
     End Sub
 
@@ -257,7 +255,7 @@ Partial Friend Class dlgChartDesigner
     Private Sub SaveChartToFile(ByVal filePath As String)
         ' The beep confirms only saves where the user picked the path in the dialog. Callers that
         ' pass a path save silently.
-        Dim bShowMsg As Boolean = CBool(filePath.Length = 0)
+        Dim bShowMsg As Boolean = filePath.Length = 0
         Try
 
             If filePath.Length = 0 Then
