@@ -19,28 +19,28 @@ Partial Friend Class dlgFeatures
     Private Sub CalculateFutureValue()
         'https://www.visualbasicscript.com/built-function-fv-vbs-a122.aspx
 
-        Dim msg As String = ""
+        Dim sRead As String = ""
         Try
-            msg = txtFVPresentValue.Text.Trim()
-            If (msg.Length = 0) Or (IsNumeric(msg) = False) Then
+            sRead = txtFVPresentValue.Text.Trim()
+            If (sRead.Length = 0) Or (IsNumeric(sRead) = False) Then
                 MessageBox.Show("Please enter the Present Value Amount.", "No Value")
                 txtFVPresentValue.Select()
                 Return
             Else
-                _fvPresentValue = CDbl(msg)
+                _fvPresentValue = CDbl(sRead)
                 txtFVPresentValue.Text = FormatNumber(_fvPresentValue, 2)
             End If
 
-            msg = txtFVIntRate.Text.Trim()
+            sRead = txtFVIntRate.Text.Trim()
             ' The % is removed because the rate box is rewritten as a percent below. A second
             ' Calculate then reads text such as "5.00%".
-            msg = Replace(msg, "%", "")
-            If (msg.Length = 0) Or (IsNumeric(msg) = False) Then
+            sRead = Replace(sRead, "%", "")
+            If (sRead.Length = 0) Or (IsNumeric(sRead) = False) Then
                 MessageBox.Show("Please enter the Annual Interest Rate.", "No Value")
                 txtFVIntRate.Select()
                 Return
             Else
-                _fvIntRate = CDbl(msg)
+                _fvIntRate = CDbl(sRead)
                 ' The rate is entered as a whole percent, so 5 becomes 0.05.
                 _fvIntRate = _fvIntRate / 100
                 ' Writing the rate back as a percent is the reason the % must be stripped above on
@@ -48,23 +48,23 @@ Partial Friend Class dlgFeatures
                 txtFVIntRate.Text = FormatPercent(_fvIntRate, 2)
             End If
 
-            msg = txtFVYears.Text.Trim()
-            If (msg.Length = 0) Or (IsNumeric(msg) = False) Then
+            sRead = txtFVYears.Text.Trim()
+            If (sRead.Length = 0) Or (IsNumeric(sRead) = False) Then
                 MessageBox.Show("Please enter the number of Years to save.", "No Value")
                 txtFVYears.Select()
                 Return
             Else
-                _fvNumYears = CDbl(msg)
+                _fvNumYears = CDbl(sRead)
                 txtFVYears.Text = FormatNumber(_fvNumYears, 2)
             End If
 
-            msg = txtFVMonthlyAmt.Text.Trim()
-            If (msg.Length = 0) Or (IsNumeric(msg) = False) Then
+            sRead = txtFVMonthlyAmt.Text.Trim()
+            If (sRead.Length = 0) Or (IsNumeric(sRead) = False) Then
                 MessageBox.Show("Please enter the month amount to save.", "No Value")
                 txtFVMonthlyAmt.Select()
                 Return
             Else
-                _fvMonthlyAmt = CDbl(msg)
+                _fvMonthlyAmt = CDbl(sRead)
                 txtFVMonthlyAmt.Text = FormatNumber(_fvMonthlyAmt, 2)
             End If
 
@@ -160,14 +160,14 @@ Partial Friend Class dlgFeatures
             ByVal e As KeyPressEventArgs) _
             Handles cboType.KeyPress, cboFrom.KeyPress, cboTo.KeyPress
         Dim cbo As ComboBox
-        Dim iCnt As Integer
+        Dim iSelected As Integer
         Dim iChar As Integer
         Dim sLetter As String
         Dim blnFound As Boolean
         Dim idx As Integer
         cbo = CType(sender, ComboBox)
 
-        iCnt = cbo.SelectedIndex
+        iSelected = cbo.SelectedIndex
         ' Keys outside 32 to 127 fall through, so their default handling still applies.
         iChar = Asc(e.KeyChar)
         sLetter = e.KeyChar.ToString.ToLower
@@ -183,7 +183,7 @@ Partial Friend Class dlgFeatures
                     e.Handled = True
 
                     'look at all remaining item matches
-                    For idx = iCnt + 1 To cbo.Items.Count - 1
+                    For idx = iSelected + 1 To cbo.Items.Count - 1
                         If cbo.Items(idx).ToString.ToLower.StartsWith(sLetter) Then
                             cbo.Text = cbo.Items(idx).ToString
                             blnFound = True
@@ -195,8 +195,8 @@ Partial Friend Class dlgFeatures
                     '   up to the currently selected item.
                     If Not blnFound Then
                         ' This search wraps around and includes the current item, so a lone match
-                        ' stays selected. When iCnt is -1, this loop does not run.
-                        For idx = 0 To iCnt
+                        ' stays selected. When iSelected is -1, this loop does not run.
+                        For idx = 0 To iSelected
                             If cbo.Items(idx).ToString.ToLower.StartsWith(sLetter) Then
                                 cbo.Text = cbo.Items(idx).ToString
                                 blnFound = True

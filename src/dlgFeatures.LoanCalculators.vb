@@ -79,10 +79,10 @@ Partial Friend Class dlgFeatures
                 Return
             End If
             ' ... reduce the rate for calculations
-            _dblIntAmt = CDbl(sRead)
+            _dblIntRate = CDbl(sRead)
             ' Entered as a percentage: 6 becomes 0.06.
-            _dblIntAmt = _dblIntAmt / 100
-            txtIntRate.Text = FormatPercent(_dblIntAmt, 2)
+            _dblIntRate = _dblIntRate / 100
+            txtIntRate.Text = FormatPercent(_dblIntRate, 2)
 
             ' ... now show the number of years we loan
             sRead = txtYears.Text.Trim
@@ -106,7 +106,7 @@ Partial Friend Class dlgFeatures
             _intNumPayments = _intYears * 12
             ' The monthly rate and the negated amount make Pmt return a positive payment:
             ' Pmt(0.005, 12, -10000) is 860.66 for 10,000 at 6% over 1 year.
-            _dblPayment = Pmt(_dblIntAmt / 12, _intNumPayments, -_dblLoanAmt)
+            _dblPayment = Pmt(_dblIntRate / 12, _intNumPayments, -_dblLoanAmt)
 
             ' ... display our results
             _dblLoanAmt = CDbl(txtLoanAmt.Text)
@@ -160,7 +160,7 @@ Partial Friend Class dlgFeatures
             ' ... loop thru the months
             For ndx = 1 To ArrCalcs.GetUpperBound(0) - 1
                 ' ... calculate the ending balance
-                dblPrinc = PPmt(_dblIntAmt / 12, ndx, _intNumPayments, -_dblLoanAmt)
+                dblPrinc = PPmt(_dblIntRate / 12, ndx, _intNumPayments, -_dblLoanAmt)
                 ' Rounds half up to cents: 810.664 becomes 810.66 and 810.665 becomes 810.67.
                 dblPrinc = Int((dblPrinc + 0.005) * 100) / 100
                 ' Interest is the unrounded payment minus the rounded principal, so each row's

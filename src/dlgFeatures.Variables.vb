@@ -43,7 +43,7 @@ Partial Class dlgFeatures
     Private _textDataTime As String = ""
     Private _textData As String = ""
     Private _dblLoanAmt As Double = 0.0
-    Private _dblIntAmt As Double = 0.0
+    Private _dblIntRate As Double = 0.0
 
     Private _intYears As Integer = 0
     Private _intNumPayments As Integer = 0
