@@ -77,7 +77,7 @@ Partial Friend Class dlgFeatures
             ' negative.
             If _fvAmount < 0 Then _fvAmount *= -1
 
-            txtFVAmount.Text = FormatNumber(_fvAmount, 2).ToString
+            txtFVAmount.Text = FormatNumber(_fvAmount, 2)
 
             SaveFutureValueInfo()
 

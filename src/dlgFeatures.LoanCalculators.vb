@@ -403,18 +403,18 @@ Partial Friend Class dlgFeatures
             If _timeNumMonths < 0 Then _timeNumMonths = _timeNumMonths * -1
             ' Mod 1 = 0 tests for a whole number: 24 shows as "24" and 30.5 as "30.50".
             If _timeNumMonths Mod 1 = 0 Then    ' remove the decimal portion
-                sRead = FormatNumber(_timeNumMonths, 0).ToString
+                sRead = FormatNumber(_timeNumMonths, 0)
             Else
-                sRead = FormatNumber(_timeNumMonths, 2).ToString
+                sRead = FormatNumber(_timeNumMonths, 2)
             End If
             txtTimeMonths.Text = sRead
 
             ' 30 months gives 2.5 years, shown as "2.50".
             _timeNumYears = _timeNumMonths / 12
             If _timeNumYears Mod 1 = 0 Then ' remove the decimal portion
-                sRead = FormatNumber(_timeNumYears, 0).ToString
+                sRead = FormatNumber(_timeNumYears, 0)
             Else
-                sRead = FormatNumber(_timeNumYears, 2).ToString
+                sRead = FormatNumber(_timeNumYears, 2)
             End If
             txtTimeYears.Text = sRead
 
@@ -527,7 +527,7 @@ Partial Friend Class dlgFeatures
             ' ... we are now ready to determine the monthly amount needed
             _saveMonthlyAmt = Pmt(_saveIntRate / 12, _saveNumYears * 12, 0, _saveAmount)
             If _saveMonthlyAmt < 0 Then _saveMonthlyAmt = _saveMonthlyAmt * -1
-            txtSaveMonthlyAmt.Text = FormatNumber(_saveMonthlyAmt, 2).ToString
+            txtSaveMonthlyAmt.Text = FormatNumber(_saveMonthlyAmt, 2)
 
             ' ... record the results
             SaveSavingsGoal()
