@@ -327,7 +327,7 @@ Partial Friend Class dlgPrint
             ' At least one checked item in either list is required before the dialog closes with
             ' OK.
             If lstCurrentRecord.CheckedItems.Count > 0 Or lstReports.CheckedItems.Count > 0 Then
-                _selectedOption = 100
+                _selectedOption = gBase.PRINT_REPORTS
                 _isClosing = True
                 ' On a form shown with ShowDialog, setting DialogResult closes it. _selectedOption
                 ' and the other fields must be set first.
@@ -340,7 +340,7 @@ Partial Friend Class dlgPrint
         End Try
     End Sub
     Private Sub miTxtRptCurRecordP_Click(sender As Object, e As EventArgs) Handles miTxtRptCurRecordP.Click
-        _selectedOption = 180
+        _selectedOption = gBase.PRINT_TEXTREPORT_RECORD
         ' The P menu items set orientation 0 and the L items set 1. 180 is used for the current
         ' record and 182 for all records.
         _textRptOrientation = 0
@@ -348,19 +348,19 @@ Partial Friend Class dlgPrint
         DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
     Private Sub miTxtRptCurRecordL_Click(sender As Object, e As EventArgs) Handles miTxtRptCurRecordL.Click
-        _selectedOption = 180
+        _selectedOption = gBase.PRINT_TEXTREPORT_RECORD
         _textRptOrientation = 1
         _isClosing = True
         DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
     Private Sub miTxtRptAllP_Click(sender As Object, e As EventArgs) Handles miTxtRptAllP.Click
-        _selectedOption = 182
+        _selectedOption = gBase.PRINT_TEXTREPORT_All
         _textRptOrientation = 0
         _isClosing = True
         DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
     Private Sub miTxtRptAllL_Click(sender As Object, e As EventArgs) Handles miTxtRptAllL.Click
-        _selectedOption = 182
+        _selectedOption = gBase.PRINT_TEXTREPORT_All
         _textRptOrientation = 1
         _isClosing = True
         DialogResult = System.Windows.Forms.DialogResult.OK
@@ -427,7 +427,7 @@ Partial Friend Class dlgPrint
             _labelUnique = chkLblUnique.Checked
             _labelCurRecord = chkCurLbl.Checked
 
-            _selectedOption = 160
+            _selectedOption = gBase.PRINT_LABELS
             _isClosing = True
             DialogResult = System.Windows.Forms.DialogResult.OK
 

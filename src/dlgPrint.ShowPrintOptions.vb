@@ -81,7 +81,7 @@ Partial Class dlgPrint
                     If rBtnL.Checked Then rptCode = 1 ' L = 1 , P = 0
 
                     Select Case _selectedOption
-                        Case 100 'selectprintitem.Report
+                        Case gBase.PRINT_REPORTS
                             'return the checked reports - create an ArrayList of included reports
                             Dim currslist As New ArrayList
                             Dim repilist As New ArrayList
@@ -116,14 +116,14 @@ Partial Class dlgPrint
                             returnParams(2) = _showPreview
                             returnParams(3) = _addToMailbox
 
-                        Case 150 'selectPrintItem.Calendar
+                        Case gBase.PRINT_CALENDAR
                             'Return printMargins and Landscape
                             ReDim returnParams(2)
                             returnParams(0) = PrintSettingMargins()
                             returnParams(1) = rptCode ' L = 1 , P = 0
                             returnParams(2) = _calendarSettings
 
-                        Case 160 'selectPrintItem.Label
+                        Case gBase.PRINT_LABELS
                             'Return Margins(Individual Twips Values), template, and copies
                             ReDim returnParams(9)
 
@@ -140,12 +140,12 @@ Partial Class dlgPrint
                             returnParams(9) = _labelCurRecord
 
                         ' Both text-report codes return the same shape: margins, then orientation.
-                        Case 180, 182 'selectPrintitem.Text
+                        Case gBase.PRINT_TEXTREPORT_RECORD, gBase.PRINT_TEXTREPORT_All
                             ReDim returnParams(1)
                             returnParams(0) = PrintSettingMargins()
                             returnParams(1) = _textRptOrientation
 
-                        Case 140 'selectPrintItem.Charts
+                        Case gBase.PRINT_CHART
                             ' Charts return a single slot holding the chart options.
                             ReDim returnParams(0)
                             returnParams(0) = _chtOptions
