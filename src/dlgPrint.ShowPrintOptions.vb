@@ -83,9 +83,9 @@ Partial Class dlgPrint
                     Select Case _selectedOption
                         Case gBase.PRINT_REPORTS
                             'return the checked reports - create an ArrayList of included reports
-                            Dim currslist As New ArrayList
-                            Dim repilist As New ArrayList
-                            Dim olb As CheckedListBox, itm As String, exitString As String
+                            Dim curRecordList As New ArrayList
+                            Dim reportList As New ArrayList
+                            Dim olb As CheckedListBox, itm As String, rptItem As String
                             'curRecord
                             olb = Me.lstCurrentRecord 'Values
                             ' With nothing checked, an empty ArrayList is returned rather than
@@ -95,7 +95,7 @@ Partial Class dlgPrint
                                 ' and the handler below catches it.
                                 For Each item In olb.CheckedItems
                                     itm = CType(item, String)
-                                    currslist.Add(itm)
+                                    curRecordList.Add(itm)
                                 Next
                             End If
                             olb = Nothing
@@ -103,16 +103,16 @@ Partial Class dlgPrint
                             olb = Me.lstReports  'Reports
                             If olb.CheckedItems.Count > 0 Then
                                 For Each item In olb.CheckedItems
-                                    exitString = CType(item, String)
-                                    repilist.Add(exitString)
+                                    rptItem = CType(item, String)
+                                    reportList.Add(rptItem)
                                 Next
                             End If
                             olb = Nothing
                             ' Report layout: 0 checked current-record items, 1 checked reports, 2
                             ' preview flag, 3 mailbox flag.
                             ReDim returnParams(3)
-                            returnParams(0) = currslist
-                            returnParams(1) = repilist
+                            returnParams(0) = curRecordList
+                            returnParams(1) = reportList
                             returnParams(2) = _showPreview
                             returnParams(3) = _addToMailbox
 
