@@ -4,8 +4,8 @@ Partial Friend Class dlgPrint
     Inherits baseDlg
 
     Private Sub SetupInterface()
-        Dim altReports As ArrayList = Nothing
-        Dim rptReports As ArrayList = Nothing
+        Dim allReports As ArrayList = Nothing
+        Dim sngReports As ArrayList = Nothing
         Dim rptInfo() As String = Nothing
         Dim fldValue As String = ""
         Dim minHt As Integer = 164
@@ -31,9 +31,9 @@ Partial Friend Class dlgPrint
             End If
             ' On a False return, empty lists replace what came back, so the Count checks below
             ' never meet Nothing.
-            If Not gBase.ActiveReports(rptReports, altReports, _tableName, False, False, "") Then
-                rptReports = New ArrayList
-                altReports = New ArrayList
+            If Not gBase.ActiveReports(sngReports, allReports, _tableName, False, False, "") Then
+                sngReports = New ArrayList
+                allReports = New ArrayList
             End If
 
             ' With no table name, none of the lists, labels or tabs are filled.
@@ -45,11 +45,11 @@ Partial Friend Class dlgPrint
                     ' to sorted positions.
                     .Sorted = True
                     .CheckOnClick = True
-                    If rptReports.Count > 0 Then
-                        For Each s As String In rptReports
+                    If sngReports.Count > 0 Then
+                        For Each s As String In sngReports
                             .Items.Add(s)
                         Next
-                        rptReports.Clear()
+                        sngReports.Clear()
                     End If
                     If .Items.Count = 0 Then
                         lblSngReports.Text = "No SINGLE Reports Available"
@@ -87,11 +87,11 @@ Partial Friend Class dlgPrint
                     .Items.Clear()
                     .Sorted = True
                     .CheckOnClick = True
-                    If altReports.Count > 0 Then
-                        For Each s As String In altReports
+                    If allReports.Count > 0 Then
+                        For Each s As String In allReports
                             .Items.Add(s)
                         Next
-                        altReports.Clear()
+                        allReports.Clear()
                     End If
                     If .Items.Count = 0 Then
                         lblFullReports.Text = "No REPORTS Available"
@@ -168,19 +168,19 @@ Partial Friend Class dlgPrint
             gLogs.WriteToLog(ex, True, "")
         Finally
             rptInfo = Nothing
-            If altReports IsNot Nothing Then
-                altReports.Clear()
-                altReports = Nothing
+            If allReports IsNot Nothing Then
+                allReports.Clear()
+                allReports = Nothing
             End If
         End Try
     End Sub
     Private Sub SaveSettings()
         Dim s As String = ""
-        Dim find As Integer = 0
-        Dim footer As String = ""
-        Dim prnValue As String = ""
-        Dim temp As String = ""
-        Dim ignore As Boolean
+        Dim i As Integer = 0
+        Dim footer3 As String = ""
+        Dim footer1 As String = ""
+        Dim footer2 As String = ""
+        Dim isUserDefined As Boolean
         ' Each save below runs in order in one Try. An exception at any step, for example no
         ' selected tab, skips every save after it.
         Try
@@ -193,10 +193,10 @@ Partial Friend Class dlgPrint
                 ' save the currently selected options
                 With lstCurrentRecord
                     If .CheckedItems.Count > 0 Then
-                        For find = 0 To .CheckedItems.Count - 1
+                        For i = 0 To .CheckedItems.Count - 1
                             ' Checked names are joined with "|" in list order. No checked item
                             ' saves an empty string, which the setup reads as no saved selection.
-                            s += .CheckedItems(find).ToString & "|"
+                            s += .CheckedItems(i).ToString & "|"
                         Next
                     End If
                 End With
@@ -208,8 +208,8 @@ Partial Friend Class dlgPrint
                 s = ""
                 With lstReports
                     If .CheckedItems.Count > 0 Then
-                        For find = 0 To .CheckedItems.Count - 1
-                            s += .CheckedItems(find).ToString & "|"
+                        For i = 0 To .CheckedItems.Count - 1
+                            s += .CheckedItems(i).ToString & "|"
                         Next
                     End If
                 End With
@@ -239,21 +239,21 @@ Partial Friend Class dlgPrint
             gPrefs.UserPrefSave(_tableName, "CalendarSubjectField", cboCalTextFlds.Text, False)
 
             '   save last selection for footer text
-            prnValue = ""       'FooterText(1)
-            temp = ""           'FooterText(2)
-            footer = ""         'FooterText(3)
-            ignore = False
-            ' When ConvertFooterStringForSaving sets ignore, the typed text is kept; for the
+            footer1 = ""        'FooterText(1)
+            footer2 = ""        'FooterText(2)
+            footer3 = ""        'FooterText(3)
+            isUserDefined = False
+            ' When ConvertFooterStringForSaving sets isUserDefined, the typed text is kept; for the
             ' user-defined entry that is the text of its text box.
-            prnValue = ConvertFooterStringForSaving(cboCalF1.Text, ignore)
-            If ignore AndAlso prnValue = _userDefinedTag Then prnValue = txtCalF1.Text
-            temp = ConvertFooterStringForSaving(cboCalF2.Text, ignore)
-            If ignore AndAlso temp = _userDefinedTag Then temp = txtCalF2.Text
-            footer = ConvertFooterStringForSaving(cboCalF3.Text, ignore)
-            If ignore AndAlso footer = _userDefinedTag Then footer = txtCalF3.Text
+            footer1 = ConvertFooterStringForSaving(cboCalF1.Text, isUserDefined)
+            If isUserDefined AndAlso footer1 = _userDefinedTag Then footer1 = txtCalF1.Text
+            footer2 = ConvertFooterStringForSaving(cboCalF2.Text, isUserDefined)
+            If isUserDefined AndAlso footer2 = _userDefinedTag Then footer2 = txtCalF2.Text
+            footer3 = ConvertFooterStringForSaving(cboCalF3.Text, isUserDefined)
+            If isUserDefined AndAlso footer3 = _userDefinedTag Then footer3 = txtCalF3.Text
             ' The three footers are joined as "first|second|third", for example "a|b|c". The
             ' joined string is also kept in _footerText.
-            _footerText = prnValue + "|" + temp + "|" + footer
+            _footerText = footer1 + "|" + footer2 + "|" + footer3
             gPrefs.UserPrefSave(_tableName, "CalendarFooterText", _footerText, False)
             gPrefs.UserPrefSave(_tableName, "CalendarTitle1", txtCalTitle1.Text, False)
             gPrefs.UserPrefSave(_tableName, "CalendarTitle2", txtCalTitle3.Text, False)
