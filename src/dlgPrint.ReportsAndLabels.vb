@@ -571,7 +571,7 @@ Partial Friend Class dlgPrint
             ' Saved as the ARGB integer that SetupLabelInterface reads back with Color.FromArgb.
             gPrefs.UserPrefSave(_tableName, "LabelFontColor", txtLblSample.ForeColor.ToArgb.ToString, False)
 
-            gPrefs.UserPrefSave(_tableName, "LabelIndex", cboLblNo.Text.ToString, False)
+            gPrefs.UserPrefSave(_tableName, "LabelIndex", cboLblNo.Text, False)
             gPrefs.UserPrefSave(_tableName, "LabelCopyCount", txtLblNum.Text, False)
 
             gPrefs.UserPrefSave(_tableName, "LabelType", cboLblType.Text, False)
@@ -600,56 +600,39 @@ Partial Friend Class dlgPrint
             Select Case fontStyleName
 
                 Case "regular"
-                    Dim f1 As New Font(fontName, fontSize, FontStyle.Regular)
-                    f = f1
+                    f = New Font(fontName, fontSize, FontStyle.Regular)
                 Case "underline"
-                    Dim f2 As New Font(fontName, fontSize, FontStyle.Underline)
-                    f = f2
+                    f = New Font(fontName, fontSize, FontStyle.Underline)
                 Case "strikeout"
-                    Dim f3 As New Font(fontName, fontSize, FontStyle.Strikeout)
-                    f = f3
+                    f = New Font(fontName, fontSize, FontStyle.Strikeout)
                 Case "underline, strikeout"
-                    Dim f4 As New Font(fontName, fontSize, FontStyle.Strikeout Or FontStyle.Underline)
-                    f = f4
+                    f = New Font(fontName, fontSize, FontStyle.Strikeout Or FontStyle.Underline)
                 Case "italic"
-                    Dim f5 As New Font(fontName, fontSize, FontStyle.Italic)
-                    f = f5
+                    f = New Font(fontName, fontSize, FontStyle.Italic)
                 Case "italic, underline"
-                    Dim f6 As New Font(fontName, fontSize, FontStyle.Italic Or FontStyle.Underline)
-                    f = f6
+                    f = New Font(fontName, fontSize, FontStyle.Italic Or FontStyle.Underline)
                 Case "italic, strikeout"
-                    Dim f7 As New Font(fontName, fontSize, FontStyle.Italic Or FontStyle.Strikeout)
-                    f = f7
+                    f = New Font(fontName, fontSize, FontStyle.Italic Or FontStyle.Strikeout)
                 Case "italic, underline, strikeout"
-                    Dim f8 As New Font(fontName, fontSize, FontStyle.Italic Or FontStyle.Underline Or FontStyle.Strikeout)
-                    f = f8
+                    f = New Font(fontName, fontSize, FontStyle.Italic Or FontStyle.Underline Or FontStyle.Strikeout)
                 Case "bold"
-                    Dim f9 As New Font(fontName, fontSize, FontStyle.Bold)
-                    f = f9
+                    f = New Font(fontName, fontSize, FontStyle.Bold)
                 Case "bold, underline"
-                    Dim f10 As New Font(fontName, fontSize, FontStyle.Bold Or FontStyle.Underline)
-                    f = f10
+                    f = New Font(fontName, fontSize, FontStyle.Bold Or FontStyle.Underline)
                 Case "bold, strikeout"
-                    Dim f11 As New Font(fontName, fontSize, FontStyle.Bold Or FontStyle.Strikeout)
-                    f = f11
+                    f = New Font(fontName, fontSize, FontStyle.Bold Or FontStyle.Strikeout)
                 Case "bold, underline, strikeout"
-                    Dim f12 As New Font(fontName, fontSize, FontStyle.Bold Or FontStyle.Underline Or FontStyle.Strikeout)
-                    f = f12
+                    f = New Font(fontName, fontSize, FontStyle.Bold Or FontStyle.Underline Or FontStyle.Strikeout)
                 Case "bold, italic"
-                    Dim f13 As New Font(fontName, fontSize, FontStyle.Bold Or FontStyle.Italic)
-                    f = f13
+                    f = New Font(fontName, fontSize, FontStyle.Bold Or FontStyle.Italic)
                 Case "bold, italic, underline"
-                    Dim f14 As New Font(fontName, fontSize, FontStyle.Bold Or FontStyle.Italic Or FontStyle.Underline)
-                    f = f14
+                    f = New Font(fontName, fontSize, FontStyle.Bold Or FontStyle.Italic Or FontStyle.Underline)
                 Case "bold, italic, strikeout"
-                    Dim f15 As New Font(fontName, fontSize, FontStyle.Bold Or FontStyle.Italic Or FontStyle.Strikeout)
-                    f = f15
+                    f = New Font(fontName, fontSize, FontStyle.Bold Or FontStyle.Italic Or FontStyle.Strikeout)
                 Case "bold, italic, underline, strikeout"
-                    Dim f16 As New Font(fontName, fontSize, FontStyle.Bold Or FontStyle.Italic Or FontStyle.Underline Or FontStyle.Strikeout)
-                    f = f16
+                    f = New Font(fontName, fontSize, FontStyle.Bold Or FontStyle.Italic Or FontStyle.Underline Or FontStyle.Strikeout)
                 Case Else
-                    Dim f17 As New Font(fontName, fontSize, FontStyle.Regular)
-                    f = f17
+                    f = New Font(fontName, fontSize, FontStyle.Regular)
             End Select
         Catch ex As System.Exception
             f = New Font("Arial", 9, FontStyle.Regular)
