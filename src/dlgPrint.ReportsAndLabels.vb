@@ -448,7 +448,7 @@ Partial Friend Class dlgPrint
                 '   get the label print setup info. from previous print operation
                 ' allows user to create multiple template options per table
                 fldValue = gPrefs.UserPrefRead(_tableName, "LabelTemplate", False)
-                ' An empty saved template falls back to the default. The button at 407 is only
+                ' An empty saved template falls back to the default. btnLblDefTemplate is only
                 ' shown when a default exists.
                 If fldValue.Length = 0 Then fldValue = _defLabelTemplate
                 ' The template is parsed before UpdatePreview so the preview shows the restored
