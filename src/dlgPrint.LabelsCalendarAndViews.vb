@@ -113,40 +113,40 @@ Partial Friend Class dlgPrint
     End Sub
     Private Function ReadLabelTemplate() As String
         'Combines the lines from the text boxes and returns the newline separated template string.
-        Dim rs As String = ""
+        Dim template As String = ""
         Try
             ' The lines are joined with CrLf; the breaks left by empty trailing boxes are trimmed,
             ' so five empty boxes give "".
-            rs = Me.txtLbl0.Text & vbNewLine
-            rs = rs & Me.txtLbl1.Text & vbNewLine
-            rs = rs & Me.txtLbl2.Text & vbNewLine
-            rs = rs & Me.txtLbl3.Text & vbNewLine
-            rs = rs & Me.txtLbl4.Text
+            template = Me.txtLbl0.Text & vbNewLine
+            template = template & Me.txtLbl1.Text & vbNewLine
+            template = template & Me.txtLbl2.Text & vbNewLine
+            template = template & Me.txtLbl3.Text & vbNewLine
+            template = template & Me.txtLbl4.Text
 
-            rs = rs.TrimEnd(ControlChars.Cr, ControlChars.Lf)
+            template = template.TrimEnd(ControlChars.Cr, ControlChars.Lf)
         Catch ex As Exception
             gLogs.WriteToLog(ex, False, "")
         End Try
-        Return rs
+        Return template
     End Function
     Private Sub ParseDesignTemplate(ByVal labelTemplate As String)
         'Splits the passed template apart at vertical bars and loads the text boxes. 
         'Does not handle more than 5 lines of text per label.
-        Dim lt() As String = labelTemplate.Split("|"c)
+        Dim lines() As String = labelTemplate.Split("|"c)
         Dim removeText As String = vbLf
 
         Try
-            txtLbl0.Text = lt(0).Replace(removeText, "") 'second parameter can be replace string or remove string
+            txtLbl0.Text = lines(0).Replace(removeText, "") 'second parameter can be replace string or remove string
             ' Parts past the fifth are ignored. When there are fewer than five parts, the
             ' remaining boxes keep their current text.
-            If lt.GetUpperBound(0) > 0 Then
-                txtLbl1.Text = lt(1).Replace(removeText, "")
-                If lt.GetUpperBound(0) > 1 Then
-                    txtLbl2.Text = lt(2).Replace(removeText, "")
-                    If lt.GetUpperBound(0) > 2 Then
-                        txtLbl3.Text = lt(3).Replace(removeText, "")
-                        If lt.GetUpperBound(0) > 3 Then
-                            txtLbl4.Text = lt(4).Replace(removeText, "")
+            If lines.GetUpperBound(0) > 0 Then
+                txtLbl1.Text = lines(1).Replace(removeText, "")
+                If lines.GetUpperBound(0) > 1 Then
+                    txtLbl2.Text = lines(2).Replace(removeText, "")
+                    If lines.GetUpperBound(0) > 2 Then
+                        txtLbl3.Text = lines(3).Replace(removeText, "")
+                        If lines.GetUpperBound(0) > 3 Then
+                            txtLbl4.Text = lines(4).Replace(removeText, "")
                         End If
                     End If
                 End If
@@ -154,7 +154,7 @@ Partial Friend Class dlgPrint
         Catch ex As Exception
             gLogs.WriteToLog(ex, True, "")
         Finally
-            lt = Nothing
+            lines = Nothing
         End Try
     End Sub
     Private Sub btnlblDefTemplate_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnLblDefTemplate.Click
@@ -179,33 +179,33 @@ Partial Friend Class dlgPrint
     Private Sub txtLbl4_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles txtLbl4.Enter
         Me._selectedTxt = 4
     End Sub
-    Private Sub cboCalFields_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboLblFields.SelectedIndexChanged
-        Dim s As String = Me.cboLblFields.Text
-        Dim t As New System.Windows.Forms.TextBox
+    Private Sub cboLblFields_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboLblFields.SelectedIndexChanged
+        Dim fldName As String = Me.cboLblFields.Text
+        Dim txtLine As New System.Windows.Forms.TextBox
 
         Try
-            If s.Length > 0 Then 'Sometimes an empty string is returned.
+            If fldName.Length > 0 Then 'Sometimes an empty string is returned.
                 Select Case Me._selectedTxt
                     Case 0
-                        t = Me.txtLbl0
+                        txtLine = Me.txtLbl0
                     Case 1
-                        t = Me.txtLbl1
+                        txtLine = Me.txtLbl1
                     Case 2
-                        t = Me.txtLbl2
+                        txtLine = Me.txtLbl2
                     Case 3
-                        t = Me.txtLbl3
+                        txtLine = Me.txtLbl3
                     Case 4
-                        t = Me.txtLbl4
+                        txtLine = Me.txtLbl4
                     ' A value outside 0 to 4 means no label line has been entered yet, so nothing
                     ' is inserted.
                     Case Else
                         Exit Sub
                 End Select
 
-                With t
+                With txtLine
                     ' The field token is always appended at the end of the line, not at the caret.
                     ' The TextChanged event that follows refreshes the preview.
-                    .Text = .Text & "[" & s & "]"
+                    .Text = .Text & "[" & fldName & "]"
                 End With
             End If
 
@@ -224,18 +224,18 @@ Partial Friend Class dlgPrint
         End Try
     End Sub
     Private Sub UpdatePreview()
-        Dim tl As String = ""
-        Dim s As String = ControlChars.CrLf
+        Dim previewText As String = ""
+        Dim lineBreak As String = ControlChars.CrLf
         Dim idx As Integer = 0
         Dim idx2 As Integer = 0
 
         Try
             'User changed a text box. So update the preview.
-            tl = tl & Me.txtLbl0.Text & s
-            tl = tl & Me.txtLbl1.Text & s
-            tl = tl & Me.txtLbl2.Text & s
-            tl = tl & Me.txtLbl3.Text & s
-            tl = tl & Me.txtLbl4.Text
+            previewText = previewText & Me.txtLbl0.Text & lineBreak
+            previewText = previewText & Me.txtLbl1.Text & lineBreak
+            previewText = previewText & Me.txtLbl2.Text & lineBreak
+            previewText = previewText & Me.txtLbl3.Text & lineBreak
+            previewText = previewText & Me.txtLbl4.Text
 
             'Update the values for the preview panel.
             If Me._typs Is Nothing Then
@@ -261,7 +261,7 @@ Partial Friend Class dlgPrint
                                 ' Only fields that are also columns of the current row's table get
                                 ' substituted; any other "[name]" placeholder stays in the preview
                                 ' as literal text.
-                                tl = tl.Replace("[" & Me._flds(idx) & "]", v)
+                                previewText = previewText.Replace("[" & Me._flds(idx) & "]", v)
                             End If
                         End If
                     Next
@@ -269,11 +269,11 @@ Partial Friend Class dlgPrint
             End If
 
             'Show the resulting template with the current row's data values.
-            Do While tl.Contains(s & s)
-                tl = tl.Replace(s & s, s) 'Remove blank lines
+            Do While previewText.Contains(lineBreak & lineBreak)
+                previewText = previewText.Replace(lineBreak & lineBreak, lineBreak) 'Remove blank lines
             Loop
-            tl = tl.TrimEnd(ControlChars.Cr, ControlChars.Lf)
-            lblPreview.Text = tl.TrimEnd(ControlChars.Cr)
+            previewText = previewText.TrimEnd(ControlChars.Cr, ControlChars.Lf)
+            lblPreview.Text = previewText.TrimEnd(ControlChars.Cr)
         Catch ex As Exception
             gLogs.WriteToLog(ex, True, "")
         End Try
@@ -281,9 +281,9 @@ Partial Friend Class dlgPrint
     Private Sub SetupChartInterface()
         'Checks for user chart preference and gets the list of available charts.
         Dim cht As String = ""
-        Dim opt As System.Collections.ArrayList = Nothing
+        Dim chartNames As System.Collections.ArrayList = Nothing
         Dim wStr As String = ""
-        Dim filterId As Integer = 0
+        Dim i As Integer = 0
 
         Try
             cht = gPrefs.UserPrefRead(Me._tableName, "ChartName", False)
@@ -292,15 +292,15 @@ Partial Friend Class dlgPrint
             ' literal.
             Dim safeTable As String = Me._tableName.Replace("'", "''")
             wStr = "(Table_Menus Like '%" & safeTable & "%' OR Table_Menus = '" & safeTable & "') AND " & mData.FILTER_ACTIVE
-            opt = gBase.ReadFieldList(gBase._tblSysChartEx, "Chart_Name", wStr, "", False, False)
+            chartNames = gBase.ReadFieldList(gBase._tblSysChartEx, "Chart_Name", wStr, "", False, False)
 
             With lstCharts
                 .Items.Clear()
                 ' Sorted is set before filling, so items are placed in order as they are added.
                 .Sorted = True
-                If Not opt Is Nothing Then
-                    For filterId = 0 To opt.Count - 1
-                        .Items.Add(opt(filterId).ToString)
+                If Not chartNames Is Nothing Then
+                    For i = 0 To chartNames.Count - 1
+                        .Items.Add(chartNames(i).ToString)
                     Next
 
                     If cht.Length > 0 Then
@@ -315,7 +315,7 @@ Partial Friend Class dlgPrint
         Catch ex As Exception
             gLogs.WriteToLog(ex, True, "")
         Finally
-            opt = Nothing
+            chartNames = Nothing
         End Try
     End Sub
     Private Sub btnChtView_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnChtView.Click, lstCharts.DoubleClick
@@ -723,15 +723,15 @@ Partial Friend Class dlgPrint
         End Try
     End Sub
     Private Sub SetupViewInterface()
-        Dim lstVwCtrl As String = ""
+        Dim lastView As String = ""
         Try
             'The view section saves preferences by the system settings record id of "VIEW-xxxx:" where xxxx is the table name.
             Me._viewSettingsKey = "VIEW-" & Me._tableName & ": "
 
-            lstVwCtrl = gPrefs.UserPrefRead(Me._tableName, "LastCustomView", False)
+            lastView = gPrefs.UserPrefRead(Me._tableName, "LastCustomView", False)
 
             'Setup the interface according to user preferences
-            Dim vi As System.Collections.ArrayList
+            Dim viewIds As System.Collections.ArrayList
             Dim wStr As String
 
             With cboViewList
@@ -740,23 +740,23 @@ Partial Friend Class dlgPrint
 
                 'Find any system settings records for this table's custom view data
                 wStr = "System_Settings_ID LIKE '" & Me._viewSettingsKey.Replace("'", "''") & "%' AND IsDeleted = 'No'"
-                vi = gBase.ReadFieldList("System_Settings", "System_Settings_ID", wStr, "", False, False)
+                viewIds = gBase.ReadFieldList("System_Settings", "System_Settings_ID", wStr, "", False, False)
 
-                If vi Is Nothing = False Then
+                If viewIds Is Nothing = False Then
                     'Add the custom view records to the dropdown list 
-                    For Each s As String In vi
+                    For Each s As String In viewIds
                         s = s.Replace(Me._viewSettingsKey, "").Trim
                         ' Duplicate names after trimming are listed once.
                         If .Items.Contains(s) = False Then .Items.Add(s)
                     Next
 
-                    vi.Clear()
+                    viewIds.Clear()
                 End If
 
                 'Select the last view choice the user saved
-                If lstVwCtrl.Length > 0 Then
-                    If .Items.Contains(lstVwCtrl) Then
-                        .Text = lstVwCtrl
+                If lastView.Length > 0 Then
+                    If .Items.Contains(lastView) Then
+                        .Text = lastView
                         ' The last saved view is loaded at once, so the query fields are filled
                         ' when the dialog opens.
                         LoadSelectedViewProject()
@@ -772,7 +772,7 @@ Partial Friend Class dlgPrint
         LoadSelectedViewProject()
     End Sub
     Private Sub LoadSelectedViewProject()
-        Dim vi As String = Me.cboViewList.Text
+        Dim viewName As String = Me.cboViewList.Text
         Try
             ' All three boxes are cleared first, so an empty selection or an empty setting leaves
             ' them blank.
@@ -780,8 +780,8 @@ Partial Friend Class dlgPrint
             Custom_Info.Text = ""
             txtCustomAction.Text = "" 'clear qry and filter fields
 
-            If vi.Length > 0 Then
-                Dim qb As String = gBase.ReadSystemSetting(Me._viewSettingsKey & vi, False, False)
+            If viewName.Length > 0 Then
+                Dim qb As String = gBase.ReadSystemSetting(Me._viewSettingsKey & viewName, False, False)
                 Dim tmp As String
 
                 'We've picked a custom view.  Get the query builder string
