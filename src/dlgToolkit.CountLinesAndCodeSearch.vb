@@ -165,10 +165,10 @@ Partial Friend Class dlgToolkit
 
             myTable = mData.CreateEmptyTable(myCols, myTypes, "Code_Counts", False)
 
-            Dim isDone As Boolean = chkCountLinesSummary.Checked
+            Dim summaryOnly As Boolean = chkCountLinesSummary.Checked
             ' CountLinesInFiles may swap myTable for its summary table, so the export below writes
             ' whichever table comes back.
-            If CountLinesInFiles(myTable, topFolder, isDone) Then
+            If CountLinesInFiles(myTable, topFolder, summaryOnly) Then
 
                 If myTable.Rows.Count = 0 Then
                     gWait.ShowProgressBar("")
@@ -249,34 +249,34 @@ Partial Friend Class dlgToolkit
 
                             Dim fileTitle As String = IO.Path.GetFileName(codeFile)
                             Dim fileText() As String = IO.File.ReadAllLines(codeFile)
-                            Dim com As Integer = 0
-                            Dim cod As Integer = 0
-                            Dim comp As String = "TBD"
+                            Dim cmtCnt As Integer = 0
+                            Dim codeCnt As Integer = 0
+                            Dim appName As String = "TBD"
 
                             'get the pathparts
-                            Dim stuff() As String = codeFile.Split("\"c)
-                            m = stuff.GetUpperBound(0)
+                            Dim pathParts() As String = codeFile.Split("\"c)
+                            m = pathParts.GetUpperBound(0)
                             x = 0
                             Do While x <= m
                                 ' Application is the path segment right after a folder named
                                 ' !code_v7, in any case. A file with no such folder in its path
                                 ' keeps "TBD" and is still counted under that name.
-                                If stuff(x).ToLower = "!code_v7" Then
-                                    comp = stuff(x + 1)
+                                If pathParts(x).ToLower = "!code_v7" Then
+                                    appName = pathParts(x + 1)
                                     Exit Do
                                 End If
                                 x += 1
                             Loop
-                            stuff = Nothing
+                            pathParts = Nothing
 
                             ' These names right under the !code_v7 folder are build and IDE
-                            ' folders. Clearing comp drops the file from the counts.
-                            Select Case comp.ToLower
+                            ' folders. Clearing appName drops the file from the counts.
+                            Select Case appName.ToLower
                                 Case "bin", "obj", "my project", ".vs"
-                                    comp = ""
+                                    appName = ""
                             End Select
 
-                            If comp.Length > 0 Then
+                            If appName.Length > 0 Then
 
                                 If fileText IsNot Nothing Then
                                     gWait.ShowProgressBar("Reading " & fileTitle & "...")
@@ -291,10 +291,10 @@ Partial Friend Class dlgToolkit
                                         ' which marks it as a continuation. Example: "x = a &",
                                         ' "b", "' note", "" gives 2 code lines and 1 comment line.
                                         If str.StartsWith("'") Or str.StartsWith("MessageBox") Then
-                                            com += 1
+                                            cmtCnt += 1
 
                                         ElseIf lastLine.EndsWith("&") = False And lastLine.EndsWith(",") = False Then
-                                            cod += 1
+                                            codeCnt += 1
                                         End If
                                         lastLine = str
                                         x += 1
@@ -307,15 +307,15 @@ Partial Friend Class dlgToolkit
                                 ' from CheckSeparator.
                                 aRow("Folder_Name") = IO.Path.GetDirectoryName(codeFile) & "\"
                                 aRow("File_Name") = fileTitle
-                                aRow("Application") = comp
-                                aRow("Code_Lines") = cod
-                                aRow("Comment_Lines") = com
+                                aRow("Application") = appName
+                                aRow("Code_Lines") = codeCnt
+                                aRow("Comment_Lines") = cmtCnt
                                 resultsTbl.Rows.Add(aRow)
 
                                 ' Distinct application names are kept in first-seen order, and
                                 ' each becomes one summary row.
-                                If lstApps.Contains(comp) = False Then
-                                    lstApps.Add(comp)
+                                If lstApps.Contains(appName) = False Then
+                                    lstApps.Add(appName)
                                 End If
 
                             End If
@@ -343,17 +343,17 @@ Partial Friend Class dlgToolkit
                     Dim filter As String = "Application = '" & lstApps(x).Replace("'", "''") & "'"
                     ' SUM over no matching rows yields DBNull, which fails IsNumeric and leaves
                     ' the count at 0.
-                    Dim invObj As Object = resultsTbl.Compute("SUM(Code_Lines)", filter)
-                    If invObj IsNot Nothing Then
-                        If IsNumeric(invObj) = True Then
-                            allCodeCnt = CInt(invObj)
+                    Dim sumValue As Object = resultsTbl.Compute("SUM(Code_Lines)", filter)
+                    If sumValue IsNot Nothing Then
+                        If IsNumeric(sumValue) = True Then
+                            allCodeCnt = CInt(sumValue)
                         End If
                     End If
 
-                    invObj = resultsTbl.Compute("SUM(Comment_Lines)", filter)
-                    If invObj IsNot Nothing Then
-                        If IsNumeric(invObj) = True Then
-                            allCommCnt = CInt(invObj)
+                    sumValue = resultsTbl.Compute("SUM(Comment_Lines)", filter)
+                    If sumValue IsNot Nothing Then
+                        If IsNumeric(sumValue) = True Then
+                            allCommCnt = CInt(sumValue)
                         End If
                     End If
 
