@@ -260,14 +260,14 @@ Partial Friend Class dlgToolkit
     End Sub
 
     Private Sub CreateKeyIDs()
-        Dim msg As String = InputBox("Enter the number of Keys to create:",
+        Dim countText As String = InputBox("Enter the number of Keys to create:",
                                      "Create Unique IDs", "50")
         Try
-            If msg.Length > 0 Then
+            If countText.Length > 0 Then
                 ' IsNumeric accepts text such as "2.5" that Integer.Parse does not. That input
                 ' goes to the Catch below.
-                If IsNumeric(msg) Then
-                    Dim numKeys As Integer = Integer.Parse(msg)
+                If IsNumeric(countText) Then
+                    Dim numKeys As Integer = Integer.Parse(countText)
                     Dim ctr As Integer = 0
                     Dim keys As String = ""
                     ' A count of zero or less runs no loop, so keys stays empty.
@@ -280,7 +280,7 @@ Partial Friend Class dlgToolkit
 
                     My.Computer.Clipboard.SetText(keys)
                     MessageBox.Show("The IDs have been copied to the clipboard.", _
-                                    msg & " IDs Created", MessageBoxButtons.OK, _
+                                    countText & " IDs Created", MessageBoxButtons.OK, _
                                     MessageBoxIcon.Information)
                 Else
                     MessageBox.Show("Please enter a valid number!", "Not A Number", MessageBoxButtons.OK, _
@@ -463,8 +463,8 @@ followTheYellowBrickRoad:
 
     Private Sub ConvertHTMLToText()
         Dim sourceFile As String = gDialogs.ShowOpenDialog("Select the HTML Page To Read", ".htm", "", False)
-        Dim msgExclamationMark As String = "<!"
-        Dim msgMinus As String = "-->"
+        Dim commentStart As String = "<!"
+        Dim commentEnd As String = "-->"
         Dim x As Integer = 0
 
         Try
@@ -476,34 +476,34 @@ followTheYellowBrickRoad:
                     Dim s As String = lines(x).Trim
                     If s.Length > 0 Then
                         ' Lines starting with "<!" or ending with "-->" are not processed.
-                        If Not s.StartsWith(msgExclamationMark) And Not s.EndsWith(msgMinus) Then
+                        If Not s.StartsWith(commentStart) And Not s.EndsWith(commentEnd) Then
                             s = s.Replace("�", "")
                             ' A trailing "<span" means the tag goes on in the next line. The text
                             ' after that line's first ">" is appended here, and the next line is
                             ' blanked so the loop skips it.
                             If s.EndsWith("<span") Then
-                                Dim mx As String = lines(x + 1)
-                                mx = mx.Replace("�", "")
-                                Dim idx As Integer = mx.IndexOf(">")
+                                Dim nextLine As String = lines(x + 1)
+                                nextLine = nextLine.Replace("�", "")
+                                Dim idx As Integer = nextLine.IndexOf(">")
                                 ' The test is idx > 0, so a ">" in the first position is not cut
                                 ' off.
                                 If idx > 0 Then
-                                    mx = mx.Substring(idx + 1).Trim
+                                    nextLine = nextLine.Substring(idx + 1).Trim
                                 End If
                                 s = s.Replace("<span", "").Trim
-                                s &= mx
+                                s &= nextLine
                                 lines(x + 1) = ""
                             End If
 
                             If s.EndsWith("<span style='display:") Then
-                                Dim mx As String = lines(x + 1)
-                                mx = mx.Replace("�", "")
-                                Dim idx As Integer = mx.IndexOf(">")
+                                Dim nextLine As String = lines(x + 1)
+                                nextLine = nextLine.Replace("�", "")
+                                Dim idx As Integer = nextLine.IndexOf(">")
                                 If idx > 0 Then
-                                    mx = mx.Substring(idx + 1).Trim
+                                    nextLine = nextLine.Substring(idx + 1).Trim
                                 End If
                                 s = s.Replace("<span style='display:", "").Trim
-                                s &= mx
+                                s &= nextLine
                                 lines(x + 1) = ""
                             End If
 
