@@ -102,25 +102,25 @@ Partial Friend Class dlgToolkit
                     If searchItems(0).StartsWith("#Region") Then
                         Dim txtOutput() As String = Nothing
                         ReDim txtOutput(0)
-                        ' i2 starts at -1 so the first increment writes index 0. Rows arrive
+                        ' outIdx starts at -1 so the first increment writes index 0. Rows arrive
                         ' grouped by file, because each file's rows are added together, so each
                         ' file gets one header block. The header is a blank line, the name, then
                         ' dashes of length + 3: "a.vb" gets 7 dashes.
-                        Dim i2 As Integer = -1
+                        Dim outIdx As Integer = -1
                         Dim prevFileName As String = ""
                         Dim exportFile As String = CreateTempDirTempFile(".txt", "", "")
                         For Each row As DataRow In resultsTbl.Rows
-                            Dim cvtFileName As String = row.Item("Source_File").ToString
-                            Dim cvtCD As String = row.Item("Line_of_Code").ToString
-                            If cvtFileName <> prevFileName Then
-                                i2 += 1
-                                ReDim Preserve txtOutput(i2)
-                                txtOutput(i2) = vbCrLf & cvtFileName & vbCrLf & StrDup(cvtFileName.Length + 3, "-") & vbCrLf
-                                prevFileName = cvtFileName
+                            Dim fileName As String = row.Item("Source_File").ToString
+                            Dim codeLine As String = row.Item("Line_of_Code").ToString
+                            If fileName <> prevFileName Then
+                                outIdx += 1
+                                ReDim Preserve txtOutput(outIdx)
+                                txtOutput(outIdx) = vbCrLf & fileName & vbCrLf & StrDup(fileName.Length + 3, "-") & vbCrLf
+                                prevFileName = fileName
                             End If
-                            i2 += 1
-                            ReDim Preserve txtOutput(i2)
-                            txtOutput(i2) = cvtCD
+                            outIdx += 1
+                            ReDim Preserve txtOutput(outIdx)
+                            txtOutput(outIdx) = codeLine
                         Next
                         ' Header entries hold embedded vbCrLf, so one array entry can become
                         ' several lines in the file.
