@@ -157,16 +157,16 @@ Friend Class ctrlSection
         On Error Resume Next
 
         If _isLoaded Then
-            Dim i As String = cboHeight.Text
-            If i.Length > 0 Then
-                If i = "" Or i = "Collapse" Then
+            Dim heightText As String = cboHeight.Text
+            If heightText.Length > 0 Then
+                If heightText = "" Or heightText = "Collapse" Then
                     _currentHeight = _closedHeight
                 Else
-                    If IsNumeric(i) Then
+                    If IsNumeric(heightText) Then
                         ' Values at or below _closedHeight are ignored and the previous height is
                         ' kept.
-                        If CInt(i) > _closedHeight Then
-                            _currentHeight = CInt(i)
+                        If CInt(heightText) > _closedHeight Then
+                            _currentHeight = CInt(heightText)
                         End If
                     End If
                 End If
