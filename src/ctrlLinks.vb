@@ -44,17 +44,17 @@ Friend Class ctrlLinks
 
         ' Starts as "" so that both an error and an empty selection return an empty string.
         On Error Resume Next
-        Dim msg As String = ""
+        Dim selectedValue As String = ""
 
         With Me.lst
 
             If .SelectedIndex > -1 Then
-                msg = .Items.Item(.SelectedIndex).ToString
+                selectedValue = .Items.Item(.SelectedIndex).ToString
             End If
 
         End With
 
-        Return msg
+        Return selectedValue
 
     End Function
 
