@@ -129,9 +129,9 @@ Friend Class fEdit
                 Dim screenSize As Screen = Screen.FromControl(Me)
                 ' Height is capped at the working-area height plus 12. For example, a working area
                 ' 1040 high gives at most 1052, and scrolling goes back to the top.
-                Dim newWidth As Integer = screenSize.WorkingArea.Height + 12
-                If Me.Height > newWidth Then
-                    Me.Height = newWidth
+                Dim newHeight As Integer = screenSize.WorkingArea.Height + 12
+                If Me.Height > newHeight Then
+                    Me.Height = newHeight
                     Me.AutoScrollPosition = New Point(0, 0)
                 Else
                     Dim ctrlFlds() As Control = pnlFlds.Controls.Find("ctrlFlds", True)
@@ -139,8 +139,8 @@ Friend Class fEdit
                         If ctrlFlds.Length > 0 Then
                             ' Otherwise the form grows to fit the first field control plus 120.
                             ' For example, Top 10 and Height 500 give at least 630.
-                            newWidth = ctrlFlds(0).Top + ctrlFlds(0).Height + 120
-                            If Me.Height < newWidth Then Me.Height = newWidth
+                            newHeight = ctrlFlds(0).Top + ctrlFlds(0).Height + 120
+                            If Me.Height < newHeight Then Me.Height = newHeight
                         End If
                         ctrlFlds = Nothing
                     End If
