@@ -1121,18 +1121,18 @@ Friend Class fPage
     Private Sub SectionControlReloadData(tableName As String)
         ' The record key is read from the first control named "KeyID" anywhere on the form. If
         ' none is found or its text is empty, nothing is raised.
-        Dim mainRecordKey As Control() = Me.Controls.Find("KeyID", True)
+        Dim keyCtrls As Control() = Me.Controls.Find("KeyID", True)
         Try
-            If mainRecordKey IsNot Nothing Then
-                If mainRecordKey.Length > 0 Then
-                    Dim recordKey As String = mainRecordKey(0).Text
+            If keyCtrls IsNot Nothing Then
+                If keyCtrls.Length > 0 Then
+                    Dim recordKey As String = keyCtrls(0).Text
                     If recordKey.Length > 0 Then RaiseEvent _RequestResaveRecord(recordKey)
                 End If
             End If
         Catch ex As Exception
             WriteToLog(ex, False, "")
         Finally
-            mainRecordKey = Nothing
+            keyCtrls = Nothing
         End Try
     End Sub
 
@@ -1275,13 +1275,13 @@ Friend Class fPage
     Private Sub fPage_VisibleChanged(sender As Object, e As EventArgs) Handles Me.VisibleChanged
         On Error Resume Next
         If Me.Visible Then
-            Dim srch As String = gPrefs.UserPrefRead(_sectionKey, "SplitterSetting", False)
-            If srch.Length = 0 Then srch = CStr(_defaultSplitter)
+            Dim splitterSetting As String = gPrefs.UserPrefRead(_sectionKey, "SplitterSetting", False)
+            If splitterSetting.Length = 0 Then splitterSetting = CStr(_defaultSplitter)
             ' Restores the saved splitter plus one pixel, so a saved 225 becomes 226. Text that is
             ' not a number fails in CInt, is skipped by On Error Resume Next, and leaves the
             ' splitter unchanged.
-            split1.SplitterDistance = CInt(srch) + 1
-            _lastSplitter = CInt(srch)
+            split1.SplitterDistance = CInt(splitterSetting) + 1
+            _lastSplitter = CInt(splitterSetting)
         End If
     End Sub
 
