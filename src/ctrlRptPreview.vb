@@ -22,7 +22,7 @@ Friend Class ctrlRptPreview
     Friend EmailFileNameTemplate As String = ""
 
     'these are the Objects created to: create, view, and export/print a report.
-    Private WithEvents _printViewer1 As PrintViewer = Nothing
+    Private WithEvents _printViewer As PrintViewer = Nothing
     Private _dataRpt As dbATReport = Nothing
     Private _dsnBuild As EndUserDesigner = Nothing
 
@@ -186,14 +186,14 @@ Friend Class ctrlRptPreview
                 ShowToolbar()
 
                 'Create a Print Viewer
-                If _printViewer1 Is Nothing Then
+                If _printViewer Is Nothing Then
                     ' The viewer is reused unless it is missing or was disposed by
                     ' ClosePrintViewerControl. A new one must be added to Controls to be seen.
-                    _printViewer1 = New PrintViewer
-                    Me.Controls.Add(_printViewer1)
-                ElseIf _printViewer1.IsDisposed = True Then
-                    _printViewer1 = New PrintViewer
-                    Me.Controls.Add(_printViewer1)
+                    _printViewer = New PrintViewer
+                    Me.Controls.Add(_printViewer)
+                ElseIf _printViewer.IsDisposed = True Then
+                    _printViewer = New PrintViewer
+                    Me.Controls.Add(_printViewer)
                 End If
                 'this checks for a prev user saved zoom setting;
                 Dim zoom As String = UserPrefRead(_designName, "ZoomPageWidth", False)
@@ -201,7 +201,7 @@ Friend Class ctrlRptPreview
                 ' saves it on close.
                 If zoom.Length = 0 Then zoom = "100%"
 
-                With _printViewer1
+                With _printViewer
                     .pdfFilename = tempFilePath
                     .pdfTitle = _designName.Replace("_", " ")
 
@@ -239,7 +239,7 @@ Friend Class ctrlRptPreview
         Try
             ' Leaves 16 px of width and 8 px of height. For example, an 800x600 control gives a
             ' 784x592 viewer at location (2,2).
-            If _printViewer1 IsNot Nothing Then Me._printViewer1.Size = New Size(Me.Width - 16, Me.Height - 8)
+            If _printViewer IsNot Nothing Then Me._printViewer.Size = New Size(Me.Width - 16, Me.Height - 8)
         Catch ex As Exception
             WriteToLog(ex, False, "")
         End Try
@@ -268,13 +268,13 @@ Friend Class ctrlRptPreview
 
             If GenerateReport(_dataRpt, reportID) = True Then
                 'this creates a new print viewer object here for printing (not previewing the report).
-                _printViewer1 = New PrintViewer
+                _printViewer = New PrintViewer
 
-                _printViewer1.Document = _dataRpt.Document
+                _printViewer.Document = _dataRpt.Document
                 If showPrintDialog = True Then
-                    _printViewer1.Print()
+                    _printViewer.Print()
                 Else
-                    _printViewer1.PrintBatch(False)
+                    _printViewer.PrintBatch(False)
                 End If
             End If
         Catch ex As Exception
@@ -306,9 +306,9 @@ Friend Class ctrlRptPreview
 
             If GenerateReport(_dataRpt, reportID) = True Then
                 'this creates a new print viewer object here for printing (not previewing the report).
-                _printViewer1 = New PrintViewer
+                _printViewer = New PrintViewer
 
-                _printViewer1.Document = _dataRpt.Document
+                _printViewer.Document = _dataRpt.Document
                 ' AddDocumentToMailbox sets _addToMailbox, so the created PDF is routed to
                 ' AddFileToMailbox. CreateDocument clears every mode flag, so the PDF is only
                 ' copied to _exportFilePath by PDFFileNameFromPrintViewer.
@@ -594,7 +594,7 @@ Friend Class ctrlRptPreview
     ''' parent form.
     ''' </summary>
     Private Sub UpdateToolbarLocation(sender As Object, e As EventArgs) Handles MyBase.Move, MyBase.Resize
-        'this is used to resize the _printViewer1 object to keep it shown in the left pane.
+        'this is used to resize the _printViewer object to keep it shown in the left pane.
         ResizePrintViewer()
 
         LocateTheToolbarForm()
@@ -703,9 +703,9 @@ Friend Class ctrlRptPreview
             _emailDocument = False
 
             'this exports the document to PDF
-            _printViewer1.pdfFilename = _exportFilePath
+            _printViewer.pdfFilename = _exportFilePath
             'this only checks the embed font flag and calls _printviewer.ExportDocumentAsPDF(_embedFonts) to create the PDF document.
-            _printViewer1.ExportDocumentAsPDF(_embedFonts)
+            _printViewer.ExportDocumentAsPDF(_embedFonts)
         Catch ex As Exception
             WriteToLog(ex, True, "")
         End Try
@@ -730,9 +730,9 @@ Friend Class ctrlRptPreview
             _emailDocument = False
 
             'this exports the document to PDF
-            _printViewer1.pdfFilename = _exportFilePath
+            _printViewer.pdfFilename = _exportFilePath
             'this only checks the embed font flag and calls _printviewer.ExportDocumentAsPDF(_embedFonts) to create the PDF document.
-            _printViewer1.ExportDocumentAsPDF(_embedFonts)
+            _printViewer.ExportDocumentAsPDF(_embedFonts)
         Catch ex As Exception
             WriteErrorLog("The export file '" & _exportFilePath & "' has failed for the document called '" & _designName & "'.", ex.Message & vbCrLf & ex.ToString, False)
         End Try
@@ -774,7 +774,7 @@ Friend Class ctrlRptPreview
                     htmlFilePath = htmlFilePath.Substring(0, htmlFilePath.LastIndexOf("."))
                     htmlFilePath &= ".html"
                 End If
-                If htmlFilePath.Length > 0 Then _printViewer1.ExportDocumentAsHTML(docName, htmlFilePath, False)
+                If htmlFilePath.Length > 0 Then _printViewer.ExportDocumentAsHTML(docName, htmlFilePath, False)
             End If
         Catch ex As Exception
             WriteToLog(ex, True, "")
@@ -844,17 +844,17 @@ Friend Class ctrlRptPreview
 
                         ' The image path is built with doubled backslashes.
                         ' ImageDocumentCreatedFromReport turns them back into single ones.
-                        _printViewer1.imageFilename = CreateImageFileName(_imageExtension, True)
-                        _printViewer1.CreateImageFromDocument()
+                        _printViewer.imageFilename = CreateImageFileName(_imageExtension, True)
+                        _printViewer.CreateImageFromDocument()
                     Else
                         'this only uses 1 page (current page) but can be changed to save only 1 or all pages to a PDF document.
-                        _printViewer1.ExportDocumentAsPDF(_embedFonts)
+                        _printViewer.ExportDocumentAsPDF(_embedFonts)
                     End If
 
                     result = True
                 End If
             Else
-                _printViewer1.ExportDocumentAsPDF(_embedFonts)
+                _printViewer.ExportDocumentAsPDF(_embedFonts)
                 result = True
             End If
         Catch ex As Exception
@@ -864,7 +864,7 @@ Friend Class ctrlRptPreview
         Return result
     End Function
 
-    Private Sub _printViewer1_ImageCreatedFromDocument(ByVal sender As Object, ByVal e As System.EventArgs) Handles _printViewer1.ImageCreatedFromDocument
+    Private Sub _printViewer_ImageCreatedFromDocument(ByVal sender As Object, ByVal e As System.EventArgs) Handles _printViewer.ImageCreatedFromDocument
         'this function saves the created image to the Database or to file, depending on the user request.
         ImageDocumentCreatedFromReport()
     End Sub
@@ -874,7 +874,7 @@ Friend Class ctrlRptPreview
     ''' Other formats go through the rename prompt and are then converted into a new temp subfolder.
     ''' </summary>
     Private Sub ImageDocumentCreatedFromReport()
-        Dim imageFilePath As String = _printViewer1.imageFilename
+        Dim imageFilePath As String = _printViewer.imageFilename
 
         Try
             If imageFilePath.Length > 0 Then
@@ -1010,7 +1010,7 @@ Friend Class ctrlRptPreview
 #Region " ExportPDF Events "
     'This region controls everything about creating, emailing, attaching, and storing PDF documents from the report_viewer.
 
-    Private Sub _printViewer1_PDFFileCreatedForEmail(ByVal sender As Object, ByVal e As System.EventArgs) Handles _printViewer1.PDFFileCreatedForEmail
+    Private Sub _printViewer_PDFFileCreatedForEmail(ByVal sender As Object, ByVal e As System.EventArgs) Handles _printViewer.PDFFileCreatedForEmail
         PDFDocumentCreatedFromReport()
     End Sub
 
@@ -1020,7 +1020,7 @@ Friend Class ctrlRptPreview
     ''' </summary>
     Private Sub PDFDocumentCreatedFromReport()
         'this function saves the created PDF to the Database or to file, depending on the user request.
-        '_printViewer1.pdfFilename = pdfFilePath where this is used to create the PDF file from the Report Design.
+        '_printViewer.pdfFilename = pdfFilePath where this is used to create the PDF file from the Report Design.
         Try
             If _isRunningMassEmail = False Then
                 Dim pdfFilePath As String = PDFFileNameFromPrintViewer()
@@ -1071,7 +1071,7 @@ Friend Class ctrlRptPreview
     ''' </summary>
     Private Function PDFFileNameFromPrintViewer() As String
         'this method is used to 'clean up' a pdfFilePath prior to sending it to folder, email, mailbox, or to ImageFromPDF(filePath)...
-        Dim pdfFilePath As String = _printViewer1.pdfFilename
+        Dim pdfFilePath As String = _printViewer.pdfFilename
         Dim exportFileName As String = _documentName
         Dim index As Integer = 0
 
@@ -1154,7 +1154,7 @@ Friend Class ctrlRptPreview
                 End If
             End If
         Catch ex As Exception
-            pdfFilePath = _printViewer1.pdfFilename
+            pdfFilePath = _printViewer.pdfFilename
             WriteToLog(ex, True, "")
         End Try
 
@@ -1345,10 +1345,10 @@ Friend Class ctrlRptPreview
         ' others.
         On Error Resume Next
         Me.SuspendLayout()
-        If _printViewer1 IsNot Nothing Then
+        If _printViewer IsNot Nothing Then
             ' Saved under _designName while the viewer still exists. ShowReportPrintPreview reads
             ' it back under the same key.
-            Dim zoom As String = _printViewer1.ZoomPageWidth
+            Dim zoom As String = _printViewer.ZoomPageWidth
             'this fixes the strange zoom factor that shows less than 100 in the report sizing box;
             If zoom.Length > 0 Then
                 UserPrefSave(_designName, "ZoomPageWidth", zoom, False)
@@ -1399,14 +1399,14 @@ Friend Class ctrlRptPreview
     ''' </summary>
     Private Sub ClosePrintViewerControl()
         On Error Resume Next
-        If _printViewer1 Is Nothing Then
+        If _printViewer Is Nothing Then
             Exit Sub
-        ElseIf _printViewer1.IsDisposed = False Then
-            _printViewer1.Dispose()
-            _printViewer1 = Nothing
-        ElseIf _printViewer1 IsNot Nothing Then
-            _printViewer1.Dispose()
-            _printViewer1 = Nothing
+        ElseIf _printViewer.IsDisposed = False Then
+            _printViewer.Dispose()
+            _printViewer = Nothing
+        ElseIf _printViewer IsNot Nothing Then
+            _printViewer.Dispose()
+            _printViewer = Nothing
         End If
     End Sub
 
