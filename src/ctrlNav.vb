@@ -1491,12 +1491,12 @@ Friend Class ctrlNav
                 If selIndex > -1 Then
                     .SelectedIndex = selIndex
                     'Using the current selected index value, get the _navTbl KEY that should be displayed.
-                    Dim lVal As String = KeyValueBySelection(.Items(selIndex).ToString)
+                    Dim foundKey As String = KeyValueBySelection(.Items(selIndex).ToString)
                     ' The found text is turned back into a key and selected by that key; the found
                     ' index is then restored, since selecting by text picks the first duplicate.
-                    SelectNavigatorItem(lVal, False)
+                    SelectNavigatorItem(foundKey, False)
                     .SelectedIndex = selIndex
-                    RaiseEvent _ItemSelected(lVal, "")
+                    RaiseEvent _ItemSelected(foundKey, "")
                     'Note: selecting by index raises no Click, so the event must be raised here
                 End If
             End With
