@@ -270,7 +270,7 @@ Friend Class ctrlCustomOpts
     Private Function ReadCustomOptions() As Boolean
         Dim success As Boolean = False
         Dim eIdx As Integer = 0
-        Dim gbIdx As Integer = 0
+        Dim groupCount As Integer = 0
         Dim gIdx As Integer = 0
         Try
             Dim upper As Integer = _fldNames.GetUpperBound(0)
@@ -309,13 +309,13 @@ Friend Class ctrlCustomOpts
                         Dim gtext As String = _fldGroupsDef(eIdx).Replace("+", "")
                         If IsNumeric(gtext) Then
                             selected = _customVisible(eIdx)
-                            gbIdx = CInt(gtext)
+                            groupCount = CInt(gtext)
                             gIdx = eIdx
-                            Do Until gbIdx <= 0
+                            Do Until groupCount <= 0
                                 gIdx += 1
                                 _customVisible(gIdx) = selected
                                 _customLabels(gIdx) = ""
-                                gbIdx -= 1
+                                groupCount -= 1
                             Loop
                         End If
                     End If
@@ -446,16 +446,16 @@ Friend Class ctrlCustomOpts
             ' ValidateInput copies the rows into the arrays, so it must run before they are
             ' joined.
             If Me.ValidateInput Then
-                Dim _labels As String = String.Join("|", _customLabels)
-                Dim _visible As String = String.Join("|", _customVisible)
+                Dim fldLabels As String = String.Join("|", _customLabels)
+                Dim fldVisible As String = String.Join("|", _customVisible)
                 Dim fldNames As String = String.Join("|", _fldNames)
 
                 Dim Success As Boolean = True
-                Success = gBase.SaveCustomOptions(_labels, _visible, fldNames, _tableName, _customTag)
+                Success = gBase.SaveCustomOptions(fldLabels, fldVisible, fldNames, _tableName, _customTag)
                 ' After a failed save the change flag stays set, so Save and Cancel remain
                 ' enabled. _OptionsUpdated is raised either way with the result.
                 If Success Then SetChangedStatus(False)
-                RaiseEvent _OptionsUpdated(Success, _tableName, _customTag, fldNames, _labels, _visible)
+                RaiseEvent _OptionsUpdated(Success, _tableName, _customTag, fldNames, fldLabels, fldVisible)
             End If
         Catch ex As Exception
             gLogs.WriteToLog(ex, True, "")
