@@ -39,7 +39,7 @@ Partial Class ctrlRichText
   ''' <summary>
   ''' Index of the next character to print; PrintPage advances it and BeginPrint resets it.
   ''' </summary>
-  Private _checkPrint As Integer = 0
+  Private _nextPrintChar As Integer = 0
 
   Private _rightMargin As Integer = 50
   Private _leftMargin As Integer = 50
@@ -78,14 +78,14 @@ Partial Class ctrlRichText
 
       ' Cycle through the toolbar. disabling/enabling as we go
       '   Labels keep their state
-      Dim objTag As ToolStripItem
+      Dim toolItem As ToolStripItem
       With Me.rtfToolbar
-        For Each objTag In .Items
-          If TypeOf objTag Is ToolStripLabel Then
+        For Each toolItem In .Items
+          If TypeOf toolItem Is ToolStripLabel Then
             ' Leave it alone
 
           Else
-            objTag.Enabled = value
+            toolItem.Enabled = value
           End If
         Next
       End With
@@ -1155,17 +1155,17 @@ Handles _richTxtCtrl.SelectionChanged
   Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) _
       Handles PrintDocument1.BeginPrint
     ' Purpose   :   Initialize the print string
-    _checkPrint = 0
+    _nextPrintChar = 0
 
   End Sub
 
   Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) _
       Handles PrintDocument1.PrintPage
     ' Purpose           :   Prints the text one page at a time
-    _checkPrint = _richTxtCtrl.Print(_checkPrint, _richTxtCtrl.TextLength, e)
+    _nextPrintChar = _richTxtCtrl.Print(_nextPrintChar, _richTxtCtrl.TextLength, e)
     ' Print returns the index of the first character that did not fit on the page, so pages keep
     ' being requested until that index reaches TextLength.
-    If _checkPrint < _richTxtCtrl.TextLength Then
+    If _nextPrintChar < _richTxtCtrl.TextLength Then
       e.HasMorePages = True
     Else
       e.HasMorePages = False
