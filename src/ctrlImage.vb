@@ -807,9 +807,7 @@ Friend Class ctrlImage
 
 
                 If System.IO.File.Exists(tempFile) = True Then
-                    Dim ary() As Byte = New Byte(0) {}
-                    ary = ReadBinaryFile(tempFile)
-                    bAry = ary
+                    bAry = ReadBinaryFile(tempFile)
                     System.IO.File.Delete(tempFile)
                 End If
 

@@ -261,9 +261,7 @@ Partial Class ctrlRichText
         .Font = New Font("Arial", 9, FontStyle.Regular)
         .Items.Clear()
         Dim myFonts As New Drawing.Text.InstalledFontCollection
-        Dim ff() As FontFamily
-        ff = myFonts.Families
-        For Each f As FontFamily In ff
+        For Each f As FontFamily In myFonts.Families
           .Items.Add(f.Name)
         Next
       End With

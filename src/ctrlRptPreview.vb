@@ -693,8 +693,7 @@ Friend Class ctrlRptPreview
         Try
             'this creates a default Export File Path;
             If _exportFilePath.Length = 0 Then
-                Dim fileName As String = _reportTitle
-                _exportFilePath = CreateTempDirTempFile(".pdf", fileName, "")
+                _exportFilePath = CreateTempDirTempFile(".pdf", _reportTitle, "")
             End If
             _attachDocInDB = False
             _exportToFolder = False
@@ -720,8 +719,7 @@ Friend Class ctrlRptPreview
         Try
             'this creates a default Export File Path;
             If _exportFilePath.Length = 0 Then
-                Dim fileName As String = _reportTitle
-                _exportFilePath = CreateTempDirTempFile(".pdf", fileName, "")
+                _exportFilePath = CreateTempDirTempFile(".pdf", _reportTitle, "")
             End If
             _attachDocInDB = False
             _exportToFolder = False
