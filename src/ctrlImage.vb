@@ -1210,7 +1210,7 @@ Friend Class ctrlImage
     End Sub
 
     Friend Sub DeleteMarker(markerNo As String)
-        Dim cntrlsFound As Control() = Me.picImage.Controls.Find(markerNo.ToString, False)
+        Dim cntrlsFound As Control() = Me.picImage.Controls.Find(markerNo, False)
 
         Try
             If cntrlsFound IsNot Nothing Then

@@ -611,7 +611,7 @@ Friend Class ctrlRptPreview
                 _toolbar.HideButton("btnMailbox")
                 _emailFilter = ""
             End If
-            _toolbar.Show(CType(Me, IWin32Window))
+            _toolbar.Show(Me)
         Catch ex As Exception
             WriteToLog(ex, True, "")
         End Try

@@ -112,7 +112,7 @@ Friend Class ctrlSimpleGrid
                             ' fields than headers throws, and the error is logged. Nothing is
                             ' loaded.
                             For i = 0 To cArr.GetUpperBound(0)
-                                dr1.Item(cArr(i)) = fieldArray(i).ToString
+                                dr1.Item(cArr(i)) = fieldArray(i)
                             Next
 
                             dt1.Rows.Add(dr1)
