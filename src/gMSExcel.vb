@@ -212,7 +212,7 @@ Friend NotInheritable Class gMSExcel
                             Case mData.FLDTYPE_NUMERIC
                                 drow.Item(fName) = 1064.95
                             Case mData.FLDTYPE_INT, mData.FLDTYPE_BIGINT
-                                drow.Item(fName) = CInt(123)
+                                drow.Item(fName) = 123
                             Case mData.FLDTYPE_DATE
                                 drow.Item(fName) = CDate(Date.Today.ToShortDateString)
                             Case mData.FLDTYPE_IMAGE

@@ -804,8 +804,7 @@ Friend NotInheritable Class gPrefs
 
     Friend Shared Property PrefFormStyle() As String
         Get
-            Dim result As String = UserPrefRead(_sectionKey, "PrefFormStyle")
-            Return result
+            Return UserPrefRead(_sectionKey, "PrefFormStyle")
         End Get
         Set(ByVal value As String)
             UserPrefSave(_sectionKey, "PrefFormStyle", value)
