@@ -46,12 +46,12 @@ Friend NotInheritable Class gMSExcel
         _excelExists = True
         _excelVerified = True
         If Not _excelVerified Then
-            Dim t As Object = Nothing
-            t = GetObject(, "excel.Application")
-            If t Is Nothing Then t = CreateObject("excel.application", "")
-            If Not t Is Nothing Then _excelExists = True
-            If Not t Is Nothing Then
-                Marshal.ReleaseComObject(t)
+            Dim xlsObj As Object = Nothing
+            xlsObj = GetObject(, "excel.Application")
+            If xlsObj Is Nothing Then xlsObj = CreateObject("excel.application", "")
+            If Not xlsObj Is Nothing Then _excelExists = True
+            If Not xlsObj Is Nothing Then
+                Marshal.ReleaseComObject(xlsObj)
                 GC.Collect()
             End If
             _excelVerified = True
@@ -61,18 +61,18 @@ Friend NotInheritable Class gMSExcel
 
     Friend Shared Function GetExcelVersion() As Integer
         'employs experimental technique for identifying the version of Excel
-        Dim x As Object = Nothing
+        Dim xlsObj As Object = Nothing
         Dim version As Integer = 0
         ' Starts a separate Excel instance just to read its version and returns 0 when that fails.
         Try
-            x = CreateObject("Excel.Application", "")
-            version = x.Version
+            xlsObj = CreateObject("Excel.Application", "")
+            version = xlsObj.Version
         Catch ex As Exception
             'do nothing
         Finally
-            ' The release has its own Try because x is still Nothing if CreateObject failed.
+            ' The release has its own Try because xlsObj is still Nothing if CreateObject failed.
             Try
-                Marshal.ReleaseComObject(x)
+                Marshal.ReleaseComObject(xlsObj)
             Catch
                 'do nothing
             End Try
@@ -88,9 +88,9 @@ Friend NotInheritable Class gMSExcel
     Friend Shared Function GetExcelExtensionByVersion() As String
         On Error Resume Next
         Dim ext As String = ".xls"
-        Dim v As Integer = GetExcelVersion()
-        If v > 0 Then
-            If v >= 12 Then ext = ".xlsx"
+        Dim excelVersion As Integer = GetExcelVersion()
+        If excelVersion > 0 Then
+            If excelVersion >= 12 Then ext = ".xlsx"
         End If
         Return ext
     End Function
@@ -488,7 +488,7 @@ Friend NotInheritable Class gMSExcel
         Dim xlsBook As Object
         Dim xlsSheets As Object
         Dim xlsSheet As Object = Nothing
-        Dim j As String = ""
+        Dim sheetName As String = ""
         Dim i As Integer = 0
         xlsBook = xlsObj.Workbooks.Open(spreadsheetPath)
         xlsSheets = xlsBook.Worksheets
@@ -497,8 +497,8 @@ Friend NotInheritable Class gMSExcel
         ' list is returned when Excel is unavailable.
         For i = 1 To n
             xlsSheet = xlsSheets(i)
-            j = xlsSheet.Name
-            If Not arr.Contains(j) Then arr.Add(j)
+            sheetName = xlsSheet.Name
+            If Not arr.Contains(sheetName) Then arr.Add(sheetName)
         Next
         xlsBook.Close(SaveChanges:=False)
         If Not xlsSheet Is Nothing Then
@@ -675,8 +675,8 @@ Friend NotInheritable Class gMSExcel
                 xlsBook = xlsBooks.Open(saveAsSpreadsheetPath)
                 If Not xlsBook Is Nothing Then
                     xlsSheets = xlsBook.Worksheets
-                    Dim m As Integer = xlsSheets.Count
-                    For j As Integer = 1 To m
+                    Dim sheetCount As Integer = xlsSheets.Count
+                    For j As Integer = 1 To sheetCount
                         If xlsSheets(j).Name = newTableName Then
                             xlsSheet = xlsSheets(j)
                             xlsSheet.UsedRange.ClearContents()
@@ -771,15 +771,15 @@ Friend NotInheritable Class gMSExcel
                             ' rest is the decimal count. For example, "n2" formats 1234.5 as
                             ' "1,234.50" in the current culture, and the cell then receives text
                             ' rather than a number.
-                            Dim x As String = colType(colCount).Substring(0, 1)
-                            Dim y As String = colType(colCount).Replace(x, "").Trim
-                            Select Case x
+                            Dim formatLetter As String = colType(colCount).Substring(0, 1)
+                            Dim decimalCount As String = colType(colCount).Replace(formatLetter, "").Trim
+                            Select Case formatLetter
                                 Case "p"
-                                    dbColValue = FormatPercent(dbColValue, CInt(y))
+                                    dbColValue = FormatPercent(dbColValue, CInt(decimalCount))
                                 Case "n"
-                                    dbColValue = FormatNumber(dbColValue, CInt(y))
+                                    dbColValue = FormatNumber(dbColValue, CInt(decimalCount))
                                 Case "c"
-                                    dbColValue = FormatCurrency(dbColValue, CInt(y))
+                                    dbColValue = FormatCurrency(dbColValue, CInt(decimalCount))
                                 Case Else
                                     'nothing
                             End Select
@@ -824,8 +824,8 @@ Friend NotInheritable Class gMSExcel
         ' opened for replacement keeps all its sheets.
         If Not replaceSpreadsheetData Then
             If xlsSheets.Count > 1 Then 'remove extra sheets
-                Dim m As Integer = xlsSheets.Count
-                For n = m To 2 Step -1
+                Dim sheetCount As Integer = xlsSheets.Count
+                For n = sheetCount To 2 Step -1
                     xlsBook.Worksheets(n).Delete()
                 Next
             End If
@@ -902,12 +902,12 @@ Friend NotInheritable Class gMSExcel
         For n = 0 To fieldMapList.Count - 1
             Dim itm As String = fieldMapList.Item(n).ToString
             If itm.Contains("=") Then
-                Dim di As String = itm.Substring(0, itm.IndexOf("=")).Trim
-                Dim sh As String = itm.Substring(itm.IndexOf("=") + 1).Trim
-                If di.Length > 0 And sh.Length > 0 Then
-                    If dtTable.Columns.Contains(di) Then
-                        alDataCols.Add(di)
-                        alDataVals.Add(sh)
+                Dim colName As String = itm.Substring(0, itm.IndexOf("=")).Trim
+                Dim cellRef As String = itm.Substring(itm.IndexOf("=") + 1).Trim
+                If colName.Length > 0 And cellRef.Length > 0 Then
+                    If dtTable.Columns.Contains(colName) Then
+                        alDataCols.Add(colName)
+                        alDataVals.Add(cellRef)
                     End If
                 End If
             End If
@@ -1304,17 +1304,17 @@ ErrorHandler:
         Dim xlsBook As Object
         Dim xlsSheets As Object
         Dim xlsSheet As Object = Nothing
-        Dim j As String = ""
+        Dim sheetName As String = ""
         Dim i As Integer = 0
         xlsBook = xlsObj.Workbooks.Open(Filename:=spreadsheetPath, ReadOnly:=False)
         xlsSheets = xlsBook.Worksheets
         Dim n As Integer = xlsSheets.Count
         For i = 1 To n
             xlsSheet = xlsSheets(i)
-            j = xlsSheet.Name
+            sheetName = xlsSheet.Name
             ' The match is case-insensitive, and only the first matching sheet is renamed. The
             ' workbook is saved at once.
-            If j.ToUpper = oldSheetName.ToUpper Then
+            If sheetName.ToUpper = oldSheetName.ToUpper Then
                 xlsSheet.name = newSheetName
                 xlsBook.Save()
                 success = True
