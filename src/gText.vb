@@ -444,7 +444,7 @@ Friend NotInheritable Class gText
                 ReDim colFmts(thisTbl.Columns.Count - 1)
             End If
 
-            Dim widthof As String = "<th style='background-color: " & myBgc & ";width:CELLWIDTHpx;border: 1px solid #ccc;text-align: ALIGNTEXT;'>"
+            Dim thTemplate As String = "<th style='background-color: " & myBgc & ";width:CELLWIDTHpx;border: 1px solid #ccc;text-align: ALIGNTEXT;'>"
 
             'column names
             If showColumnHeaders Then
@@ -456,11 +456,11 @@ Friend NotInheritable Class gText
             ' px, memo left at 200 px, everything else left at 120 px.
             For colIndex = 0 To (thisTbl.Columns.Count - 1)
                 Dim sysType As String = thisTbl.Columns(colIndex).DataType.ToString 'System.Int32
-                Dim marsType As String = TranslateSystemTypeToCustom(sysType, False)
+                Dim customType As String = TranslateSystemTypeToCustom(sysType, False)
 
                 If colFormats.Length = 0 Then colFmts(colIndex) = TranslateSystemTypeToCustom(sysType, True)
 
-                Select Case marsType
+                Select Case customType
                     Case FLDTYPE_BIGINT, FLDTYPE_INT, FLDTYPE_NUMERIC
                         colAlign(colIndex) = "Right"
                         If colCWs(colIndex) = "" Then colCWs(colIndex) = "100"
@@ -470,7 +470,7 @@ Friend NotInheritable Class gText
                     Case Else
                         colAlign(colIndex) = "Left"
                         If colCWs(colIndex) = "" Then
-                            If marsType = FLDTYPE_MEMO Then
+                            If customType = FLDTYPE_MEMO Then
                                 colCWs(colIndex) = "200"
                             Else
                                 colCWs(colIndex) = "120"
@@ -483,9 +483,9 @@ Friend NotInheritable Class gText
                     ' Underscores in column names become spaces in the header only; the row loop
                     ' still looks columns up by their real names.
                     Dim colName As String = thisTbl.Columns(colIndex).ColumnName.Replace("_", " ")
-                    Dim myth As String = widthof.Replace("CELLWIDTH", colCWs(colIndex))
-                    myth = myth.Replace("ALIGNTEXT", colAlign(colIndex))
-                    wrkVal &= myth & colName & "</th>"
+                    Dim thTag As String = thTemplate.Replace("CELLWIDTH", colCWs(colIndex))
+                    thTag = thTag.Replace("ALIGNTEXT", colAlign(colIndex))
+                    wrkVal &= thTag & colName & "</th>"
                 End If
             Next
 
@@ -494,21 +494,21 @@ Friend NotInheritable Class gText
             End If
 
             'rows
-            Dim widthby As String = "<td style='width:CELLWIDTHpx;border: 1px solid #ccc;text-align: ALIGNTEXT'>"
+            Dim tdTemplate As String = "<td style='width:CELLWIDTHpx;border: 1px solid #ccc;text-align: ALIGNTEXT'>"
 
             For rowIndex = 0 To (thisTbl.Rows.Count - 1)
                 wrkVal &= "<tr>"
 
                 For colIndex = 0 To (thisTbl.Columns.Count - 1)
                     Dim colName As String = thisTbl.Columns(colIndex).ColumnName
-                    Dim mytd As String = widthby.Replace("CELLWIDTH", colCWs(colIndex))
-                    mytd = mytd.Replace("ALIGNTEXT", colAlign(colIndex))
+                    Dim tdTag As String = tdTemplate.Replace("CELLWIDTH", colCWs(colIndex))
+                    tdTag = tdTag.Replace("ALIGNTEXT", colAlign(colIndex))
 
                     Dim thisVal As String = thisTbl.Rows(rowIndex).Item(colName).ToString
                     ' Values are formatted only when both the value and its format are non-empty.
                     If thisVal.Length > 0 And colFmts(colIndex).Length > 0 Then thisVal = FormatDisplayText(thisVal, colFmts(colIndex))
 
-                    wrkVal &= mytd & thisVal & "</td>"
+                    wrkVal &= tdTag & thisVal & "</td>"
                 Next
                 wrkVal &= "</tr>"
             Next
@@ -636,24 +636,24 @@ Friend NotInheritable Class gText
     ''' </summary>
     Friend Shared Sub SortDateListByYearDESC(ByRef dateList As String(), sortDescending As Boolean)
 
-        Dim theaList As New ArrayList
+        Dim dateArrayList As New ArrayList
         Dim idx, idx2 As Integer
 
         Try
             For idx = 0 To dateList.GetUpperBound(0)
-                theaList.Add(dateList(idx))
+                dateArrayList.Add(dateList(idx))
             Next
 
-            SortDateListByYearDESC(theaList)
+            SortDateListByYearDESC(dateArrayList)
 
-            ReDim dateList(theaList.Count - 1)
+            ReDim dateList(dateArrayList.Count - 1)
             If sortDescending Then
-                For idx = 0 To (theaList.Count - 1)
-                    dateList(idx) = theaList(idx).ToString
+                For idx = 0 To (dateArrayList.Count - 1)
+                    dateList(idx) = dateArrayList(idx).ToString
                 Next
             Else
-                For idx = (theaList.Count - 1) To 0 Step -1
-                    dateList(idx2) = theaList(idx).ToString
+                For idx = (dateArrayList.Count - 1) To 0 Step -1
+                    dateList(idx2) = dateArrayList(idx).ToString
                     idx2 += 1
                 Next
             End If
@@ -661,7 +661,7 @@ Friend NotInheritable Class gText
         Catch ex As Exception
             gLogs.WriteToLog(ex, False, "")
         Finally
-            theaList = Nothing
+            dateArrayList = Nothing
         End Try
 
     End Sub
