@@ -810,41 +810,41 @@ Friend NotInheritable Class gFiles
         ' simply left behind.
         On Error Resume Next
 
-        Dim tPerson As String = GetTempDirectory()
-        Dim tA() As String = Directory.GetFiles(tPerson)
+        Dim tFolder As String = GetTempDirectory()
+        Dim tFiles() As String = Directory.GetFiles(tFolder)
         Dim tPos As Integer = 0
 
         If otherFolder.Length > 0 Then
             If Directory.Exists(otherFolder) Then
-                tPerson = otherFolder
+                tFolder = otherFolder
             End If
         End If
 
-        If tA.Length > 0 Then
-            Dim iUpper As Integer = tA.GetUpperBound(0)
+        If tFiles.Length > 0 Then
+            Dim iUpper As Integer = tFiles.GetUpperBound(0)
             For tPos = 0 To iUpper
-                If tA(tPos).Length > 0 Then
+                If tFiles(tPos).Length > 0 Then
                     ' BMP files are kept unless deleteBMPFiles is set. The recursive call below
                     ' passes False, so BMPs in deeper folders are always kept.
-                    If Not tA(tPos).ToLower.EndsWith(".bmp") Or deleteBMPFiles Then
-                        DeleteTempFile(tA(tPos))
+                    If Not tFiles(tPos).ToLower.EndsWith(".bmp") Or deleteBMPFiles Then
+                        DeleteTempFile(tFiles(tPos))
                     End If
                 End If
             Next
         End If
 
         Dim iSub As Integer = 0
-        Dim dirs() As String = Directory.GetDirectories(tPerson)
+        Dim dirs() As String = Directory.GetDirectories(tFolder)
         If dirs IsNot Nothing Then
             Dim iTop As Integer = dirs.GetUpperBound(0)
             For iSub = 0 To iTop
                 'look for files
-                tA = Directory.GetFiles(dirs(iSub))
-                If tA IsNot Nothing Then
-                    Dim iUpper As Integer = tA.GetUpperBound(0)
+                tFiles = Directory.GetFiles(dirs(iSub))
+                If tFiles IsNot Nothing Then
+                    Dim iUpper As Integer = tFiles.GetUpperBound(0)
                     For tPos = 0 To iUpper
-                        If Not tA(tPos).ToLower.EndsWith(".bmp") Or deleteBMPFiles Then
-                            DeleteTempFile(tA(tPos))
+                        If Not tFiles(tPos).ToLower.EndsWith(".bmp") Or deleteBMPFiles Then
+                            DeleteTempFile(tFiles(tPos))
                         End If
                     Next
                 End If
@@ -881,7 +881,7 @@ Friend NotInheritable Class gFiles
             Next
         End If
 
-        tA = Nothing
+        tFiles = Nothing
     End Sub
 
     ''' <summary>
