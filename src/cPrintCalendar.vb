@@ -253,18 +253,18 @@ Friend Class cPrintCalendar
             If _pageCount = 0 Then 'FIRST TIME THROUGH
                 _colCount = GetColCount() 'MAX COL INDEX
                 'GET THE GRAPHICS NEEDED TO CALCULATE HOW MANY COLUMNS FIT HORIZONTALLY ON A PAGE 
-                Dim getSize As New System.Windows.Forms.Form
-                Dim getGraphics As System.Drawing.Graphics = getSize.CreateGraphics()
+                Dim tempForm As New System.Windows.Forms.Form
+                Dim formGraphics As System.Drawing.Graphics = tempForm.CreateGraphics()
                 ' Column widths are measured in screen pixels. This factor converts them to
                 ' printer pixels. Example: a 600 dpi printer and a 96 dpi screen give 6.25. In
                 ' landscape the printer's X and Y DPI are swapped.
-                If e.Graphics.DpiX <> getGraphics.DpiX Or e.Graphics.DpiY <> getGraphics.DpiY Then
+                If e.Graphics.DpiX <> formGraphics.DpiX Or e.Graphics.DpiY <> formGraphics.DpiY Then
                     If Me.DefaultPageSettings.Landscape = True Then
-                        _xScale = e.Graphics.DpiY / getGraphics.DpiX
-                        _yScale = e.Graphics.DpiX / getGraphics.DpiY
+                        _xScale = e.Graphics.DpiY / formGraphics.DpiX
+                        _yScale = e.Graphics.DpiX / formGraphics.DpiY
                     Else
-                        _xScale = e.Graphics.DpiX / getGraphics.DpiX
-                        _yScale = e.Graphics.DpiY / getGraphics.DpiY
+                        _xScale = e.Graphics.DpiX / formGraphics.DpiX
+                        _yScale = e.Graphics.DpiY / formGraphics.DpiY
                     End If
                 Else
                     _xScale = 1
@@ -294,8 +294,8 @@ Friend Class cPrintCalendar
                     _pageWidth = Temp
                 End If
 
-                getGraphics.Dispose()
-                getSize.Dispose()
+                formGraphics.Dispose()
+                tempForm.Dispose()
 
                 'IF WE WANT TO SHRINK THE GRID TO ONE FROM THE WIDTH OF THE PAGE
                 If _compressToPage = True Then

@@ -150,18 +150,18 @@ Friend Class cPrintLabels
                 Dim tempForm As Form = New Form()
                 ' The screen DPI from a temporary form is used to get the printer-to-screen ratio.
                 ' For example, 600 / 96 gives 6.25.
-                Dim red As Graphics = tempForm.CreateGraphics()
+                Dim formGraphics As Graphics = tempForm.CreateGraphics()
                 'Figure out if we need to convert the X/Y scale into a smaller value for the formulas below
                 '	The designer doesn't usually need to convert to points. 
-                If e.Graphics.DpiX <> red.DpiX Or e.Graphics.DpiY <> red.DpiY Then
+                If e.Graphics.DpiX <> formGraphics.DpiX Or e.Graphics.DpiY <> formGraphics.DpiY Then
                     'When the scale changes get wonky.
                     If DefaultPageSettings.Landscape = True Then
                         ' Flipping the printer dpi if we are landscape.
-                        _xScale = e.Graphics.DpiY / red.DpiX
-                        _yScale = e.Graphics.DpiX / red.DpiY
+                        _xScale = e.Graphics.DpiY / formGraphics.DpiX
+                        _yScale = e.Graphics.DpiX / formGraphics.DpiY
                     Else
-                        _xScale = e.Graphics.DpiX / red.DpiX
-                        _yScale = e.Graphics.DpiY / red.DpiY
+                        _xScale = e.Graphics.DpiX / formGraphics.DpiX
+                        _yScale = e.Graphics.DpiY / formGraphics.DpiY
                     End If
                 Else
                     _xScale = 1
@@ -192,7 +192,7 @@ Friend Class cPrintLabels
                 End If
 
                 '  cleanup items
-                red.Dispose()
+                formGraphics.Dispose()
                 tempForm.Dispose()
 
                 ' Get the row and column height values
