@@ -231,7 +231,6 @@ Friend Class cPrintCalendar
         Dim pageRowCount As Integer = 0
         Dim pageValsAry() As String = Nothing
         Dim gridRow As DataGridViewRow
-        Dim aboveColumnHeom As String = ""
         Dim colValue As String = ""
         Dim maxLinesPerRecord As Double = 0
         Dim isWordWrappingColumn As Boolean = False
