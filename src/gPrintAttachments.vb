@@ -16,8 +16,8 @@ Friend NotInheritable Class gPrintAttachments
         Dim tmpDtTbl As DataTable = Nothing
         Dim tmpArrayList As ArrayList = Nothing
         Dim tmpReportList As New ArrayList()
-        Dim tmpReportList2 As New ArrayList()
-        Dim tmpReportList3 As New ArrayList()
+        Dim tmpSingleReportList As New ArrayList()
+        Dim tmpFullReportList As New ArrayList()
 
         Dim tmpFilter As String = ""
         ' The last report the user chose is read from preferences and passed to the list box as
@@ -49,7 +49,7 @@ Friend NotInheritable Class gPrintAttachments
                             '...save the report choice back to the local registry
                             gPrefs.UserPrefSave(prefSectionKey, "AttachmentsReport", tmpReportTitle, False)
 
-                            tmpReportList2.Add(tmpReportTitle)
+                            tmpSingleReportList.Add(tmpReportTitle)
 
                             '...create a Report from the selected report title
                             tmpPrintToFolder = gFiles.CreateTempDirectoryFolder
@@ -57,17 +57,17 @@ Friend NotInheritable Class gPrintAttachments
                                 ' The report is written into the new temp folder before any
                                 ' attachments are detached there, so at this point the folder
                                 ' should hold only the report output.
-                                RunReports(tmpReportList2, tmpReportList3, currentRecordKeyID, parentTable, False, True, tmpPrintToFolder, False, False)
+                                RunReports(tmpSingleReportList, tmpFullReportList, currentRecordKeyID, parentTable, False, True, tmpPrintToFolder, False, False)
 
-                                Dim directoryInfo As String() = System.IO.Directory.GetFiles(tmpPrintToFolder)
-                                If (directoryInfo IsNot Nothing) Then
-                                    If (directoryInfo.Length > 0) Then
+                                Dim folderFiles As String() = System.IO.Directory.GetFiles(tmpPrintToFolder)
+                                If (folderFiles IsNot Nothing) Then
+                                    If (folderFiles.Length > 0) Then
                                         ' Only the first file is kept as the primary report, and
                                         ' it goes in at index 0. Attachments are appended after
                                         ' it, so the report comes first in the merged PDF.
-                                        tmpReportList.Add(directoryInfo(0))
+                                        tmpReportList.Add(folderFiles(0))
                                     End If
-                                    directoryInfo = Nothing
+                                    folderFiles = Nothing
                                 End If
 
                                 ' An empty list means the report run produced no file. The user is
@@ -179,8 +179,8 @@ Friend NotInheritable Class gPrintAttachments
             WriteToLog(ex, True, "")
         Finally
             tmpArrayList = Nothing
-            tmpReportList2 = Nothing
-            tmpReportList3 = Nothing
+            tmpSingleReportList = Nothing
+            tmpFullReportList = Nothing
             tmpDtTbl = Nothing
         End Try
 
