@@ -268,8 +268,8 @@ Module mGridFunctions
         Dim sum As Double = 0.0
         Dim minValue2 As Object = 0
         Dim maxValue2 As Object = 0
-        Dim s1 As String = ""
-        Dim s2 As String = ""
+        Dim funcName As String = ""
+        Dim colName As String = ""
         Dim bolIsUnique As Boolean = False
 
         Dim ndx As Integer = 0
@@ -279,23 +279,23 @@ Module mGridFunctions
 
         ReDim strArr(0)
 
-        ' Worked example: "@Count([Qty])" gives s1 = "@Count" and s2 = "([Qty])", and after the
-        ' strips s1 = "Count" and s2 = "Qty". This runs before the Try, so a formula without "("
+        ' Worked example: "@Count([Qty])" gives funcName = "@Count" and colName = "([Qty])", and after the
+        ' strips funcName = "Count" and colName = "Qty". This runs before the Try, so a formula without "("
         ' makes Substring throw to the caller.
-        s1 = formula.Substring(0, formula.IndexOf("("))
-        s2 = formula.Replace(s1, "")
+        funcName = formula.Substring(0, formula.IndexOf("("))
+        colName = formula.Replace(funcName, "")
 
-        s1 = s1.Replace("@", "")
-        s2 = s2.Replace("(", "")
-        s2 = s2.Replace(")", "")
-        s2 = s2.Replace("[", "")
-        s2 = s2.Replace("]", "").Trim
+        funcName = funcName.Replace("@", "")
+        colName = colName.Replace("(", "")
+        colName = colName.Replace(")", "")
+        colName = colName.Replace("[", "")
+        colName = colName.Replace("]", "").Trim
 
         Try
 
             With dtGridView
                 '---set the datatype
-                useFieldType = TranslateSystemTypeToCustom(.Columns(s2).ValueType.ToString, False)
+                useFieldType = TranslateSystemTypeToCustom(.Columns(colName).ValueType.ToString, False)
                 Select Case useFieldType
                     Case FLDTYPE_NUMERIC
                         ' These are starting extremes: the minimum only moves for values below
@@ -325,9 +325,9 @@ Module mGridFunctions
                                 ' A Nothing cell is written back into the grid as an empty string
                                 ' and is then skipped by the length test, so blank cells never
                                 ' count.
-                                If .Cells(s2).Value Is Nothing Then .Cells(s2).Value = ""
-                                If Not .Cells(s2).Value Is Nothing Then
-                                    useDateValue = .Cells(s2).Value.ToString
+                                If .Cells(colName).Value Is Nothing Then .Cells(colName).Value = ""
+                                If Not .Cells(colName).Value Is Nothing Then
+                                    useDateValue = .Cells(colName).Value.ToString
                                     ' fieldCount counts every non-empty cell, numeric or not,
                                     ' while sum adds only numeric text, so the average is over all
                                     ' non-empty cells. Example: "4", "6" and "n/a" give count 3,
@@ -338,7 +338,7 @@ Module mGridFunctions
                                         ' True when the value was already stored, that is, for a
                                         ' repeat. strArr starts with one empty slot, which the
                                         ' first ReDim Preserve at iMax 0 overwrites.
-                                        If s1.ToLower.Contains("unique") Then
+                                        If funcName.ToLower.Contains("unique") Then
                                             bolIsUnique = False
                                             For c = 0 To strArr.GetUpperBound(0)
                                                 If strArr(c) = useDateValue.ToLower Then
@@ -395,7 +395,7 @@ Module mGridFunctions
             maxValue = maxValue2
             ' Only the function name, for example "Count", is written back. A caller passing an
             ' expression does not see it.
-            formula = s1     '---will contain just formula for processing
+            formula = funcName     '---will contain just formula for processing
 
         Catch ex As Exception
             ' On any exception all outputs are reset to zero and the caller gets False, so no
