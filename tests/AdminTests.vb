@@ -1,5 +1,5 @@
 ''' <summary>
-''' Settings and administration jobs (J23-J27, J30) run the way the program's buttons run them.
+''' Settings and administration jobs run the way the program's buttons run them.
 ''' </summary>
 <Collection("App")>
 Public Class AdminTests

@@ -1,7 +1,7 @@
 Imports System.IO
 
 ''' <summary>
-''' J1-J4: the default records of a new database, creating and opening databases (from the file
+''' The default records of a new database, creating and opening databases (from the file
 ''' dialog and from the remembered list), backup, restore and the backup on close. Every test ends
 ''' on the database it began with.
 ''' </summary>

@@ -4,7 +4,7 @@ Imports PdfSharp.Pdf
 Imports PdfSharp.Pdf.IO
 
 ''' <summary>
-''' The report designer page, charts and the mailbox (jobs J17-J19), run through the pages, options
+''' The report designer page, charts and the mailbox, run through the pages, options
 ''' and dialogs the user clicks; each test makes its own contacts, reports and charts.
 ''' </summary>
 <Collection("App")>

@@ -3,7 +3,7 @@ Imports System.IO
 Imports System.IO.Compression
 
 ''' <summary>
-''' Export, import and e-mail (jobs J20-J22), run the way the program's menus run them: the dialogs
+''' Export, import and e-mail, run the way the program's menus run them: the dialogs
 ''' on the way are answered as a user would, file dialogs included.
 ''' </summary>
 <Collection("App")>

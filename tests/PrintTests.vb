@@ -1,7 +1,7 @@
 Imports DataReports.Viewer
 
 ''' <summary>
-''' J15/J16: reports, labels, calendar and the Field: Value text report, run from a Contacts page the
+''' Reports, labels, calendar and the Field: Value text report, run from a Contacts page the
 ''' way its Print button runs them. The previews of labels and calendar render through Mono's print
 ''' preview, which needs an installed printer (the CUPS PDF printer of .ci/run).
 ''' </summary>

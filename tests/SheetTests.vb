@@ -1,8 +1,8 @@
 Imports System.Reflection
 
 ''' <summary>
-''' Search and filters, the worksheet, field helpers, attachments and de-duplication (jobs J9, J10,
-''' J11, J13 and J14), run through the program's pages, menus and dialogs on records of their own.
+''' Search and filters, the worksheet, field helpers, attachments and de-duplication, run through
+''' the program's pages, menus and dialogs on records of their own.
 ''' </summary>
 <Collection("App")>
 Public Class SheetTests
@@ -98,7 +98,7 @@ Public Class SheetTests
         Return Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.Text.StartsWith(start))
     End Function
 
-    '===== J9 search and filters
+    '===== search and filters
 
     <Fact>
     Public Sub NavigatorSearchUserFilterAndTableSearchFindTheRecords()
@@ -202,7 +202,7 @@ Public Class SheetTests
         Assert.Equal("Owner_Name = 'O''Brien'", where.Trim)
     End Sub
 
-    '===== J10 worksheet
+    '===== worksheet
 
     <Fact>
     Public Sub WorksheetShowsRowsTogglesActiveAndFiltersColumns()
@@ -317,7 +317,7 @@ Public Class SheetTests
         Assert.Equal(t & "ann@example.com; " & t & "bob@example.com; ", Clipboard.GetText())
     End Sub
 
-    '===== J11 field helpers
+    '===== field helpers
 
     <Fact>
     Public Sub FieldMenuRefreshesAndSearchesListsAndSetsAndClearsDefaults()
@@ -463,7 +463,7 @@ Public Class SheetTests
         Assert.Equal(0, gBase.ReadTableData("System_Links", False, 0, "Record1_KeyID = '" & keys(1) & "' OR Record2_KeyID = '" & keys(1) & "'", "", False, False).Rows.Count)
     End Sub
 
-    '===== J13 attachments
+    '===== attachments
 
     <Fact>
     Public Sub AttachmentsAreAddedOpenedReattachedDetachedAndChanged()
@@ -512,7 +512,7 @@ Public Class SheetTests
         Assert.Equal(IO.Path.GetFileName(invoice), Value("System_Attachments", note, "File_Name"))
     End Sub
 
-    '===== J14 de-duplicate, resave, reload, update from lookup
+    '===== de-duplicate, resave, reload, update from lookup
 
     <Fact>
     Public Sub DeduplicateAsksForAFieldThenDeletesTheNewerCopies()
