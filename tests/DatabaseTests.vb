@@ -28,7 +28,7 @@ Public Class DatabaseTests
     <Fact>
     Public Sub CreatesANewDatabaseWithTablesAndDefaultRecords()
         Dim orig As String = mData.CurrentDatabase
-        Dim newDb As String = Path.Combine(_docs, "J2 New.sdb")
+        Dim newDb As String = Path.Combine(_docs, "New Database.sdb")
         Dim main As fMain = MainWindow()
         Steps("Save SQLite Database As", FileName(newDb, "Save"), "Register", "No")
         main.OpenOrCreateDatabase(True)
@@ -46,7 +46,7 @@ Public Class DatabaseTests
     Public Sub RefusesANewDatabaseInACloudFolder()
         Dim orig As String = mData.CurrentDatabase
         Dim main As fMain = MainWindow()
-        Dim cloudDb As String = Path.Combine(Directory.CreateDirectory(Path.Combine(_docs, "OneDrive")).FullName, "J2 Cloud.sdb")
+        Dim cloudDb As String = Path.Combine(Directory.CreateDirectory(Path.Combine(_docs, "OneDrive")).FullName, "Cloud Database.sdb")
         Steps("Save SQLite Database As", FileName(cloudDb, "Save"), "Invalid Database Folder", "OK")
         main.OpenOrCreateDatabase(True)
         Assert.Equal(orig, mData.CurrentDatabase)
@@ -56,7 +56,7 @@ Public Class DatabaseTests
     <Fact>
     Public Sub OpensADatabaseFromTheListAndFromTheFileDialog()
         Dim orig As String = mData.CurrentDatabase
-        Dim other As String = Path.Combine(_docs, "J3 Other.sdb")
+        Dim other As String = Path.Combine(_docs, "Other Database.sdb")
         mData.CreateSQLiteDatabase(False, "", other, True)
         Dim main As fMain = MainWindow()
         Try
@@ -74,7 +74,7 @@ Public Class DatabaseTests
     <Fact>
     Public Sub OpeningAFileThatIsNoDatabaseKeepsTheCurrentOne()
         Dim orig As String = mData.CurrentDatabase
-        Dim notes As String = Path.Combine(_docs, "J3 Notes.sdb")
+        Dim notes As String = Path.Combine(_docs, "Shopping Notes.sdb")
         File.WriteAllText(notes, "shopping list")
         Dim main As fMain = MainWindow()
         Steps("Open SQLite Database", FileName(notes, "Open"), "More Information", "OK", "Connect?", "No")
@@ -85,7 +85,7 @@ Public Class DatabaseTests
     <Fact>
     Public Sub BacksUpRestoresAndBacksUpOnClose()
         Dim db As String = mData.CurrentDatabase
-        Dim folder As String = Directory.CreateDirectory(Path.Combine(_docs, "J4 Backups")).FullName
+        Dim folder As String = Directory.CreateDirectory(Path.Combine(_docs, "Database Backups")).FullName
         Dim prefs As String = "Update User Preferences"
         Steps(prefs, Sub(f As dlgPrefs) f.btnBackupFldrBrowse.PerformClick(),
               "Select Folder for Backup", FileName(Path.Combine(folder, "basicInventory_Backup.txt"), "Save"),

@@ -72,7 +72,7 @@ Public Class SheetTests
     ' A prefix no other test uses, so a filter on it shows this test's records only.
     Private Shared Function Tag() As String
         _seq += 1
-        Return "w4" & Chr(96 + _seq) & DateTime.Now.ToString("HHmmss")
+        Return "sheet" & Chr(96 + _seq) & DateTime.Now.ToString("HHmmss")
     End Function
 
     Private Shared Function OpenSheet(table As String, filter As String) As ctrlSheet
@@ -123,7 +123,7 @@ Public Class SheetTests
             Assert.Equal("Group_Title LIKE '%" & t & "%'", gPrefs.UserFilterByTable("Inventory").Trim)
 
             ' a field filter of the navigator narrows the user filter's list further
-            Dim chairStatus = "w4 " & t
+            Dim chairStatus = "sheet " & t
             gData.ExecuteUpdateQuery(mData.CurrentConnectionString, "UPDATE Inventory SET Current_Status = '" & chairStatus & "' WHERE KeyID = '" & chair & "'", False, False)
             Steps.Queue(Steps.OnForm(Of dlgFilterMini)(Sub(d) d.btnOK.PerformClick()), Steps.Pick(chairStatus), Steps.Click("Continue"))
             nav.miUserFilterUpdate.PerformClick()
@@ -310,8 +310,8 @@ Public Class SheetTests
     <Fact>
     Public Sub WorksheetCopiesEmailAddresses()
         Dim t = Tag()
-        NewContact(t & "ann", "W4mail")
-        NewContact(t & "bob", "W4mail")
+        NewContact(t & "ann", "SheetMail")
+        NewContact(t & "bob", "SheetMail")
         Dim sheet = OpenSheet("Contacts", "First_Name LIKE '" & t & "%'")
         sheet.miEmailCopyClipboard.PerformClick()
         Assert.Equal(t & "ann@example.com; " & t & "bob@example.com; ", Clipboard.GetText())
@@ -328,7 +328,7 @@ Public Class SheetTests
         inv._fPage.btnEdit.PerformClick()
         Dim cf = inv._cFlds, owner = CType(cf.FindMyControl("Contacts_ID"), ComboBox)
         Try
-            Dim newOwner = Value("Contacts", NewContact(t & "heath", "W4menu"), "Contacts_ID")
+            Dim newOwner = Value("Contacts", NewContact(t & "heath", "SheetMenu"), "Contacts_ID")
             RightClick(owner)
             cf.miRefreshList.PerformClick()
             Assert.Contains(newOwner, owner.Items.Cast(Of Object).Select(Function(i) i.ToString))
@@ -353,7 +353,7 @@ Public Class SheetTests
 
     <Fact>
     Public Sub DoubleClickOpensCalculatorCalendarAndTextEditor()
-        Dim key = NewContact(Tag(), "W4helper")
+        Dim key = NewContact(Tag(), "SheetHelper")
         gBase.OpenNextPage("Contacts", key, False, "")
         Dim con = Tbl("Contacts")
         con._fPage.btnEdit.PerformClick()
@@ -403,7 +403,7 @@ Public Class SheetTests
     <Fact>
     Public Sub ImageFieldStoresTheBrowsedPicture()
         Dim key = NewInventory(Tag() & " photo")
-        Dim png = IO.Path.Combine(IO.Path.GetTempPath(), "w4sheet-red.png")
+        Dim png = IO.Path.Combine(IO.Path.GetTempPath(), "sheet-red.png")
         Using bmp As New Bitmap(40, 30)
             Using g = Graphics.FromImage(bmp)
                 g.Clear(Color.Red)
@@ -425,7 +425,7 @@ Public Class SheetTests
     <Fact>
     Public Sub EmailFieldSendsThroughOutlook()
         Dim t = Tag()
-        Dim key = NewContact(t & "mail", "W4email")
+        Dim key = NewContact(t & "mail", "SheetEmail")
         Dim outlookBefore = gPrefs.MSOutlookSupported
         gPrefs.MSOutlookSupported = True
         Try
@@ -442,7 +442,7 @@ Public Class SheetTests
     <Fact>
     Public Sub LinksFieldLinksRecordsAndCleanupRemovesOrphans()
         Dim t = Tag()
-        Dim keys = {NewContact(t & "one", "W4link"), NewContact(t & "two", "W4link"), NewContact(t & "three", "W4link")}
+        Dim keys = {NewContact(t & "one", "SheetLink"), NewContact(t & "two", "SheetLink"), NewContact(t & "three", "SheetLink")}
         gBase.OpenNextPage("Contacts", keys(0), False, "")
         Dim con = Tbl("Contacts")
         Dim links = CType(con._cFlds.FindMyControl("Contact_Links"), ctrlLinks)

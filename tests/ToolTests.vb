@@ -26,19 +26,19 @@ Public Class ToolTests
 
     <Fact>
     Public Sub ScriptManagerTestsAnUpdateAndRunsItOnlyWhenConfirmed()
-        gBase.SaveSystemSetting("W8ScriptKey", "before")
-        Dim upd As String = "UPDATE System_Settings SET SystemValue = 'after' WHERE System_Settings_ID = 'W8ScriptKey'"
+        gBase.SaveSystemSetting("ScriptTestKey", "before")
+        Dim upd As String = "UPDATE System_Settings SET SystemValue = 'after' WHERE System_Settings_ID = 'ScriptTestKey'"
         Dim declined As String = "", afterYes As String = "", results As String = "", gridRows As Integer = -1
         Dialogs.Answer("No", "Yes")
         OnForm(Of dlgScriptMgr)(
             Sub(d)
                 d.txtScript.Text = upd
                 d.btnRun.PerformClick()
-                declined = gBase.ReadSystemSetting("W8ScriptKey")
+                declined = gBase.ReadSystemSetting("ScriptTestKey")
                 d.btnRun.PerformClick()
-                afterYes = gBase.ReadSystemSetting("W8ScriptKey")
+                afterYes = gBase.ReadSystemSetting("ScriptTestKey")
                 results = d.txtResults.Text
-                d.txtScript.Text = "SELECT * FROM System_Settings WHERE System_Settings_ID LIKE 'W8%'"
+                d.txtScript.Text = "SELECT * FROM System_Settings WHERE System_Settings_ID LIKE 'ScriptTest%'"
                 d.btnRun.PerformClick()
                 Application.DoEvents()
                 Dim sheet = Application.OpenForms.OfType(Of baseDlg)().Last(Function(f) f.Controls.OfType(Of ctrlSheet)().Any())
@@ -58,33 +58,33 @@ Public Class ToolTests
         Dim results As String = ""
         OnForm(Of dlgScriptMgr)(
             Sub(d)
-                d.txtScript.Text = "CREATE TABLE W8ScriptNew (Name TEXT)"
+                d.txtScript.Text = "CREATE TABLE ScriptTestNew (Name TEXT)"
                 d.btnRun.PerformClick()
                 results = d.txtResults.Text
                 d.btnOK.PerformClick()
             End Sub)
         SysSettings().RunToolsOption("", "Script Manager", "", 600, "")
-        Assert.Equal(0L, CLng(Sql("SELECT COUNT(*) FROM W8ScriptNew")))
-        Sql("DROP TABLE W8ScriptNew")
+        Assert.Equal(0L, CLng(Sql("SELECT COUNT(*) FROM ScriptTestNew")))
+        Sql("DROP TABLE ScriptTestNew")
         Assert.Equal("0 Record(s) Affected", results)
     End Sub
 
     <Fact>
     Public Sub ScriptManagerRunsEachLineOfAScriptWithBlankLinesOnce()
-        gBase.SaveSystemSetting("W8ScriptA", "before")
-        gBase.SaveSystemSetting("W8ScriptB", "before")
+        gBase.SaveSystemSetting("ScriptTestA", "before")
+        gBase.SaveSystemSetting("ScriptTestB", "before")
         Dim results As String = ""
         Dialogs.Answer("Yes")
         OnForm(Of dlgScriptMgr)(
             Sub(d)
-                d.txtScript.Text = "UPDATE System_Settings SET SystemValue = 'after' WHERE System_Settings_ID = 'W8ScriptA'" & vbCrLf & vbCrLf &
-                    "UPDATE System_Settings SET SystemValue = 'after' WHERE System_Settings_ID = 'W8ScriptB'"
+                d.txtScript.Text = "UPDATE System_Settings SET SystemValue = 'after' WHERE System_Settings_ID = 'ScriptTestA'" & vbCrLf & vbCrLf &
+                    "UPDATE System_Settings SET SystemValue = 'after' WHERE System_Settings_ID = 'ScriptTestB'"
                 d.btnRun.PerformClick()
                 results = d.txtResults.Text
                 d.btnOK.PerformClick()
             End Sub)
         SysSettings().RunToolsOption("", "Script Manager", "", 600, "")
-        Assert.Equal({"after", "after"}, {gBase.ReadSystemSetting("W8ScriptA"), gBase.ReadSystemSetting("W8ScriptB")})
+        Assert.Equal({"after", "after"}, {gBase.ReadSystemSetting("ScriptTestA"), gBase.ReadSystemSetting("ScriptTestB")})
         Assert.Equal("1 Record(s) Updated." & vbCrLf & "1 Record(s) Updated." & vbCrLf, results)
         Assert.True(Dialogs.AllAnswered)
     End Sub
@@ -92,7 +92,7 @@ Public Class ToolTests
     <Fact>
     Public Sub QueryBuilderBuildsFilteredQueryAndTestsItWithCustomAction()
         Dim hol = gBase.ReferenceToTableObject(False, gBase._tblSysHolidays)
-        For Each name In {"W8QB Spring", "W8QB Autumn"}
+        For Each name In {"QryBldr Spring", "QryBldr Autumn"}
             Dim r = hol.CreateNewRecord(True)
             r("Holiday_Year") = "2031" : r("Holiday_Date") = New Date(2031, 4, 1) : r("Holiday_Name") = name
             Assert.True(hol.SaveDataRow(r, True, False) > 0)
@@ -107,7 +107,7 @@ Public Class ToolTests
                 d.TabControl1.SelectedIndex = 1
                 d.cboWhereFlds.SelectedItem = "[System_Holidays].Holiday_Name"
                 d.cboOps.SelectedItem = "LIKE"
-                d.txtWhere.Text = "W8QB"
+                d.txtWhere.Text = "QryBldr"
                 d.btnWhereAdd.PerformClick()
                 d.btnCreateQry.PerformClick()
                 built = d.txtDataQry.Text
@@ -128,7 +128,7 @@ Public Class ToolTests
             End Sub)
         SysSettings().RunToolsOption("", "Query Builder", "", 600, "")
         Assert.Equal("", calc)
-        Assert.Equal("SELECT [System_Holidays].Holiday_Name FROM [System_Holidays] WHERE [System_Holidays].Holiday_Name LIKE '%W8QB%'", built.Trim)
+        Assert.Equal("SELECT [System_Holidays].Holiday_Name FROM [System_Holidays] WHERE [System_Holidays].Holiday_Name LIKE '%QryBldr%'", built.Trim)
         Assert.Equal(mData.CustomData_MergeRows & "(FIELDS:Holiday_Name)#2", actionQry)
         Assert.Equal(1, rows)
         Assert.Contains("Holiday_Name_2", cols)
@@ -190,14 +190,14 @@ Public Class ToolTests
     Public Sub QueryPromptPutsTheChosenValueIntoTheQueryAndCancelMarksIt()
         Dim hol = gBase.ReferenceToTableObject(False, gBase._tblSysHolidays)
         Dim r = hol.CreateNewRecord(True)
-        r("Holiday_Year") = "2032" : r("Holiday_Date") = New Date(2032, 7, 4) : r("Holiday_Name") = "W8QP Founder's Day"
+        r("Holiday_Year") = "2032" : r("Holiday_Date") = New Date(2032, 7, 4) : r("Holiday_Name") = "QryPrompt Founder's Day"
         Assert.True(hol.SaveDataRow(r, True, False) > 0)
         Dim qry As String = "SELECT Holiday_Name FROM System_Holidays WHERE Holiday_Name = @TEXT AND Reference_No >= @NUMBER"
         Dim offered As Boolean
         OnForm(Of dlgQryPrompt)(
             Sub(p)
-                offered = p.ComboBox1.Items.Contains("W8QP Founder's Day")
-                p.ComboBox1.Text = "W8QP Founder's Day"
+                offered = p.ComboBox1.Items.Contains("QryPrompt Founder's Day")
+                p.ComboBox1.Text = "QryPrompt Founder's Day"
                 p.Panel1.Controls("TextBox2").Text = "one"
                 Dialogs.Answer("OK")
                 p.btnOK.PerformClick()
@@ -207,9 +207,9 @@ Public Class ToolTests
         Dim q1 As String = qry
         Assert.True(mData.ShowQueryPrompt(q1, mData.CurrentConnectionString))
         Assert.True(offered)
-        Assert.Contains("Holiday_Name = 'W8QP Founder''s Day'", q1)
+        Assert.Contains("Holiday_Name = 'QryPrompt Founder''s Day'", q1)
         Assert.Contains("Reference_No >= 0", q1)
-        Assert.Equal("W8QP Founder's Day", CStr(gData.ReadDataTable(mData.CurrentConnectionString, q1, "", "", "", "", "", "", "", 0, False).Rows(0)(0)))
+        Assert.Equal("QryPrompt Founder's Day", CStr(gData.ReadDataTable(mData.CurrentConnectionString, q1, "", "", "", "", "", "", "", 0, False).Rows(0)(0)))
 
         OnForm(Of dlgQryPrompt)(Sub(p) p.btnCancel.PerformClick())
         Dim q2 As String = qry
@@ -228,20 +228,20 @@ Public Class ToolTests
         Dim keys As New List(Of String)
         For Each d In {New Date(2033, 1, 1), New Date(2033, 12, 25)}
             Dim r = hol.CreateNewRecord(True)
-            r("Holiday_Year") = "2033" : r("Holiday_Date") = d : r("Holiday_Name") = "W8LS " & d.Month
+            r("Holiday_Year") = "2033" : r("Holiday_Date") = d : r("Holiday_Name") = "Listener " & d.Month
             Assert.True(hol.SaveDataRow(r, True, False) > 0)
             keys.Add(r("KeyID").ToString)
         Next
         Dim bad = hol.CreateNewRecord(True)
-        bad("Holiday_Date") = New Date(2033, 5, 1) : bad("Holiday_Name") = "W8LS no year"
+        bad("Holiday_Date") = New Date(2033, 5, 1) : bad("Holiday_Name") = "Listener no year"
         Dialogs.Answer("OK")
         Assert.True(hol.SaveDataRow(bad, True, True) <= 0)
         Dialogs.Answer("Yes")
         lis.RunToolsOption("", "Change Listener Settings", "", 600, "")
         Assert.False(gBase.ListenerEnabled)
 
-        Assert.Equal(0L, Sql("SELECT COUNT(*) FROM System_Holidays WHERE Holiday_Name = 'W8LS no year'"))
-        Assert.Equal("2033: W8LS 12", Sql("SELECT System_Holidays_ID FROM System_Holidays WHERE KeyID = '" & keys(1) & "'"))
+        Assert.Equal(0L, Sql("SELECT COUNT(*) FROM System_Holidays WHERE Holiday_Name = 'Listener no year'"))
+        Assert.Equal("2033: Listener 12", Sql("SELECT System_Holidays_ID FROM System_Holidays WHERE KeyID = '" & keys(1) & "'"))
         For Each k In keys
             Assert.Equal("New|New Record|root", Sql("SELECT Edit_Action || '|' || Field_Changes || '|' || Editor_Name FROM System_Listener WHERE Table_Name = 'System_Holidays' AND Record_KeyID = '" & k & "'"))
             Assert.DoesNotContain("([", Sql("SELECT System_Listener_ID FROM System_Listener WHERE Table_Name = 'System_Holidays' AND Record_KeyID = '" & k & "'"))
@@ -252,13 +252,13 @@ Public Class ToolTests
     Public Sub LabelFromContactIsAddedOnceAndEditedAfterwards()
         Dim con = gBase.ReferenceToTableObject(False, gApp._tblContacts)
         Dim c = con.CreateNewRecord(True)
-        c("First_Name") = "Wen" : c("Last_Name") = "W8lbl" : c("Address") = "1 Main St"
+        c("First_Name") = "Wen" : c("Last_Name") = "LabelTest" : c("Address") = "1 Main St"
         c("City_Name") = "Springfield" : c("State_Name") = "IL" : c("Zip_Code") = "62701"
         Assert.True(con.SaveDataRow(c, True, False) > 0)
         Dim conKey As String = c("KeyID").ToString
         Dim pick As Action(Of dlgListbox) =
             Sub(l)
-                l.ListBox1.SelectedItem = l.ListBox1.Items.Cast(Of Object).First(Function(i) i.ToString.StartsWith("W8lbl, Wen"))
+                l.ListBox1.SelectedItem = l.ListBox1.Items.Cast(Of Object).First(Function(i) i.ToString.StartsWith("LabelTest, Wen"))
                 l.btnOK.PerformClick()
             End Sub
         gBase.OpenNextPage(gBase._tblSysLabels)
@@ -271,7 +271,7 @@ Public Class ToolTests
         lbl.RunToolsOption("", "Add/Edit Label from Contacts", "", 600, "")
         gBase.CloseAppObject(gBase._tblSysLabels)
         Assert.Equal(1L, Sql("SELECT COUNT(*) FROM System_Labels WHERE Source_KeyID = '" & conKey & "'"))
-        Assert.Equal("Wen W8lbl|9 Elm Rd|Springfield, IL 62701|Contacts", Sql("SELECT Line_1 || '|' || Line_2 || '|' || Line_3 || '|' || Label_Category FROM System_Labels WHERE Source_KeyID = '" & conKey & "'"))
+        Assert.Equal("Wen LabelTest|9 Elm Rd|Springfield, IL 62701|Contacts", Sql("SELECT Line_1 || '|' || Line_2 || '|' || Line_3 || '|' || Label_Category FROM System_Labels WHERE Source_KeyID = '" & conKey & "'"))
     End Sub
 
     ''' <summary>
@@ -357,7 +357,7 @@ Public Class ToolTests
 
     <Fact>
     Public Sub ImageConverterWritesTheChosenFormat()
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "w8img")
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "imgconvert")
         IO.Directory.CreateDirectory(dir)
         Dim src As String = IO.Path.Combine(dir, "photo.png")
         Using bmp As New Bitmap(40, 30)
