@@ -7,8 +7,8 @@ Partial Friend NotInheritable Class gBase
 #Region "CustomizeSettings"
   Friend Shared Function SysSaveCustomSetting(ByVal settingName As String, ByVal tableName As String, ByVal fieldName As String, ByVal fieldValue As String, ByVal thisList As ArrayList) As Boolean
     Dim success As Boolean = False
-    Dim myAppSetBase As Boolean = False
-    Dim tblSysLkups As objAppSettings = DirectCast(ReferenceToTableObject(myAppSetBase, gBase._tblSysLkups), objAppSettings)
+    Dim wasInitialized As Boolean = False
+    Dim tblSysLkups As objAppSettings = DirectCast(ReferenceToTableObject(wasInitialized, gBase._tblSysLkups), objAppSettings)
     Dim newRecord As Boolean = False
     Dim dRow As DataRow = Nothing
     Dim strFilter As String = ""
@@ -79,26 +79,26 @@ Partial Friend NotInheritable Class gBase
   End Function
   Friend Shared Function KeyIDByFilter(tableName As String, alternateFilter As String) As String
     Dim keyID As String = ""
-    Dim [myBase] As Boolean = False
+    Dim wasInitialized As Boolean = False
     If tableName.Length > 0 Then
-      Dim myTbl As objTbl = ReferenceToTableObject([myBase], tableName)
+      Dim myTbl As objTbl = ReferenceToTableObject(wasInitialized, tableName)
       If Not myTbl Is Nothing Then
         keyID = myTbl.KeyIDByFilter(alternateFilter)
-        ' myBase is passed ByRef to ReferenceToTableObject, and the table object is closed here
+        ' wasInitialized is passed ByRef to ReferenceToTableObject, and the table object is closed here
         ' only when it comes back False.
-        If Not [myBase] Then CloseAppObject(tableName)
+        If Not wasInitialized Then CloseAppObject(tableName)
       End If
     End If
     Return keyID
   End Function
   Friend Shared Function CopyRecordByFilter(tableName As String, filterText As String, fieldList As ArrayList, valueList As ArrayList) As String
     Dim keyID As String = ""
-    Dim [myBase] As Boolean = False
+    Dim wasInitialized As Boolean = False
     If tableName.Length > 0 Then
-      Dim myTbl As objTbl = ReferenceToTableObject([myBase], tableName)
+      Dim myTbl As objTbl = ReferenceToTableObject(wasInitialized, tableName)
       If Not myTbl Is Nothing Then
         keyID = myTbl.CopyRecordByFilter(filterText, fieldList, valueList)
-        If Not [myBase] Then CloseAppObject(tableName)
+        If Not wasInitialized Then CloseAppObject(tableName)
       End If
     End If
     Return keyID
@@ -108,12 +108,12 @@ Partial Friend NotInheritable Class gBase
   ''' Returns False when the table name is empty or no table object is returned.
   ''' </summary>
   Friend Shared Function DeleteRecordByNameOrKey(tableName As String, recordKeyID As String, promptUser As Boolean, Optional purgeRecord As Boolean = False, Optional unDeleteRecord As Boolean = False, Optional navigatorValue As String = "", Optional doRefresh As Boolean = True) As Boolean
-    Dim [myBase] As Boolean = False
+    Dim wasInitialized As Boolean = False
     If tableName.Length > 0 Then
-      Dim myTbl As objTbl = ReferenceToTableObject([myBase], tableName)
+      Dim myTbl As objTbl = ReferenceToTableObject(wasInitialized, tableName)
       If Not myTbl Is Nothing Then
         DeleteRecordByNameOrKey = myTbl.DeleteRecord(recordKeyID, promptUser, purgeRecord, unDeleteRecord, navigatorValue, doRefresh)
-        If Not [myBase] Then CloseAppObject(tableName)
+        If Not wasInitialized Then CloseAppObject(tableName)
       End If
     End If
   End Function
@@ -121,12 +121,12 @@ Partial Friend NotInheritable Class gBase
   ''' Returns False when the target table name is empty or no table object is returned.
   ''' </summary>
   Friend Shared Function UpdateRelatedDataRow(ByRef sourceRow As DataRow, sourceTableName As String, targetTableName As String, promptUser As Boolean, Optional doRefresh As Boolean = True) As Boolean
-    Dim [myBase] As Boolean = False
+    Dim wasInitialized As Boolean = False
     If targetTableName.Length > 0 Then
-      Dim myTbl As objTbl = ReferenceToTableObject([myBase], targetTableName)
+      Dim myTbl As objTbl = ReferenceToTableObject(wasInitialized, targetTableName)
       If Not myTbl Is Nothing Then
         UpdateRelatedDataRow = myTbl.UpdateRelatedDataRow(sourceRow, sourceTableName, promptUser, doRefresh)
-        If Not [myBase] Then CloseAppObject(targetTableName)
+        If Not wasInitialized Then CloseAppObject(targetTableName)
       End If
     End If
   End Function
@@ -260,10 +260,10 @@ Partial Friend NotInheritable Class gBase
 
   End Sub
   Friend Shared Sub StartMultiAddDialog(tableName As String, autoUpdateCalcs As Boolean)
-    Dim [myBase] As Boolean = False
+    Dim wasInitialized As Boolean = False
     Dim tbl As objTbl = Nothing
     Try
-      tbl = ReferenceToTableObject([myBase], tableName)
+      tbl = ReferenceToTableObject(wasInitialized, tableName)
       If Not tbl Is Nothing Then
         tbl.AddMultiRecords(autoUpdateCalcs)
       End If

@@ -20,16 +20,16 @@ Partial Friend NotInheritable Class gBase
             Optional ByVal isReadOnly As Boolean = True)
         'EXAMPLES:
         '1) Call ShowChartDesigner("Chart Name").
-        Dim dataChanged As Boolean = False
+        Dim wasInitialized As Boolean = False
         Dim chartEx As objSysChartEx = Nothing
         Dim chartDesign As String = ""
         Dim dt As DataTable = Nothing
         Dim userMsg As String = ""
         Try
             If chartName.Length > 0 Then
-                ' ReferenceToTableObject fills dataChanged, which later decides whether the chart
+                ' ReferenceToTableObject fills wasInitialized, which later decides whether the chart
                 ' object is closed again.
-                chartEx = DirectCast(gBase.ReferenceToTableObject(dataChanged, _tblSysChartEx), objSysChartEx)
+                chartEx = DirectCast(gBase.ReferenceToTableObject(wasInitialized, _tblSysChartEx), objSysChartEx)
                 If chartEx IsNot Nothing Then
                     ' Single quotes are doubled so that a name such as Q3's Sales stays inside the
                     ' filter literal as 'Q3''s Sales'. Only active rows match.
@@ -85,8 +85,8 @@ Partial Friend NotInheritable Class gBase
                                             End If
 
                                             ' The chart object is closed here only when
-                                            ' dataChanged is False.
-                                            If Not dataChanged Then
+                                            ' wasInitialized is False.
+                                            If Not wasInitialized Then
                                                 gBase.CloseAppObject(_tblSysChartEx)
                                             End If
                                         End If
@@ -298,10 +298,10 @@ Partial Friend NotInheritable Class gBase
         Try
             If tableName.Length > 0 Then
                 Dim tblObj As objTbl
-                Dim dataChanged As Boolean = False
+                Dim wasInitialized As Boolean = False
                 ' Returns "" when the table name is empty, the object or its field control is
                 ' missing, or any exception occurs.
-                tblObj = gBase.ReferenceToTableObject(dataChanged, tableName)
+                tblObj = gBase.ReferenceToTableObject(wasInitialized, tableName)
                 If tblObj IsNot Nothing Then
                     If tblObj._cFlds IsNot Nothing Then
                         res = tblObj._cFlds.GetFieldValue(fieldName)

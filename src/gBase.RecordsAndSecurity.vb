@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class gBase
 	''' </summary>
 	Friend Shared Sub OpenNextPage(ByVal tableName As String, Optional selectedKeyID As String = "", Optional showWorksheet As Boolean = False, Optional loadedFilterText As String = "")
 		Dim curConnection As String = mData.CurrentConnectionString
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 		Dim oTbl As objTbl = Nothing
 
 		Try
@@ -24,7 +24,7 @@ Partial Friend NotInheritable Class gBase
 				showWorksheet = (prefsOpenWorksheets.Contains("|" & tableName & "|"))
 			End If
 
-			oTbl = ReferenceToTableObject(isRemote, tableName)
+			oTbl = ReferenceToTableObject(wasInitialized, tableName)
 			' Unlike the read helpers, this method does not call CloseAppObject. The table object
 			' stays in place after the page or worksheet opens.
 			If Not oTbl Is Nothing Then
@@ -50,11 +50,11 @@ Partial Friend NotInheritable Class gBase
 	''' </summary>
 	Friend Shared Function AddEditRecord(ByRef selectedKey As String, ByVal isNewRecord As Boolean, isCopyRecord As Boolean, isDeletedRecord As Boolean, ByVal tableName As String, Optional parentKeyID As String = "", Optional parentName As String = "") As String
 		Dim tableKey As String = ""
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 		Dim objTbl As objTbl = Nothing
 
 		Try
-			objTbl = ReferenceToTableObject(isRemote, tableName)
+			objTbl = ReferenceToTableObject(wasInitialized, tableName)
 			If Not objTbl Is Nothing Then
 				tableKey = objTbl.AddEditRecord(selectedKey, isNewRecord, isCopyRecord, isDeletedRecord, parentKeyID, parentName, False, True)
 
@@ -71,11 +71,11 @@ Partial Friend NotInheritable Class gBase
 
 	Friend Shared Function AddEditRecordByTemplate(tableName As String, recordKeyID As String, recordName As String, parentKeyID As String, parentName As String, copyTemplateFilter As String, isNewRecord As Boolean, isCopyRecord As Boolean, isDeletedRecord As Boolean) As String
 		Dim tableKey As String = ""
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 		Dim objTbl As objTbl = Nothing
 
 		Try
-			objTbl = ReferenceToTableObject(isRemote, tableName)
+			objTbl = ReferenceToTableObject(wasInitialized, tableName)
 			If Not objTbl Is Nothing Then
 				tableKey = objTbl.AddEditRecordByTemplate(recordKeyID, recordName, parentKeyID, parentName, copyTemplateFilter, isNewRecord, isCopyRecord, isDeletedRecord)
 			End If
@@ -94,11 +94,11 @@ Partial Friend NotInheritable Class gBase
 	''' </summary>
 	Friend Shared Function ReadTableData(ByVal tableName As String, Optional requestNavigatorList As Boolean = True, Optional recordsToReturn As Integer = 0, Optional additionalFilter As String = "", Optional additionalSort As String = "", Optional includeUserFilter As Boolean = True, Optional showMessage As Boolean = True) As DataTable
 		Dim tblData As DataTable = Nothing
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 		Dim objTbl As objTbl = Nothing
 
 		Try
-			objTbl = ReferenceToTableObject(isRemote, tableName)
+			objTbl = ReferenceToTableObject(wasInitialized, tableName)
 			If Not objTbl Is Nothing Then
 				tblData = objTbl.ReadTableData(requestNavigatorList, recordsToReturn, additionalFilter, additionalSort, includeUserFilter, showMessage, False)
 			End If
@@ -112,11 +112,11 @@ Partial Friend NotInheritable Class gBase
 
 	Friend Shared Function ReadAggregateValue(tableName As String, fieldName As String, filterText As String, calculationType As String) As String
 		Dim result As String = ""
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 		Dim objTbl As objTbl = Nothing
 
 		Try
-			objTbl = ReferenceToTableObject(isRemote, tableName)
+			objTbl = ReferenceToTableObject(wasInitialized, tableName)
 			If Not objTbl Is Nothing Then
 				result = objTbl.ReadAggregateValue(fieldName, filterText, calculationType)
 			End If
@@ -133,11 +133,11 @@ Partial Friend NotInheritable Class gBase
 	''' </summary>
 	Friend Shared Function KeyIDByNavigator(ByVal tableName As String, ByVal navigatorValue As String) As String
 		Dim tableKey As String = ""
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 		Dim objTbl As objTbl = Nothing
 
 		Try
-			objTbl = ReferenceToTableObject(isRemote, tableName)
+			objTbl = ReferenceToTableObject(wasInitialized, tableName)
 			If Not objTbl Is Nothing Then
 				tableKey = objTbl.KeyIDByNavigator(navigatorValue)
 			End If
@@ -146,9 +146,9 @@ Partial Friend NotInheritable Class gBase
 			gLogs.WriteToLog(ex, True, "")
 		Finally
 			' The Finally closes the table object only while the flag passed ByRef to
-			' ReferenceToTableObject is still False. Remote objects are never closed here. The
+			' ReferenceToTableObject is still False. Objects already open are never closed here. The
 			' same rule holds in every read, resave, import and delete helper below.
-			If isRemote = False Then
+			If wasInitialized = False Then
 				CloseAppObject(tableName)
 			End If
 		End Try
@@ -162,11 +162,11 @@ Partial Friend NotInheritable Class gBase
 	''' </summary>
 	Friend Shared Function ReadDataRow(ByVal tableName As String, ByVal recordKeyID As String, Optional navigatorValue As String = "", Optional customFilter As String = "") As DataRow
 		Dim selectedRow As DataRow = Nothing
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 		Dim objTbl As objTbl = Nothing
 
 		Try
-			objTbl = ReferenceToTableObject(isRemote, tableName)
+			objTbl = ReferenceToTableObject(wasInitialized, tableName)
 			If Not objTbl Is Nothing Then
 				selectedRow = objTbl.ReadDataRow(recordKeyID, navigatorValue, customFilter, False)
 			End If
@@ -174,7 +174,7 @@ Partial Friend NotInheritable Class gBase
 			gLogs.WriteToLog(ex, True, "")
 			selectedRow = Nothing
 		Finally
-			If isRemote = False Then
+			If wasInitialized = False Then
 				CloseAppObject(tableName)
 			End If
 		End Try
@@ -184,11 +184,11 @@ Partial Friend NotInheritable Class gBase
 
 	Friend Shared Function ReadDataRowByFilter(ByVal tableName As String, ByVal filterText As String, Optional showMessages As Boolean = True, Optional mostRecentRecord As Boolean = False) As DataRow
 		Dim selectedRow As DataRow = Nothing
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 		Dim objTbl As objTbl = Nothing
 
 		Try
-			objTbl = ReferenceToTableObject(isRemote, tableName)
+			objTbl = ReferenceToTableObject(wasInitialized, tableName)
 			If Not objTbl Is Nothing Then
 				selectedRow = objTbl.ReadDataRowByFilter(filterText, showMessages, mostRecentRecord)
 			End If
@@ -196,7 +196,7 @@ Partial Friend NotInheritable Class gBase
 			gLogs.WriteToLog(ex, True, "")
 			selectedRow = Nothing
 		Finally
-			If isRemote = False Then
+			If wasInitialized = False Then
 				CloseAppObject(tableName)
 			End If
 		End Try
@@ -206,12 +206,12 @@ Partial Friend NotInheritable Class gBase
 
 	Friend Shared Function ReadFieldList(ByVal tableName As String, ByVal fieldName As String, filterText As String, Optional sortText As String = "", Optional returnFieldNames As Boolean = False, Optional returnSystemFieldNames As Boolean = False) As ArrayList
 		Dim fldList As ArrayList = New ArrayList
-		Dim tableIsRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 		Dim objTbl As objTbl = Nothing
 
 		Try
 			' next step is to create the object for the current table
-			objTbl = ReferenceToTableObject(tableIsRemote, tableName)
+			objTbl = ReferenceToTableObject(wasInitialized, tableName)
 			If Not objTbl Is Nothing Then
 				If (returnFieldNames) Then
 					'  return all field names for this table
@@ -242,7 +242,7 @@ Partial Friend NotInheritable Class gBase
 			' list.
 			fldList.Clear()
 		Finally
-			If tableIsRemote = False Then
+			If wasInitialized = False Then
 				CloseAppObject(tableName)
 			End If
 		End Try
@@ -253,12 +253,12 @@ Partial Friend NotInheritable Class gBase
 
 	Friend Shared Function ResaveTable(ByVal tableName As String, filterText As String, Optional promptUser As Boolean = True, Optional useValidation As Boolean = False, Optional reloadFilter As String = "") As String
 		Dim result As String = ""
-		Dim tableIsRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 		Dim objTbl As objTbl = Nothing
 
 		Try
 			' next step is to create the object for the current table
-			objTbl = ReferenceToTableObject(tableIsRemote, tableName)
+			objTbl = ReferenceToTableObject(wasInitialized, tableName)
 			If Not objTbl Is Nothing Then
 				result = objTbl.ResaveTable(filterText, promptUser, useValidation, reloadFilter)
 			End If
@@ -268,7 +268,7 @@ Partial Friend NotInheritable Class gBase
 			gLogs.WriteToLog(ex, promptUser, "")
 			result = ""
 		Finally
-			If tableIsRemote = False Then
+			If wasInitialized = False Then
 				CloseAppObject(tableName)
 			End If
 		End Try
@@ -279,12 +279,12 @@ Partial Friend NotInheritable Class gBase
 
 	Friend Shared Function ImportData(ByVal tableName As String, Optional showMessage As Boolean = False, Optional parentKey As String = "") As Integer
 		Dim resultRecordCount As Integer = 0
-		Dim tableIsRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 		Dim objTbl As objTbl = Nothing
 
 		Try
 			' next step is to create the object for the current table
-			objTbl = ReferenceToTableObject(tableIsRemote, tableName)
+			objTbl = ReferenceToTableObject(wasInitialized, tableName)
 			If Not objTbl Is Nothing Then
 				resultRecordCount = objTbl.ImportData(showMessage, parentKey)
 			End If
@@ -295,7 +295,7 @@ Partial Friend NotInheritable Class gBase
 			' zero count does not prove the import ran.
 			resultRecordCount = -1
 		Finally
-			If tableIsRemote = False Then
+			If wasInitialized = False Then
 				CloseAppObject(tableName)
 			End If
 		End Try
@@ -348,12 +348,12 @@ Partial Friend NotInheritable Class gBase
 
 	Friend Shared Function ReadFieldValueByFilter(ByVal tableName As String, ByVal fieldName As String, ByVal filterText As String, Optional promptUser As Boolean = False) As String
 		Dim result As String = ""
-		Dim tableIsRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 		Dim objTbl As objTbl = Nothing
 
 		Try
 			' next step is to create the object for the current table
-			objTbl = ReferenceToTableObject(tableIsRemote, tableName)
+			objTbl = ReferenceToTableObject(wasInitialized, tableName)
 			If Not objTbl Is Nothing Then
 				result = objTbl.ReadFieldValueByFilter(fieldName, filterText, False)
 			End If
@@ -362,7 +362,7 @@ Partial Friend NotInheritable Class gBase
 			gLogs.WriteToLog(ex, True, "")
 			result = ""
 		Finally
-			If tableIsRemote = False Then
+			If wasInitialized = False Then
 				CloseAppObject(tableName)
 			End If
 		End Try
@@ -373,12 +373,12 @@ Partial Friend NotInheritable Class gBase
 
 	Friend Shared Function DeleteRecordByKey(ByVal tableName As String, ByVal recordKeyID As String, Optional promptUser As Boolean = False, Optional doHardDelete As Boolean = False) As Boolean
 		Dim result As Boolean = False
-		Dim tableIsRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 		Dim objTbl As objTbl = Nothing
 
 		Try
 			' next step is to create the object for the current table
-			objTbl = ReferenceToTableObject(tableIsRemote, tableName)
+			objTbl = ReferenceToTableObject(wasInitialized, tableName)
 			If Not objTbl Is Nothing Then
 				' Soft delete unless doHardDelete is set. Returns False on failure or when the
 				' table object is missing.
@@ -388,7 +388,7 @@ Partial Friend NotInheritable Class gBase
 		Catch ex As Exception
 			gLogs.WriteToLog(ex, True, "")
 		Finally
-			If tableIsRemote = False Then
+			If wasInitialized = False Then
 				CloseAppObject(tableName)
 			End If
 		End Try
@@ -417,10 +417,10 @@ Partial Friend NotInheritable Class gBase
 	End Function
 
 	Friend Shared Sub ViewReadOnlyForm(ByVal tableName As String, recordKeyID As String, alternateFilter As String)
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 		Dim objTbl As objTbl
 		If tableName.Length > 0 Then
-			objTbl = ReferenceToTableObject(isRemote, tableName)
+			objTbl = ReferenceToTableObject(wasInitialized, tableName)
 			If Not objTbl Is Nothing Then
 				' An empty key is resolved through alternateFilter first. There is no Try here, so
 				' exceptions reach the caller.
@@ -435,11 +435,11 @@ Partial Friend NotInheritable Class gBase
 
 	Friend Shared Function ChildInitializeWorksheet(ByRef frmPg As fPage, tableName As String, parentFilter As String, parentName As String, parentKeyID As String, recordKeyID As String) As Boolean
 		Dim isSuccessful As Boolean = False
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 		Dim objTbl As objTbl = Nothing
 
 		Try
-			objTbl = ReferenceToTableObject(isRemote, tableName)
+			objTbl = ReferenceToTableObject(wasInitialized, tableName)
 			If Not objTbl Is Nothing Then
 				' _isInitialized is cleared before InitializeChildSheet, so the call starts from
 				' an uninitialized state even when this table object was set up earlier.
@@ -455,11 +455,11 @@ Partial Friend NotInheritable Class gBase
 	End Function
 
 	Friend Shared Sub ChildLoadWorksheet(tableName As String, parentFilter As String, parentKeyID As String, isDeletedView As Boolean)
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 		Dim objTbl As objTbl = Nothing
 
 		Try
-			objTbl = ReferenceToTableObject(isRemote, tableName)
+			objTbl = ReferenceToTableObject(wasInitialized, tableName)
 			If Not objTbl Is Nothing Then
 				objTbl.ReloadWorksheetByFilter(parentFilter, parentKeyID, isDeletedView, "")
 				' The record count is pushed to the parent's tab only when the reload left a sheet
@@ -477,11 +477,11 @@ Partial Friend NotInheritable Class gBase
 	End Sub
 
 	Friend Shared Sub ParentUpdateRecordCountOnTab(parentTable As String, childTableName As String, recordCount As String)
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 		Dim objTbl As objTbl = Nothing
 
 		Try
-			objTbl = ReferenceToTableObject(isRemote, parentTable)
+			objTbl = ReferenceToTableObject(wasInitialized, parentTable)
 			If Not objTbl Is Nothing Then
 				If Not objTbl._fPage Is Nothing Then
 					objTbl._fPage.UpdateRecordCountOnTab(childTableName, recordCount)
@@ -495,12 +495,12 @@ Partial Friend NotInheritable Class gBase
 
 	Friend Shared Function ChildCopyRecords(ByVal tableName As String, ByVal originalParentKeyID As String, newParentKeyList As ArrayList) As Integer
 		Dim result As Integer = 0
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 		Dim objTbl As objTbl = Nothing
 
 		Try
 			' next step is to create the object for the current table
-			objTbl = ReferenceToTableObject(isRemote, tableName)
+			objTbl = ReferenceToTableObject(wasInitialized, tableName)
 			If Not objTbl Is Nothing Then
 				result = objTbl.ChildCopyRecords(originalParentKeyID, newParentKeyList)
 
@@ -516,11 +516,11 @@ Partial Friend NotInheritable Class gBase
 	End Function
 
 	Friend Shared Sub ParentChildRecordSaved(childTableName As String, parentTable As String, parentKeyID As String)
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 		Dim objTbl As objTbl = Nothing
 
 		Try
-			objTbl = ReferenceToTableObject(isRemote, parentTable)
+			objTbl = ReferenceToTableObject(wasInitialized, parentTable)
 			If Not objTbl Is Nothing Then
 				objTbl.ParentChildRecordSaved(childTableName, parentKeyID)
 			End If
@@ -534,11 +534,11 @@ Partial Friend NotInheritable Class gBase
 	''' it can't be created.
 	''' </summary>
 	Friend Shared Sub ParentKeyAndName(ByRef parentKeyID As String, ByRef parentName As String, ByVal parentTable As String)
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 		Dim objTbl As objTbl = Nothing
 
 		Try
-			objTbl = ReferenceToTableObject(isRemote, parentTable)
+			objTbl = ReferenceToTableObject(wasInitialized, parentTable)
 			If Not objTbl Is Nothing Then
 				objTbl.ParentKeyAndName(parentKeyID, parentName)
 			End If
@@ -553,11 +553,11 @@ Partial Friend NotInheritable Class gBase
 
 	Friend Shared Function SecurityEnabled() As Boolean
 		Dim result As Boolean = False
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 
 		' Security counts as enabled when either setting is on. A settings object that can't be
 		' initialized counts as disabled.
-		If IsObjectInitialized(isRemote, _tblSysSettings) = True Then
+		If IsObjectInitialized(wasInitialized, _tblSysSettings) = True Then
 			result = _oSysSettings.SecurityEnabled
 			If result = False Then
 				'  security also counts as enabled when only the Windows login is enabled
@@ -569,9 +569,9 @@ Partial Friend NotInheritable Class gBase
 	End Function
 
 	Friend Shared Sub SecurityEnabledUpdate(isEnabled As Boolean)
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 
-		If IsObjectInitialized(isRemote, _tblSysSettings) = True Then
+		If IsObjectInitialized(wasInitialized, _tblSysSettings) = True Then
 			' Both flags are set together, so SecurityEnabled returns exactly isEnabled
 			' afterwards.
 			_oSysSettings.SecurityEnabled = isEnabled
@@ -581,9 +581,9 @@ Partial Friend NotInheritable Class gBase
 
 	Friend Shared Function SecurityWindowsLoginEnabled() As Boolean
 		Dim result As Boolean = False
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 
-		If IsObjectInitialized(isRemote, _tblSysSettings) = True Then
+		If IsObjectInitialized(wasInitialized, _tblSysSettings) = True Then
 			result = _oSysSettings.SecurityWinLoginEnabled
 		End If
 
@@ -613,9 +613,9 @@ Partial Friend NotInheritable Class gBase
 	''' </summary>
 	Friend Shared Function ReadSystemSetting(systemKey As String, Optional decryptValue As Boolean = False, Optional returnDateFieldValue As Boolean = False) As String
 		Dim sysValue As String = ""
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 
-		If IsObjectInitialized(isRemote, _tblSysSettings) = True Then
+		If IsObjectInitialized(wasInitialized, _tblSysSettings) = True Then
 			sysValue = _oSysSettings.ReadSystemSetting(systemKey, decryptValue, returnDateFieldValue)
 		End If
 
@@ -624,9 +624,9 @@ Partial Friend NotInheritable Class gBase
 
 	Friend Shared Function SaveSystemSetting(ByVal systemKey As String, Optional systemValue As String = "", Optional encryptValue As Boolean = False, Optional newKeyIDValue As String = "", Optional isDateFieldValue As Boolean = False) As Boolean
 		Dim recordSaved As Boolean = False
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 
-		If IsObjectInitialized(isRemote, _tblSysSettings) = True Then
+		If IsObjectInitialized(wasInitialized, _tblSysSettings) = True Then
 			recordSaved = _oSysSettings.SaveSystemSetting(systemKey, systemValue, encryptValue, newKeyIDValue, isDateFieldValue)
 		End If
 
@@ -635,9 +635,9 @@ Partial Friend NotInheritable Class gBase
 
 	Friend Shared Function ReadImageByKey(ByVal systemKey As String) As String
 		Dim imageFileName As String = ""
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 
-		If IsObjectInitialized(isRemote, _tblSysSettings) = True Then
+		If IsObjectInitialized(wasInitialized, _tblSysSettings) = True Then
 			imageFileName = _oSysSettings.ReadImageByKey(systemKey)
 		End If
 
@@ -645,18 +645,18 @@ Partial Friend NotInheritable Class gBase
 	End Function
 
 	Friend Shared Sub SaveImageByKey(systemKey As String, imageFileName As String)
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 
-		If IsObjectInitialized(isRemote, _tblSysSettings) = True Then
+		If IsObjectInitialized(wasInitialized, _tblSysSettings) = True Then
 			_oSysSettings.SaveImageByKey(systemKey, imageFileName)
 		End If
 	End Sub
 
 	Friend Shared Function DeleteSystemSetting(ByVal systemKey As String) As Boolean
 		Dim recordSaved As Boolean = False
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 
-		If IsObjectInitialized(isRemote, _tblSysSettings) = True Then
+		If IsObjectInitialized(wasInitialized, _tblSysSettings) = True Then
 			' The setting key is passed as the record key to DeleteRecord. Returns False when the
 			' settings object can't be initialized.
 			recordSaved = _oSysSettings.DeleteRecord(systemKey, False, False, False, "", True)
@@ -666,18 +666,18 @@ Partial Friend NotInheritable Class gBase
 	End Function
 
 	Friend Shared Sub UpdateAppID()
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 
-		If IsObjectInitialized(isRemote, _tblSysSettings) = True Then
+		If IsObjectInitialized(wasInitialized, _tblSysSettings) = True Then
 			_oSysSettings.UpdateAppID()
 		End If
 	End Sub
 
 	Friend Shared Function ApplicationID() As String
 		Dim result As String = ""
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 
-		If IsObjectInitialized(isRemote, _tblSysSettings) = True Then
+		If IsObjectInitialized(wasInitialized, _tblSysSettings) = True Then
 			result = _oSysSettings.ApplicationID
 		End If
 
@@ -686,9 +686,9 @@ Partial Friend NotInheritable Class gBase
 
 	Friend Shared Function ReplicationID() As String
 		Dim result As String = ""
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 
-		If IsObjectInitialized(isRemote, _tblSysSettings) = True Then
+		If IsObjectInitialized(wasInitialized, _tblSysSettings) = True Then
 			result = _oSysSettings.ReplicationID
 		End If
 
@@ -699,8 +699,8 @@ Partial Friend NotInheritable Class gBase
 		Dim result As Boolean = False
 
 		If SecurityEnabled() Then
-			Dim isRemote As Boolean = False
-			If IsObjectInitialized(isRemote, _tblSysSecurity) = True Then
+			Dim wasInitialized As Boolean = False
+			If IsObjectInitialized(wasInitialized, _tblSysSecurity) = True Then
 				result = _oSysSecurity.SecurityUserIsLoggedIn
 			End If
 		Else
@@ -717,8 +717,8 @@ Partial Friend NotInheritable Class gBase
 		Dim result As Boolean = False
 
 		If SecurityEnabled() Then
-			Dim isRemote As Boolean = False
-			If IsObjectInitialized(isRemote, _tblSysSecurity) = True Then
+			Dim wasInitialized As Boolean = False
+			If IsObjectInitialized(wasInitialized, _tblSysSecurity) = True Then
 				result = _oSysSecurity.ValidateUserID(userID)
 			End If
 		Else
@@ -733,8 +733,8 @@ Partial Friend NotInheritable Class gBase
 		Dim result As Boolean = False
 
 		If SecurityEnabled() Then
-			Dim isRemote As Boolean = False
-			If IsObjectInitialized(isRemote, _tblSysSecurity) = True Then
+			Dim wasInitialized As Boolean = False
+			If IsObjectInitialized(wasInitialized, _tblSysSecurity) = True Then
 				result = _oSysSecurity.SecurityUserIsAdmin
 			End If
 		Else
@@ -749,8 +749,8 @@ Partial Friend NotInheritable Class gBase
 		Dim result As Boolean = False
 
 		If SecurityEnabled() Then
-			Dim isRemote As Boolean = False
-			If IsObjectInitialized(isRemote, _tblSysSecurity) = True Then
+			Dim wasInitialized As Boolean = False
+			If IsObjectInitialized(wasInitialized, _tblSysSecurity) = True Then
 				result = _oSysSecurity.SecurityUserIsEditor(tableName)
 			End If
 		Else
@@ -765,8 +765,8 @@ Partial Friend NotInheritable Class gBase
 		Dim result As String = ""
 
 		If SecurityEnabled() Then
-			Dim isRemote As Boolean = False
-			If IsObjectInitialized(isRemote, _tblSysSecurity) = True Then
+			Dim wasInitialized As Boolean = False
+			If IsObjectInitialized(wasInitialized, _tblSysSecurity) = True Then
 				result = _oSysSecurity.SecurityUserInitials
 			End If
 		Else
@@ -782,8 +782,8 @@ Partial Friend NotInheritable Class gBase
 		Dim result As String = ""
 
 		If SecurityEnabled() Then
-			Dim isRemote As Boolean = False
-			If IsObjectInitialized(isRemote, _tblSysSecurity) = True Then
+			Dim wasInitialized As Boolean = False
+			If IsObjectInitialized(wasInitialized, _tblSysSecurity) = True Then
 				result = _oSysSecurity.SecurityUserKeyID
 			End If
 		Else
@@ -800,8 +800,8 @@ Partial Friend NotInheritable Class gBase
 		Dim result As String = ""
 
 		If SecurityEnabled() Then
-			Dim isRemote As Boolean = False
-			If IsObjectInitialized(isRemote, _tblSysSecurity) = True Then
+			Dim wasInitialized As Boolean = False
+			If IsObjectInitialized(wasInitialized, _tblSysSecurity) = True Then
 				result = _oSysSecurity.SecurityUserName
 			End If
 		Else
@@ -816,8 +816,8 @@ Partial Friend NotInheritable Class gBase
 		Dim result As String = ""
 
 		If SecurityEnabled() Then
-			Dim isRemote As Boolean = False
-			If IsObjectInitialized(isRemote, _tblSysSecurity) = True Then
+			Dim wasInitialized As Boolean = False
+			If IsObjectInitialized(wasInitialized, _tblSysSecurity) = True Then
 				result = _oSysSecurity.SecurityUserEmail
 			End If
 		Else
@@ -834,8 +834,8 @@ Partial Friend NotInheritable Class gBase
 		Dim result As String = ""
 
 		If SecurityEnabled() Then
-			Dim isRemote As Boolean = False
-			If IsObjectInitialized(isRemote, _tblSysSecurity) = True Then
+			Dim wasInitialized As Boolean = False
+			If IsObjectInitialized(wasInitialized, _tblSysSecurity) = True Then
 				result = _oSysSecurity.UserValueByKeyOrName(userKeyID, userName, returnKey, returnName, returnPassword, returnEmail, returnSignature, returnInitials, returnAppVersion)
 			End If
 		End If
@@ -851,8 +851,8 @@ Partial Friend NotInheritable Class gBase
 		Dim result As Boolean = True
 
 		If SecurityEnabled() Then
-			Dim isRemote As Boolean = False
-			If IsObjectInitialized(isRemote, _tblSysSecurity) = True Then
+			Dim wasInitialized As Boolean = False
+			If IsObjectInitialized(wasInitialized, _tblSysSecurity) = True Then
 				result = _oSysSecurity.UserAccessByTable(userIsEditor, userIsOwner, userIsReader, tableName, otherUserKeyID)
 			End If
 		End If
@@ -866,8 +866,8 @@ Partial Friend NotInheritable Class gBase
 
 		' With security off, an empty list is returned rather than a list of all tables.
 		If SecurityEnabled() Then
-			Dim isRemote As Boolean = False
-			If IsObjectInitialized(isRemote, _tblSysSecurity) = True Then
+			Dim wasInitialized As Boolean = False
+			If IsObjectInitialized(wasInitialized, _tblSysSecurity) = True Then
 				result = _oSysSecurity.ReadAccessTables
 			End If
 		End If
@@ -880,8 +880,8 @@ Partial Friend NotInheritable Class gBase
 		Dim result As Boolean = False
 
 		If SecurityEnabled() Then
-			Dim isRemote As Boolean = False
-			If IsObjectInitialized(isRemote, _tblSysSecurity) = True Then
+			Dim wasInitialized As Boolean = False
+			If IsObjectInitialized(wasInitialized, _tblSysSecurity) = True Then
 				result = _oSysSecurity.IsEmailAddressReplicator(emailAddress)
 			End If
 		End If
@@ -891,19 +891,19 @@ Partial Friend NotInheritable Class gBase
 	End Function
 
 	Friend Shared Sub PromptUserToChangePassword()
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 		' Unlike the user checks above, this call and SecurityReplicatorEmailAddress do not depend
 		' on SecurityEnabled.
-		If IsObjectInitialized(isRemote, _tblSysSecurity) = True Then
+		If IsObjectInitialized(wasInitialized, _tblSysSecurity) = True Then
 			_oSysSecurity.PromptUserToChangePassword()
 		End If
 	End Sub
 
 	Friend Shared Function SecurityReplicatorEmailAddress() As String
 		Dim result As String = ""
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 
-		If IsObjectInitialized(isRemote, _tblSysSecurity) = True Then
+		If IsObjectInitialized(wasInitialized, _tblSysSecurity) = True Then
 			result = _oSysSecurity.SecurityReplicatorEmailAddress()
 		End If
 
@@ -911,9 +911,9 @@ Partial Friend NotInheritable Class gBase
 	End Function
 
 	Friend Shared Sub SecurityLoginToDatabase(Optional showMessages As Boolean = False, Optional changeLogin As Boolean = False)
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 
-		If IsObjectInitialized(isRemote, _tblSysSecurity) = True Then
+		If IsObjectInitialized(wasInitialized, _tblSysSecurity) = True Then
 			' The login attempt runs whenever the security object initializes, even with security
 			' off. The enabled state is passed on for UserTryLoginToDatabase to act on.
 			Dim secEnabled As Boolean = SecurityEnabled()
@@ -941,8 +941,8 @@ Partial Friend NotInheritable Class gBase
 		Dim result As Boolean = True
 
 		If SecurityEnabled() Then
-			Dim isRemote As Boolean = False
-			If IsObjectInitialized(isRemote, _tblSysSecurity) = True Then
+			Dim wasInitialized As Boolean = False
+			If IsObjectInitialized(wasInitialized, _tblSysSecurity) = True Then
 				result = _oSysSecurity.UserCanEditSystemData(_tblSysLkups)
 			End If
 		End If
@@ -954,8 +954,8 @@ Partial Friend NotInheritable Class gBase
 		Dim result As Boolean = True
 
 		If SecurityEnabled() Then
-			Dim isRemote As Boolean = False
-			If IsObjectInitialized(isRemote, _tblSysSecurity) = True Then
+			Dim wasInitialized As Boolean = False
+			If IsObjectInitialized(wasInitialized, _tblSysSecurity) = True Then
 				result = _oSysSecurity.UserCanEditSystemData(_tblSysChartEx)
 			End If
 		End If
@@ -967,8 +967,8 @@ Partial Friend NotInheritable Class gBase
 		Dim result As Boolean = True
 
 		If SecurityEnabled() Then
-			Dim isRemote As Boolean = False
-			If IsObjectInitialized(isRemote, _tblSysSecurity) = True Then
+			Dim wasInitialized As Boolean = False
+			If IsObjectInitialized(wasInitialized, _tblSysSecurity) = True Then
 				result = _oSysSecurity.UserCanEditSystemData(_tblSysReports)
 			End If
 		End If
@@ -1007,9 +1007,9 @@ Partial Friend NotInheritable Class gBase
 	''' </summary>
 	Friend Shared Function AttachmentCheckForOpenFiles(Optional showMessage As Boolean = True, Optional altMessage As String = "", Optional removeFromListIfNotSaved As Boolean = False) As Boolean
 		Dim result As Boolean = False
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 
-		If IsObjectInitialized(isRemote, _tblSysAttach) = True Then
+		If IsObjectInitialized(wasInitialized, _tblSysAttach) = True Then
 			result = _oSysAttach.CheckForOpenAttachments(showMessage, altMessage, removeFromListIfNotSaved)
 		End If
 
@@ -1018,9 +1018,9 @@ Partial Friend NotInheritable Class gBase
 
 	Friend Shared Function AttachmentsPastedTextKey() As String
 		Dim result As String = ""
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 
-		If IsObjectInitialized(isRemote, _tblSysAttach) = True Then
+		If IsObjectInitialized(wasInitialized, _tblSysAttach) = True Then
 			' Returns the key held on the attachments object, or "" when it can't be initialized.
 			result = _oSysAttach._pastedTextAttachKey
 		End If
@@ -1030,9 +1030,9 @@ Partial Friend NotInheritable Class gBase
 
 	Friend Shared Function AttachmentKeyByDescription(fileDescription As String) As String
 		Dim result As String = ""
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 
-		If IsObjectInitialized(isRemote, _tblSysAttach) = True Then
+		If IsObjectInitialized(wasInitialized, _tblSysAttach) = True Then
 			' Quotes in the description are doubled before it goes into the File_Description
 			' filter, as in the navigator lookup.
 			fileDescription = fileDescription.Replace("'", "''")
@@ -1046,9 +1046,9 @@ Partial Friend NotInheritable Class gBase
 
 	Friend Shared Function AttachmentKeyByFilter(filterText As String) As String
 		Dim result As String = ""
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 
-		If IsObjectInitialized(isRemote, _tblSysAttach) = True Then
+		If IsObjectInitialized(wasInitialized, _tblSysAttach) = True Then
 			result = _oSysAttach.AttachmentKeyByFilter(filterText)
 		End If
 
@@ -1056,18 +1056,18 @@ Partial Friend NotInheritable Class gBase
 	End Function
 
 	Friend Shared Sub AttachmentsOpenByKey(attachKeyID As String)
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 
-		If IsObjectInitialized(isRemote, _tblSysAttach) = True Then
+		If IsObjectInitialized(wasInitialized, _tblSysAttach) = True Then
 			_oSysAttach.AttachmentsOpenByKey(attachKeyID)
 		End If
 	End Sub
 
 	Friend Shared Function AddEditAttachmentRow(ByRef attRow As DataRow, isNewRecord As Boolean) As Boolean
 		Dim result As Boolean = False
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 
-		If IsObjectInitialized(isRemote, _tblSysAttach) = True Then
+		If IsObjectInitialized(wasInitialized, _tblSysAttach) = True Then
 			result = _oSysAttach.AddEditAttachmentRow(attRow, isNewRecord)
 		End If
 
@@ -1075,9 +1075,9 @@ Partial Friend NotInheritable Class gBase
 	End Function
 
 	Friend Shared Sub EditFileAttachmentByKey(attachKeyID As String, openFile As Boolean, printFile As Boolean)
-		Dim isRemote As Boolean = False
+		Dim wasInitialized As Boolean = False
 
-		If IsObjectInitialized(isRemote, _tblSysAttach) = True Then
+		If IsObjectInitialized(wasInitialized, _tblSysAttach) = True Then
 			_oSysAttach.EditFileAttachmentByKey(attachKeyID, openFile, printFile)
 		End If
 	End Sub
