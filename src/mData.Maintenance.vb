@@ -29,21 +29,21 @@ Partial Module mData
                                 gBase.CloseAllAppObjects(False)
                                 Dim objWasOpen As Boolean = False
                                 Dim rebuilt As Boolean = True
-                                Dim indx As objTbl = Nothing
+                                Dim tblObj As objTbl = Nothing
                                 If (dbType = FileTypeSQLite) Then
                                     'Must Rename original table to Orphan and create new Table, then copy records from both
                                     'Create TMP table as new name and confirm validity
                                     Dim tblNameTMP As String = tblName & "_TMP"
                                     Dim isValid As Boolean = False
                                     rebuilt = False
-                                    indx = gBase.ReferenceToTableObject(objWasOpen, tblName)
+                                    tblObj = gBase.ReferenceToTableObject(objWasOpen, tblName)
                                     ' SQLite tables are rebuilt rather than altered. A _TMP table
                                     ' is built from the design's names, types and lengths. Only
                                     ' the design's fields are copied into it, so any column not in
                                     ' the design is left behind when the original is dropped.
-                                    If indx IsNot Nothing AndAlso gDataSQLite.ValidateTable(isValid, _currentConnString, tblNameTMP, indx._fldNames, indx._fldTypes, indx._fldLengths, True, False) Then
+                                    If tblObj IsNot Nothing AndAlso gDataSQLite.ValidateTable(isValid, _currentConnString, tblNameTMP, tblObj._fldNames, tblObj._fldTypes, tblObj._fldLengths, True, False) Then
                                         'copy records from original to TMP Table
-                                        Dim fldNames As String = indx._fldNames.Replace("|", ", ")
+                                        Dim fldNames As String = tblObj._fldNames.Replace("|", ", ")
                                         Dim cmd As String = "INSERT INTO " & tblNameTMP & " (" & fldNames & " ) SELECT " & fldNames & " FROM " & tblName
                                         Dim result As Integer = gData.ExecuteUpdateQuery(_currentConnString, cmd, False, False)
                                         ' Each step runs only if the step before it returned a
@@ -73,12 +73,12 @@ Partial Module mData
                                     End If
 
                                 Else
-                                    indx = gBase.ReferenceToTableObject(objWasOpen, tblName)
+                                    tblObj = gBase.ReferenceToTableObject(objWasOpen, tblName)
                                 End If
 
                                 ' A table is listed as updated when a table object reference
                                 ' was obtained and, for SQLite, the rebuild completed.
-                                If (indx Is Nothing = False) Then
+                                If (tblObj Is Nothing = False) Then
                                     If (rebuilt) Then
                                         msgUpdate &= tblName & "; "
                                     Else
