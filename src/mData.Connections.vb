@@ -13,7 +13,7 @@ Partial Module mData
     ''' </summary>
     Friend Function DatabaseNameFromConnStr(databaseConnStr As String) As String
         Dim ret As String = ""
-        Dim dbPath As String = ""
+        Dim dbType As String = ""
         Dim thisStr() As String = Nothing
         Dim svrName As String = ""
         Dim dbName As String = ""
@@ -21,7 +21,7 @@ Partial Module mData
 
         Try
             If databaseConnStr.Length > 0 Then
-                dbPath = DatabaseTypeFromConnectionString(databaseConnStr, False)
+                dbType = DatabaseTypeFromConnectionString(databaseConnStr, False)
                 ' Keys only match at the very start of a segment, ignoring case. A space after a
                 ' semicolon stops "DATA SOURCE" or "INITIAL CATALOG" from matching.
                 thisStr = databaseConnStr.Split(";"c)
@@ -38,13 +38,13 @@ Partial Module mData
 
                 ' Excel connection strings are plain file paths here (see CreateConnectionString),
                 ' so with no Data Source the whole string is the workbook path.
-                If dbPath = FileTypeExcel Then
+                If dbType = FileTypeExcel Then
                     If svrName.Length = 0 Then svrName = databaseConnStr
                 End If
 
                 ' Select Case on strings matches by value. If two FileType variables ever hold the
                 ' same text, the first Case listed wins.
-                Select Case dbPath
+                Select Case dbType
                     Case FileTypeSQL, FileTypeSQLEXP
                         If svrName.Length > 0 Then
                             If dbName.Length > 0 Then
@@ -98,14 +98,14 @@ Partial Module mData
                                            Optional validateConnection As Boolean = False,
                                            Optional showMessage As Boolean = False) As String
 
-        Dim dbPath As String = DatabaseTypeFromPath(databaseName, showMessage)
+        Dim dbType As String = DatabaseTypeFromPath(databaseName, showMessage)
         Dim ret As String = ""
         Dim ace As Boolean = False
 
         Try
-            If dbPath = FileTypeAccess Or dbPath = FileTypeExcel Then ace = IsAce12ProviderInstalled()
+            If dbType = FileTypeAccess Or dbType = FileTypeExcel Then ace = IsAce12ProviderInstalled()
 
-            Select Case dbPath
+            Select Case dbType
                 Case FileTypeSQL, FileTypeSQLEXP
                     Dim fileName As String = ""
                     SplitDBServerAndDatabaseName(databaseName, fileName)
@@ -167,11 +167,11 @@ Partial Module mData
     ''' string is an existing path, so for them it must be a bare path.
     ''' </summary>
     Friend Function ValidateConnectionString(connectionStr As String, Optional showMessage As Boolean = False) As Boolean
-        Dim dbPath As String = DatabaseTypeFromConnectionString(connectionStr, showMessage)
+        Dim dbType As String = DatabaseTypeFromConnectionString(connectionStr, showMessage)
         Dim ret As Boolean = False
 
         Try
-            Select Case dbPath
+            Select Case dbType
                 Case FileTypeSQL, FileTypeSQLEXP, FileTypeAccess
                     ret = gDataOLEDB.ValidateConnectionString(connectionStr)
 
@@ -303,7 +303,7 @@ Partial Module mData
         Dim svrName As String = ""
         Dim databaseName As String = ""
         Dim tmpName As String = ""
-        Dim dbPath As String = databaseType
+        Dim dbType As String = databaseType
         Dim userName As String = ""
         Dim pwd As String = ""
         Dim isWindowsAuth As Boolean = False
@@ -311,15 +311,15 @@ Partial Module mData
 
         Try
             If databaseType.Length = 0 Then
-                dbPath = PromptUserForDatabaseType(databaseType, False, isNewDatabase)
+                dbType = PromptUserForDatabaseType(databaseType, False, isNewDatabase)
             End If
 
-            If dbPath.Length > 0 Then
+            If dbType.Length > 0 Then
                 ' Cleared before each pick so credentials from a previous type never carry over.
                 _TMPExternalLoginName = ""
                 _TMPExternalLoginPwd = ""
 
-                Select Case dbPath
+                Select Case dbType
                     Case FileTypeSQLite
                         If isNewDatabase Then
                             databaseName = gDialogs.ShowSaveDialog("Save SQLite Database As...", _sqliteExt, "", "", True, "")
@@ -703,11 +703,11 @@ exitSub:
         Dim ret As String = ""
         Dim useSQLServer As Boolean = False
         Dim svrName As String = ""
-        Dim dbPath As String = ""
+        Dim dbType As String = ""
 
         Try
-            dbPath = DatabaseTypeFromPath(databaseName, False)
-            Select Case dbPath
+            dbType = DatabaseTypeFromPath(databaseName, False)
+            Select Case dbType
                 Case FileTypeAccess
                     connString = gDataAccess.ValidateDatabase(databaseName, gFiles.ResourceFolder, createDBIfNotExist, loginPwd)
                     ret = databaseName
