@@ -517,9 +517,9 @@ Partial Friend NotInheritable Class gBase
         Dim keysForUpdate As ArrayList = Nothing
         Dim sqlUpdates() As String = Nothing
         Dim linkFilter As String = ""
-        Dim kePath As String = CurrentConnectionString
-        Dim keyIdx As Integer = 0
-        Dim tableIdx As Integer = 0
+        Dim connString As String = CurrentConnectionString
+        Dim updatedCount As Integer = 0
+        Dim tableUpdatedCount As Integer = 0
         Dim linksRemoved As Integer = 0
 
         Try
@@ -592,15 +592,15 @@ Partial Friend NotInheritable Class gBase
                             End If
                         Next
                         'progress
-                        keyIdx = 0
+                        updatedCount = 0
                         linksRemoved = 0
                         gWait.ShowProgressBar("")
 
                         'delete orphan records
                         If orphanKeys.Count > 0 Then
                             Dim msg As String = orphanKeys.Count.ToString
-                            Dim mbrv As DialogResult = System.Windows.Forms.MessageBox.Show("There are " & msg & " CrossLink records with missing keys... either parent record may already been deleted. Do you want to delete these orphan records now?", "Delete Orphan Records?", System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Question)
-                            If mbrv = System.Windows.Forms.DialogResult.Yes Then
+                            Dim yn As DialogResult = System.Windows.Forms.MessageBox.Show("There are " & msg & " CrossLink records with missing keys... either parent record may already been deleted. Do you want to delete these orphan records now?", "Delete Orphan Records?", System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Question)
+                            If yn = System.Windows.Forms.DialogResult.Yes Then
                                 'put into array and batch
                                 ReDim sqlUpdates(orphanKeys.Count - 1)
                                 For idx As Integer = 0 To orphanKeys.Count - 1
@@ -611,7 +611,7 @@ Partial Friend NotInheritable Class gBase
                                 gWait.ShowProgressBar("Deleting Orphan records...")
                                 ' linksRemoved stays 0 when the user answers No, and the summary
                                 ' reports that.
-                                linksRemoved = gData.ExecuteUpdateQueryArray(kePath, sqlUpdates, False, False)
+                                linksRemoved = gData.ExecuteUpdateQueryArray(connString, sqlUpdates, False, False)
                                 sqlUpdates = Nothing
                                 hasBeenRun = True
                             End If
@@ -624,8 +624,8 @@ Partial Friend NotInheritable Class gBase
                             ' recount below then runs whether the delete was accepted or declined.
                             If orphanKeys.Count = 0 Then
                                 'do not do multiple MBRVs..only show this one if did not do orphan check
-                                Dim mbrv As DialogResult = System.Windows.Forms.MessageBox.Show("There are " & keysForUpdate.Count.ToString & " parent records that may or may not have accurate link counts.  Do you want to update them?", "Update Parent Records?", System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Question)
-                                If mbrv = System.Windows.Forms.DialogResult.No Then
+                                Dim yn As DialogResult = System.Windows.Forms.MessageBox.Show("There are " & keysForUpdate.Count.ToString & " parent records that may or may not have accurate link counts.  Do you want to update them?", "Update Parent Records?", System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Question)
+                                If yn = System.Windows.Forms.DialogResult.No Then
                                     ' Leaves without showing the summary box; the Finally block
                                     ' still clears the progress bar.
                                     Exit Try
@@ -676,9 +676,9 @@ Partial Friend NotInheritable Class gBase
                             gWait.ShowProgressBar("Updating Parent records...")
                             ' Its return value is reported below as the number of parent records
                             ' updated. It also replaces the True left by the delete step.
-                            keyIdx = gData.ExecuteUpdateQueryArray(kePath, sqlUpdates, False, False)
+                            updatedCount = gData.ExecuteUpdateQueryArray(connString, sqlUpdates, False, False)
                             sqlUpdates = Nothing
-                            hasBeenRun = keyIdx > 0
+                            hasBeenRun = updatedCount > 0
 
                             'update any parent fields that now need to be 0
                             If parentTables.Count > 0 Then
@@ -695,9 +695,9 @@ Partial Friend NotInheritable Class gBase
                                     End If
                                 Next
                                 gWait.ShowProgressBar("Updating Unlinked Parent records...")
-                                tableIdx = gData.ExecuteUpdateQueryArray(kePath, sqlUpdates, False, False)
-                                If tableIdx > 0 Then
-                                    keyIdx += tableIdx
+                                tableUpdatedCount = gData.ExecuteUpdateQueryArray(connString, sqlUpdates, False, False)
+                                If tableUpdatedCount > 0 Then
+                                    updatedCount += tableUpdatedCount
                                     hasBeenRun = True
                                 End If
                                 sqlUpdates = Nothing
@@ -717,13 +717,13 @@ Partial Friend NotInheritable Class gBase
                                 msgSuccess = FormatNumber(linksRemoved, 0) & " Links were removed"
                         End Select
 
-                        Select Case keyIdx
+                        Select Case updatedCount
                             Case 0
                                 'do nothing
                             Case 1
                                 msgSuccess &= "; One parent record was updated."
                             Case Else
-                                msgSuccess &= "; " & FormatNumber(keyIdx, 0) & " parent records were updated"
+                                msgSuccess &= "; " & FormatNumber(updatedCount, 0) & " parent records were updated"
                         End Select
                         msgSuccess &= "."
                         System.Windows.Forms.MessageBox.Show(msgSuccess, "Orphans Cleared", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
