@@ -292,7 +292,7 @@ Partial Friend NotInheritable Class gBase
 		Dim fc() As String = fldCtrls.Split("|")
 		Dim fv() As String = fldVisible.Split("|")
 		Dim rq() As String = fldRequired.Split("|")
-		Dim ft2() As String = fldButtons.Split("|")
+		Dim fb() As String = fldButtons.Split("|")
 		
 		Dim colorFields As Boolean = PrefShowFieldColors
 		Dim firstField As String = ""
@@ -536,7 +536,7 @@ Partial Friend NotInheritable Class gBase
 					' and "-ro" below turns editing off for rich text and text boxes only after
 					' the buttons are set.
 					Dim forceview As Boolean = isEditMode
-					If ft2(itm).Length > 0 Then
+					If fb(itm).Length > 0 Then
 						If fc(itm) = "lst-disp" Then
 							forceview = True
 						End If
@@ -574,8 +574,8 @@ Partial Friend NotInheritable Class gBase
 							' Outside edit mode, web fields keep buttons 2 to 5 enabled. These
 							' names are built from the control's Name, not fldName.
 							For b As Integer = 2 To 5
-								Dim btnNamew As String = "btnCustom" & ctrl.Name & "_" & b.ToString
-								fldCtrl.EnableButton("", True, btnNamew)
+								Dim webBtnName As String = "btnCustom" & ctrl.Name & "_" & b.ToString
+								fldCtrl.EnableButton("", True, webBtnName)
 							Next
 						End If
 					End If
@@ -633,7 +633,7 @@ Partial Friend NotInheritable Class gBase
 			fc = Nothing
 			fv = Nothing
 			rq = Nothing
-			ft2 = Nothing
+			fb = Nothing
 		End Try
 	End Sub
 End Class
