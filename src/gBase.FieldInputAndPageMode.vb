@@ -42,8 +42,7 @@ Partial Friend NotInheritable Class gBase
 									ElseIf TypeOf ctrls(0) Is ctrlImage Then
 										Dim pic As ctrlImage = CType(ctrls(0), ctrlImage)
 										If Not pic Is Nothing Then
-											Dim NoArgsNeededHere As Object = pic.ImageBinary
-											dRow(fldName) = NoArgsNeededHere
+											dRow(fldName) = pic.ImageBinary
 										End If
 										' Marker info is written in a second pass, after all
 										' fields are copied, so it is applied after the image
