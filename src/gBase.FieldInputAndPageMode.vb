@@ -135,8 +135,7 @@ Partial Friend NotInheritable Class gBase
 										dRow(fldName) = txt.RichTextData
 									ElseIf TypeOf ctrls(0) Is ctrlSimpleGrid Then
 										Dim txt As ctrlSimpleGrid = CType(ctrls(0), ctrlSimpleGrid)
-										Dim s2 As String = txt.ReadDataFromFieldControl
-										dRow(fldName) = s2
+										dRow(fldName) = txt.ReadDataFromFieldControl
 									ElseIf TypeOf ctrls(0) Is CheckBox Then
 										Dim chk As CheckBox = CType(ctrls(0), CheckBox)
 										If fldType = mData.FLDTYPE_VARCHAR Then
