@@ -687,8 +687,8 @@ Partial Friend NotInheritable Class gBase
                                    ByVal currentFilter As String, ByVal currentSortOrder As String)
         Dim dlgPrt As New dlgPrint
         Dim args As Object() = Nothing
-        ' These defaults are used when the reply sets no margins or orientation, e.g. for 100 and
-        ' 140.
+        ' These defaults are used when the reply sets no margins or orientation, e.g. for PRINT_REPORTS and
+        ' PRINT_CHART.
         Dim strCurrMargins As String = "50|50|50|50"
         Dim intCurrOrientation As Integer = 0
         Try
@@ -698,9 +698,9 @@ Partial Friend NotInheritable Class gBase
             'it may call this proc itself a couple of times
             Dim intReply As Integer = dlgPrt.ShowPrintOptions(dRow, args, tableName, fldNames, fldTypes, fldFmts, labelTemplate)
             Select Case intReply
-                ' 100: args(0) is the report list, args(1) the linked report list, args(2) export
+                ' PRINT_REPORTS: args(0) is the report list, args(1) the linked report list, args(2) export
                 ' to Excel, args(3) export all.
-                Case 100
+                Case PRINT_REPORTS
                     'need to get reports to use here
                     If args IsNot Nothing Then
                         Dim arRptList As New ArrayList
@@ -713,19 +713,19 @@ Partial Friend NotInheritable Class gBase
                         blnExportAll = CBool(args(3))
                         RunReports(arRptList, arRptLinkList, dRow(_keyFld).ToString, tableName, blnExportToExcel, False, "", blnExportAll, True)
                     End If
-                Case 140 'table design report
+                Case PRINT_CHART 'table design report
                     If args IsNot Nothing Then
                         Dim strReportTitle As String = args(0).ToString
                         RunPrintOption(tableName, dRow(_keyFld).ToString, intReply, strCurrMargins, intCurrOrientation, strReportTitle)
                     End If
-                Case 150
+                Case PRINT_CALENDAR
                     If args IsNot Nothing Then
                         strCurrMargins = args(0).ToString
                         intCurrOrientation = CInt(args(1))
                         Dim strHeader As String = args(2).ToString
                         RunPrintOption(tableName, dRow(_keyFld).ToString, intReply, strCurrMargins, intCurrOrientation, strHeader)
                     End If
-                Case 160
+                Case PRINT_LABELS
                     'new process for labels, 11/29/2023
                     'accepts select statement (custom or filter/sort)
                     'allows label style(s) to import / existing
@@ -770,14 +770,14 @@ Partial Friend NotInheritable Class gBase
                                          startAtPosition, columnPosition, loadFromPrevious, fldNames, fldTypes, False)
                         dt = Nothing
                     End If
-                Case 180, 182
+                Case PRINT_TEXTREPORT_RECORD, PRINT_TEXTREPORT_All
                     'should print the record with all fields, and if printerDesign on, show fmt in some big text box
                     If args IsNot Nothing Then
                         strCurrMargins = args(0).ToString
                         intCurrOrientation = CInt(args(1))
                         RunPrintOption(tableName, dRow(_keyFld).ToString, intReply, strCurrMargins, intCurrOrientation, "")
                     End If
-                Case 190
+                Case PRINT_DOCUMENT
                     '06/04/2022, removed this report
             End Select
         Catch ex As Exception
@@ -802,10 +802,10 @@ Partial Friend NotInheritable Class gBase
         Try
             'see if navigation property, if so use separate print method
             Select Case printOption
-                Case 150, 180, 182
+                Case PRINT_CALENDAR, PRINT_TEXTREPORT_RECORD, PRINT_TEXTREPORT_All
                     'not needed for these reports
                     blnRecordsHaveNavProperty = False
-                Case 140
+                Case PRINT_CHART
                     'use to show a chart
                     If optionInfo.Length > 0 Then
                         ShowChartDesigner(optionInfo, True)
@@ -819,9 +819,9 @@ Partial Friend NotInheritable Class gBase
             ' With no fields from the design info, nothing is printed.
             If strFields.Length > 0 Then
                 Select Case printOption
-                    Case 100
+                    Case PRINT_REPORTS
 
-                    Case 150
+                    Case PRINT_CALENDAR
                         If optionInfo.Length > 0 Then
                             Dim arInfo As String() = optionInfo.Split("#")
                             ' optionInfo must hold exactly seven "#"-separated parts: title,
@@ -858,7 +858,7 @@ Partial Friend NotInheritable Class gBase
                             End If
                             arInfo = Nothing
                         End If
-                    Case 180, 182
+                    Case PRINT_TEXTREPORT_RECORD, PRINT_TEXTREPORT_All
                         'use standard text report (new, 12/14/2023)
                         If printOption = PRINT_TEXTREPORT_RECORD Then
                             strFilter = FLD_KEYID & " = '" & currentKeyID.Replace("'", "''") & "'"
@@ -873,7 +873,7 @@ Partial Friend NotInheritable Class gBase
                         If dt IsNot Nothing Then
                             PrintSimpleTextReport(dt, tableName, "", strFields, strFieldWidths, strFieldFmts, strTitle, printMargins, pgOrientation)
                         End If
-                    Case 190
+                    Case PRINT_DOCUMENT
 
                 End Select
             End If
