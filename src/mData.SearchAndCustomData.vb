@@ -581,7 +581,7 @@ Partial Module mData
     Private Function CustomDataMergeRows(ByRef dataTbl As DataTable, fldNames As String, numRows As Integer) As Boolean
         Dim successful As Boolean = False
         Dim fldTypes As List(Of String) = Nothing
-        Dim aNameB As String = ""
+        Dim fldToCopy As String = ""
         Dim thisType As String = ""
         Dim fldNamesArr2() As String = Nothing
         Dim I As Integer = 0
@@ -599,8 +599,8 @@ Partial Module mData
                 For I = 0 To fldNamesArr2.GetUpperBound(0)
                     Dim fldPresent As Boolean = False
                     For J = 0 To dataTbl.Columns.Count - 1
-                        Dim aNameA As String = dataTbl.Columns(J).ColumnName
-                        If aNameA.ToLower = fldNamesArr2(I).ToLower Then
+                        Dim colName As String = dataTbl.Columns(J).ColumnName
+                        If colName.ToLower = fldNamesArr2(I).ToLower Then
                             fldPresent = True
                             Exit For
                         End If
@@ -613,17 +613,17 @@ Partial Module mData
 
                     'copy this table for the additional fields
                     For I = 0 To dataTbl.Columns.Count - 1
-                        aNameB = dataTbl.Columns(I).ColumnName
+                        fldToCopy = dataTbl.Columns(I).ColumnName
                         ' The presence check above ignores case, but this match is exact. A listed
                         ' name must use the column's own case to get copies.
-                        If fldNamesArr2.Contains(aNameB) Then
+                        If fldNamesArr2.Contains(fldToCopy) Then
                             'name and type
-                            aNameB = dataTbl.Columns(I).ColumnName
+                            fldToCopy = dataTbl.Columns(I).ColumnName
                             thisType = dataTbl.Columns(I).DataType.ToString
                             thisType = TranslateSystemTypeToCustom(thisType, False)
                             'make the copy, but leave the FIRST column only as baseline
                             For J = 2 To numRows
-                                If Not AppendNewFieldToTable(dataTbl, aNameB & "_" & J.ToString, thisType, False) Then
+                                If Not AppendNewFieldToTable(dataTbl, fldToCopy & "_" & J.ToString, thisType, False) Then
                                     Exit Try
                                 End If
                             Next
@@ -645,11 +645,11 @@ Partial Module mData
                                         If (I + J) < dataTbl.Rows.Count Then
                                             For K = 0 To fldNamesArr2.Count - 1
                                                 If fldNamesArr2(K).Length = 0 Then Continue For
-                                                Dim aNameC As String = fldNamesArr2(K) & "_" & (J + 1).ToString
+                                                Dim copyColName As String = fldNamesArr2(K) & "_" & (J + 1).ToString
                                                 ' The value from row I+J goes into the column with
                                                 ' suffix J+1. The second row of a group fills name_2
                                                 ' and the third fills name_3.
-                                                .Item(aNameC) = dataTbl.Rows(I + J).Item(fldNamesArr2(K))
+                                                .Item(copyColName) = dataTbl.Rows(I + J).Item(fldNamesArr2(K))
                                             Next
                                         End If
                                     Next
