@@ -11,7 +11,7 @@ Partial Module mData
     Friend Function UpdateTableFromLookupSource(ByVal tblToUpdate As String) As Integer
 
         Dim recsUpdated As Integer = 0
-        Dim returnObject As Boolean = False
+        Dim wasInitialized As Boolean = False
         Dim tObj As objTbl = Nothing
         Dim dt As DataTable = Nothing
         Dim srcTbl As String = ""
@@ -84,7 +84,7 @@ Partial Module mData
                                 srcNames.Add(iFields(p, 1).ToString)
                             Next
 
-                            tObj = gBase.ReferenceToTableObject(returnObject, tblToUpdate)
+                            tObj = gBase.ReferenceToTableObject(wasInitialized, tblToUpdate)
                             If tObj IsNot Nothing Then
 
                                 'set the DataObject as depicted...
@@ -349,7 +349,7 @@ Partial Module mData
                 tObj._isImporting = False
                 tObj._isBatchEditing = False
                 tObj._checkDuplicates = True
-                If Not returnObject Then gBase.CloseAppObject(tblToUpdate)
+                If Not wasInitialized Then gBase.CloseAppObject(tblToUpdate)
             End If
         End Try
 
