@@ -744,7 +744,7 @@ GetOut:
             tableExists = gDataSQLite.ValidateTable(fldsUpdated, databaseConnStr, tableName, fieldNames, fieldTypes, fieldLengths, shouldAddTable, removeUnusedFields)
 
 
-          Case "System Resource File"     ' BDF source
+          Case FileTypeBDF
             ' DESTINATION: Table is stored in Source-Code
             tableExists = gDataBDF.BDFValidateTable(databaseConnStr, tableName, fieldNames, fieldTypes, shouldAddTable)
 
@@ -826,7 +826,7 @@ GetOut:
             ' DESTINATION: SQLite
             exists = gDataSQLite.TableExists(databaseConnStr, tableName)
 
-          Case "System Resource File"     ' BDF source
+          Case FileTypeBDF
             ' DESTINATION: File is not stored in SQL or Access databases as a table, but resides in programming
             exists = gDataBDF.BDFTableExists(databaseConnStr, tableName)
 
@@ -888,7 +888,7 @@ GetOut:
               End If
             End If
 
-          Case "System Resource File"     ' BDF source
+          Case FileTypeBDF
             ' DESTINATION: File is not stored in SQL or Access databases as a table, but resides in programming
             tableList = gDataBDF.BDFReadTableNames(databaseConnStr)
 
@@ -999,7 +999,7 @@ GetOut:
               retObj = Nothing
             End If
 
-          Case "System Resource File"     ' BDF source
+          Case FileTypeBDF
             retObj = gDataBDF.BDFReadFieldNames(databaseConnStr, tableName)
 
           Case FileTypeCSV, FileTypeTXT
