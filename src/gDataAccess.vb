@@ -213,7 +213,7 @@ Friend NotInheritable Class gDataAccess
         Dim aFieldNames() As String = fieldNames.Split("|")
         Dim aFieldTypes() As String = fieldTypes.Split("|")
         Dim aFieldLengths() As String = Nothing
-        Dim bPrimaryKeyAdded As Boolean = False
+        Dim bTableCreated As Boolean = False
         Dim fldLen As Integer = 0
         Dim responseMessage As String = ""
         Dim records As Integer = 0
@@ -277,7 +277,7 @@ Friend NotInheritable Class gDataAccess
 
                     sqlCommand = (sqlCommand & aFieldCommands).Trim.TrimEnd(",") & ");"
                     records = gDataOLEDB.ExecuteSchemaUpdateQuery(connectionString, sqlCommand, True)
-                    bPrimaryKeyAdded = True
+                    bTableCreated = True
                     ' A newly created table holds exactly the listed columns, so the
                     ' missing-column and drop steps are skipped.
                     removeUnusedFields = False
@@ -285,7 +285,7 @@ Friend NotInheritable Class gDataAccess
             End If
             'lets validate the fields
             Dim dt As DataTable = Nothing
-            If Not bPrimaryKeyAdded Then
+            If Not bTableCreated Then
                 'if we just added the primary key, then no need to check further
                 dt = ReadDataTable(connectionString, tableName, "SELECT TOP 1 * FROM " & tableName, False)
                 For index = 0 To aFieldNames.GetUpperBound(0)
@@ -303,7 +303,7 @@ Friend NotInheritable Class gDataAccess
                         fldTyp = FieldCommandTextForAccess(aFieldTypes(index), CInt(aFieldLengths(index)))
                         sqlCommand = "ALTER TABLE " & tableName & " ADD " & aFieldNames(index) & " " & fldTyp & ";"
                         records = gDataOLEDB.ExecuteSchemaUpdateQuery(connectionString, sqlCommand, True)
-                        If Not bPrimaryKeyAdded Then
+                        If Not bTableCreated Then
                             Dim i As Integer = 0
                             ' The new column is filled in 16 passes, one per leading hex character
                             ' of KeyID (0-9, A-F). This relies on a KeyID column whose values
@@ -355,21 +355,21 @@ Friend NotInheritable Class gDataAccess
 
             'lets remove unecessary fields from data table
             If removeUnusedFields And dt IsNot Nothing Then
-                Dim fieldNamesLCase As String = ""
+                Dim colName As String = ""
                 For indexInner = 0 To dt.Columns.Count - 1
-                    fieldNamesLCase = dt.Columns(indexInner).ColumnName
-                    If fieldNamesLCase.Length > 0 Then
-                        Dim bOKToRemove As Boolean = False
+                    colName = dt.Columns(indexInner).ColumnName
+                    If colName.Length > 0 Then
+                        Dim bFieldListed As Boolean = False
                         For index = 0 To aFieldNames.GetUpperBound(0)
-                            If fieldNamesLCase.ToLower = aFieldNames(index).ToLower Then
-                                ' bOKToRemove is set True when the column is listed, which keeps
+                            If colName.ToLower = aFieldNames(index).ToLower Then
+                                ' bFieldListed is set True when the column is listed, which keeps
                                 ' it.
-                                bOKToRemove = True
+                                bFieldListed = True
                                 Exit For
                             End If
                         Next
-                        If Not bOKToRemove Then
-                            sqlCommand = "ALTER TABLE " & tableName & " DROP COLUMN " & fieldNamesLCase & ";"
+                        If Not bFieldListed Then
+                            sqlCommand = "ALTER TABLE " & tableName & " DROP COLUMN " & colName & ";"
                             records = gDataOLEDB.ExecuteSchemaUpdateQuery(connectionString, sqlCommand, True)
                         End If
                     End If
@@ -433,7 +433,7 @@ Friend NotInheritable Class gDataAccess
     ''' This retry counter is shared by every call and every table. It is reset only when a retry
     ''' succeeds, so after five failed retries later calls stop retrying.
     ''' </summary>
-    Private Shared i As Integer
+    Private Shared readFieldRetries As Integer
     Friend Shared Function ReadFieldNames(ByRef fieldAry(,) As Object, ByVal tableName As String, ByVal connString As String, Optional ByVal showMessages As Boolean = False, Optional includeFieldLengths As Boolean = True) As Boolean
         Dim bOK As Boolean = False
         ' Any ".xls" in the connection string, including .xlsx, selects the Excel sheet-name
@@ -481,8 +481,8 @@ Friend NotInheritable Class gDataAccess
                             fieldAry(aryIndex, 0) = tableName
                             fieldAry(aryIndex, 1) = thisFieldName
 
-                            Dim fld As String = col.DataType.ToString
-                            fieldAry(aryIndex, 2) = mData.TranslateSystemTypeToCustom(fld, False)
+                            Dim sysType As String = col.DataType.ToString
+                            fieldAry(aryIndex, 2) = mData.TranslateSystemTypeToCustom(sysType, False)
 
                             ' VARCHAR columns default to 255 unless measured. MAX(LEN()) gives the
                             ' longest stored value, so an empty or all-null column keeps 255.
@@ -491,19 +491,19 @@ Friend NotInheritable Class gDataAccess
                             Select Case fieldAry(aryIndex, 2)
                                 Case mData.FLDTYPE_VARCHAR
                                     If includeFieldLengths Then
-                                        Dim tbl1 As DataTable = gData.ReadDataTable(connString, "SELECT MAX(LEN(" & thisFieldName & ")) As Cnt FROM " & tableName, "", tableName, "", "", "", "", "", 0, False)
-                                        If tbl1 IsNot Nothing Then
-                                            If tbl1.Rows(0).Item("Cnt") IsNot System.DBNull.Value Then
-                                                fldLength = CInt(tbl1.Rows(0).Item("Cnt"))
+                                        Dim maxLenTbl As DataTable = gData.ReadDataTable(connString, "SELECT MAX(LEN(" & thisFieldName & ")) As Cnt FROM " & tableName, "", tableName, "", "", "", "", "", 0, False)
+                                        If maxLenTbl IsNot Nothing Then
+                                            If maxLenTbl.Rows(0).Item("Cnt") IsNot System.DBNull.Value Then
+                                                fldLength = CInt(maxLenTbl.Rows(0).Item("Cnt"))
                                             End If
                                         End If
-                                        tbl1 = Nothing
+                                        maxLenTbl = Nothing
                                     End If
                                 Case Else
                                     fldLength = 0
                             End Select
                             fieldAry(aryIndex, 3) = fldLength
-                            fieldAry(aryIndex, 4) = mData.TranslateCustomTypeToSystem(fld, True)
+                            fieldAry(aryIndex, 4) = mData.TranslateCustomTypeToSystem(sysType, True)
 
                             Dim allowsNulls As String = ""
                             If col.AllowDBNull = False Then allowsNulls = "x"
@@ -519,17 +519,17 @@ Friend NotInheritable Class gDataAccess
                 tblAry.Clear()
             End If
         Catch ex As Exception
-            If i < 5 Then
-                i += 1
-                Dim msg As String = "ReadFieldNames:" & vbNewLine & "Unable to connect to: TBL: " & tableName & "; (TRY#: " & i.ToString & ")"
+            If readFieldRetries < 5 Then
+                readFieldRetries += 1
+                Dim msg As String = "ReadFieldNames:" & vbNewLine & "Unable to connect to: TBL: " & tableName & "; (TRY#: " & readFieldRetries.ToString & ")"
                 mData.WriteToLog(ex, False, msg)
                 ' A retry always measures field lengths, whatever includeFieldLengths was on the
                 ' first call.
                 bOK = ReadFieldNames(fieldAry, tableName, connString, showMessages, True)
-                If bOK Then i = 0
+                If bOK Then readFieldRetries = 0
             Else
                 bOK = False
-                Dim msg As String = "ReadFieldNames:" & vbNewLine & "Unable to connect to: TBL: " & tableName & "; (TRY#: " & i.ToString & ")"
+                Dim msg As String = "ReadFieldNames:" & vbNewLine & "Unable to connect to: TBL: " & tableName & "; (TRY#: " & readFieldRetries.ToString & ")"
                 mData.WriteToLog(ex, False, msg)
             End If
         Finally
