@@ -548,13 +548,13 @@ GetOut:
     ' STEP 1: Based on the database connstr, write data appropriately
     Dim iRecsAffected As Integer = 0
     Dim incomingType As String = DatabaseTypeFromConnectionString(databaseConn, showMessage)
-    Dim JetFormat As Boolean = False
+    Dim isSQL As Boolean = False
 
     Try
       Select Case incomingType
         Case FileTypeSQL, FileTypeSQLEXP, FileTypeAccess
           ' DESTINATION: SQL SERVER
-          JetFormat = (incomingType <> FileTypeAccess)
+          isSQL = (incomingType <> FileTypeAccess)
           Dim wr As String = ""
           ' A new record gets an empty where clause. An update matches on the key field, with
           ' single quotes in the key value doubled.
@@ -563,7 +563,7 @@ GetOut:
           Dim updateQry As String = gDataOLEDB.CreateUpdateQuery(wr, tableName, fldNames, isNewRecord)
 
           If updateQry.Length > 0 Then
-            iRecsAffected = gDataOLEDB.SaveDataRow(dRow, databaseConn, updateQry, fldNames, fldTypes, JetFormat, isNewRecord, showMessage)
+            iRecsAffected = gDataOLEDB.SaveDataRow(dRow, databaseConn, updateQry, fldNames, fldTypes, isSQL, isNewRecord, showMessage)
           End If
 
         Case FileTypeSQLite
@@ -604,19 +604,19 @@ GetOut:
     ' STEP 1: Based on the database connstr, write data appropriately
     Dim iRecsAffected As Integer = 0
     Dim incomingType As String = DatabaseTypeFromConnectionString(databaseConn, showMessage)
-    Dim JetFormat As Boolean = False
+    Dim isSQL As Boolean = False
 
     Try
       Select Case incomingType
         Case FileTypeSQL, FileTypeSQLEXP, FileTypeAccess
           ' DESTINATION: SQL SERVER
-          JetFormat = (incomingType <> FileTypeAccess)
+          isSQL = (incomingType <> FileTypeAccess)
           ' The where clause is empty here. Each row's key is handled by the provider's
           ' SaveDataTable, which also receives keyFldName and navFldName.
           Dim dataQry As String = gDataOLEDB.CreateUpdateQuery("", tableName, fldNames, isNewRecord)
 
           If dataQry.Length > 0 Then
-            iRecsAffected = gDataOLEDB.SaveDataTable(thisTbl, databaseConn, dataQry, tableName, fldNames, fldTypes, JetFormat, isNewRecord, showMessage, keyFldName, navFldName)
+            iRecsAffected = gDataOLEDB.SaveDataTable(thisTbl, databaseConn, dataQry, tableName, fldNames, fldTypes, isSQL, isNewRecord, showMessage, keyFldName, navFldName)
           End If
 
         Case FileTypeSQLite
@@ -656,7 +656,7 @@ GetOut:
       Select Case incomingType
         Case FileTypeSQL, FileTypeSQLEXP, FileTypeAccess
           ' DESTINATION: SQL SERVER
-          Dim JetFormat As Boolean = (incomingType <> FileTypeAccess)
+          Dim isSQL As Boolean = (incomingType <> FileTypeAccess)
           ' The table name is added as given, so a name that needs brackets must be passed already
           ' bracketed.
           Dim updateQry As String = "DELETE FROM " & tableName
@@ -674,7 +674,7 @@ GetOut:
             End If
           End If
 
-          iRecsAffected = gDataOLEDB.ExecuteUpdateQuery(databaseConn, updateQry, JetFormat, testQueryOnly, showMessage)
+          iRecsAffected = gDataOLEDB.ExecuteUpdateQuery(databaseConn, updateQry, isSQL, testQueryOnly, showMessage)
 
         Case FileTypeSQLite
           Dim updateQry As String = "DELETE FROM " & tableName
@@ -1098,8 +1098,8 @@ GetOut:
       Select Case databaseType
         Case FileTypeAccess, FileTypeSQL, FileTypeSQLEXP
           ' DESTINATION: ACCESS and SQL server
-          Dim JetFormat As Boolean = (databaseType <> FileTypeAccess)
-          recsAffected = gDataOLEDB.ExecuteUpdateQuery(connString, updateQry, JetFormat, testQueryOnly, showMessage)
+          Dim isSQL As Boolean = (databaseType <> FileTypeAccess)
+          recsAffected = gDataOLEDB.ExecuteUpdateQuery(connString, updateQry, isSQL, testQueryOnly, showMessage)
 
         Case FileTypeSQLite
           recsAffected = gDataSQLite.ExecuteUpdateQuery(connString, updateQry, testQueryOnly, showMessage)
@@ -1124,15 +1124,15 @@ GetOut:
 
               ' ' DELETE FROM tblname WHERE KeyID = 'xxxxxxxxxxxxxx'
               Dim whereNdx As Integer = updateQry.IndexOf(" WHERE ")
-              Dim wherepos As String = updateQry.Substring(whereNdx)
-              wherepos = wherepos.Replace("WHERE", "").Trim
+              Dim whereText As String = updateQry.Substring(whereNdx)
+              whereText = whereText.Replace("WHERE", "").Trim
 
               'KeyID = 'xxxxxxxxxxxxxx''
               Dim keyValue As String = ""
               ' This match is exact and case-sensitive. "KeyID", single spaces around "=" and a
               ' single quote are required, or the text is handled as a general where clause.
-              If wherepos.StartsWith("KeyID = '") Then
-                keyValue = wherepos.Replace("KeyID = '", "")
+              If whereText.StartsWith("KeyID = '") Then
+                keyValue = whereText.Replace("KeyID = '", "")
                 keyValue = keyValue.Replace("'", "").Trim
 
                 ' Only a quoted 32-character value is treated as a key delete, and then the where
@@ -1140,13 +1140,13 @@ GetOut:
                 ' through unchanged. For example, "KeyID = '" plus 32 characters plus "'" deletes
                 ' by key.
                 If (keyValue.Length = 32) Then
-                  wherepos = ""
+                  whereText = ""
                 Else
                   keyValue = ""
                 End If
               End If
 
-              If gDataBDF.BDFDeleteByQueryOrKey(connString, tbl, wherepos, keyValue, False) Then
+              If gDataBDF.BDFDeleteByQueryOrKey(connString, tbl, whereText, keyValue, False) Then
                 recsAffected = 1
               End If
             End If
@@ -1176,8 +1176,8 @@ GetOut:
       Select Case databaseType
         Case FileTypeAccess, FileTypeSQL, FileTypeSQLEXP
           ' DESTINATION: ACCESS and SQL server
-          Dim JetFormat As Boolean = (databaseType <> FileTypeAccess)
-          recsAffected = gDataOLEDB.ExecuteUpdateQueryArray(connString, queryAry, JetFormat, testQueryOnly, showMessage)
+          Dim isSQL As Boolean = (databaseType <> FileTypeAccess)
+          recsAffected = gDataOLEDB.ExecuteUpdateQueryArray(connString, queryAry, isSQL, testQueryOnly, showMessage)
 
         Case FileTypeSQLite
           recsAffected = gDataSQLite.ExecuteUpdateQueryArray(connString, queryAry, testQueryOnly, showMessage)
@@ -1193,9 +1193,9 @@ GetOut:
               ' Each BDF statement goes back through ExecuteUpdateQuery with testQueryOnly False,
               ' whatever value the caller passed in. Only positive results are added, so the total
               ' is the count of statements that succeeded.
-              Dim recID As Integer = ExecuteUpdateQuery(connString, Query, False, showMessage)
-              If recID > 0 Then
-                iRecs += recID
+              Dim stmtRecs As Integer = ExecuteUpdateQuery(connString, Query, False, showMessage)
+              If stmtRecs > 0 Then
+                iRecs += stmtRecs
               End If
             End If
           Next
@@ -1280,9 +1280,9 @@ GetOut:
     ' NOTE: This loads a new database if not present at default target path; otherwise, it loads a new table and data into existing database
     Dim dbConn As String = ""
     Dim iRecs As Integer = 0
-    ' AddTableFlag True means existing KeyIDs are read and matching rows updated. appendRecs True
+    ' checkExistingKeys True means existing KeyIDs are read and matching rows updated. appendRecs True
     ' means each row gets a new KeyID before it is inserted.
-    Dim AddTableFlag As Boolean = True
+    Dim checkExistingKeys As Boolean = True
     Dim appendRecs As Boolean = False
     Dim replaceOpt As String = ""
 
@@ -1307,7 +1307,7 @@ GetOut:
             replaceOpt = overrideReplaceOption
             ' "update" keeps the key check on and "add" turns on new keys. Any other value turns
             ' both off, and only "replace" drops the table below.
-            AddTableFlag = (replaceOpt = "update")
+            checkExistingKeys = (replaceOpt = "update")
             appendRecs = (replaceOpt = "add")
 
           Else
@@ -1332,7 +1332,7 @@ GetOut:
               ' records based on the unique key" gives "update", "Add all records..." gives "add"
               ' and "Replace all records..." gives "replace".
               replaceOpt = userOption.Substring(0, userOption.IndexOf(" ")).Trim.ToLower
-              AddTableFlag = (replaceOpt = "update")
+              checkExistingKeys = (replaceOpt = "update")
               appendRecs = (replaceOpt = "add")
 
             Else
@@ -1344,7 +1344,7 @@ GetOut:
         End If
       Else
         ' create new Access database for backup data and reset conn string
-        AddTableFlag = False
+        checkExistingKeys = False
 
         ' A new database has no rows to match, so the key check is turned off and every row is
         ' inserted.
@@ -1366,7 +1366,7 @@ GetOut:
           ' row is inserted into the table ValidateTable builds again.
           If iRet >= 0 Then
             ' automatically assumed empty
-            AddTableFlag = False
+            checkExistingKeys = False
           End If
         End If
 
@@ -1382,14 +1382,14 @@ GetOut:
         ' ValidateTable is called with shouldAddTable True before any row is saved.
         If gDataAccess.ValidateTable(dbConn, tableName, fieldNames, fieldTypes, fieldLengths, True, False) Then
           ' Step 3: Add records
-          Dim recAry As DataTable = Nothing
+          Dim existingKeyTbl As DataTable = Nothing
 
           ' read the keys already present in the table
-          If AddTableFlag Then
+          If checkExistingKeys Then
             ' Existing keys are read only when the incoming table has a KeyID column. Otherwise
             ' every row is inserted.
             If thisTbl.Columns.Contains("KeyID") Then
-              recAry = gDataAccess.ReadDataTable(dbConn, tableName, "SELECT KeyID FROM " & tableName, False)
+              existingKeyTbl = gDataAccess.ReadDataTable(dbConn, tableName, "SELECT KeyID FROM " & tableName, False)
             End If
           Else
             ' don't care what's in the table; add it with a new keyID
@@ -1399,28 +1399,28 @@ GetOut:
             End If
           End If
 
-          Dim GoAheadFlag As Boolean = True
+          Dim isNewRow As Boolean = True
           Dim iRowCnt As String = thisTbl.Rows.Count.ToString
 
           For iRow As Integer = 0 To thisTbl.Rows.Count - 1
             ' increment progress bar
             ShowProgressBar("Exporting " & (iRow + 1).ToString & "... of " & iRowCnt & "...")
 
-            ' if recAry is present then confirm records don't exist by querying it
-            GoAheadFlag = True
+            ' if existingKeyTbl is present then confirm records don't exist by querying it
+            isNewRow = True
 
             ' Step 4: Request code to add records until last one completed
-            If AddTableFlag Then
-              ' if recAry contains record KeyID then don't process this record
-              If recAry IsNot Nothing Then
-                ' Rows whose KeyID is already in the destination get GoAheadFlag False, and
+            If checkExistingKeys Then
+              ' if existingKeyTbl contains record KeyID then don't process this record
+              If existingKeyTbl IsNot Nothing Then
+                ' Rows whose KeyID is already in the destination get isNewRow False, and
                 ' SaveDataRow then updates them by key instead of inserting them. Single quotes in
                 ' the key are doubled so the Select expression stays valid.
-                Dim drAry() As DataRow = recAry.Select("KeyID = '" & thisTbl.Rows(iRow)("KeyID").ToString.Replace("'", "''") & "'")
+                Dim drAry() As DataRow = existingKeyTbl.Select("KeyID = '" & thisTbl.Rows(iRow)("KeyID").ToString.Replace("'", "''") & "'")
                 If drAry IsNot Nothing Then
                   If drAry.Length > 0 Then
                     ' record is already in the destination table, based on the key field, so DO NOT ADD to the destination table
-                    GoAheadFlag = False
+                    isNewRow = False
                   End If
                 End If
                 ' clear object
@@ -1435,13 +1435,13 @@ GetOut:
             End If
 
             ' Step 5:  Save this row (insert when new, otherwise update by key)
-            iTrack = SaveDataRow(thisTbl.Rows(iRow), dbConn, tableName, fieldNames, fieldTypes, GoAheadFlag, False)
+            iTrack = SaveDataRow(thisTbl.Rows(iRow), dbConn, tableName, fieldNames, fieldTypes, isNewRow, False)
             ' Only positive results are counted, so failures (-1, -2) never lower the total.
             If iTrack > 0 Then iRecs += 1
           Next
 
           ' clear object
-          recAry = Nothing
+          existingKeyTbl = Nothing
 
         End If
       End If
