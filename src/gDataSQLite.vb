@@ -1233,11 +1233,11 @@ Friend NotInheritable Class gDataSQLite
     ''' </summary>
     ''' <param name="connString"></param>
     ''' <param name="updateQry"></param>
-    ''' <returns>**Always returns SUCCESS (ertqny = 0) ** in order to bypass/ignore field delete errors...</returns>
+    ''' <returns>**Always returns SUCCESS (rowsAffected = 0) ** in order to bypass/ignore field delete errors...</returns>
     Friend Shared Function ExecuteSchemaUpdateQuery(ByVal connString As String, ByVal updateQry As String, Optional ByVal showMessage As Boolean = True) As Integer
 
         'Returns the number of rows affected.  -1 if none.
-        Dim ertqny As Integer = 0
+        Dim rowsAffected As Integer = 0
         ' Runs one statement on its own connection, with no transaction.
         Dim SQLCon As New SQLiteConnection(connString)
         Dim SQLCmd As New SQLiteCommand(updateQry, SQLCon)
@@ -1245,15 +1245,15 @@ Friend NotInheritable Class gDataSQLite
         Try
             SQLCon.Open()
             If SQLCon IsNot Nothing Then
-                ertqny = SQLCmd.ExecuteNonQuery
+                rowsAffected = SQLCmd.ExecuteNonQuery
                 ' A -1 result is reported as 0 when the string carries Version=3, which
                 ' CreateConnectionString adds to every string built from a path. A thrown error
                 ' still gives -1.
-                If ertqny = -1 And connString.ToUpper.Contains("VERSION=3") Then ertqny = 0  'assume version 3 accepts the drop statements...
+                If rowsAffected = -1 And connString.ToUpper.Contains("VERSION=3") Then rowsAffected = 0  'assume version 3 accepts the drop statements...
             End If
 
         Catch ex As Exception
-            ertqny = -1
+            rowsAffected = -1
             WriteToLog(ex, showMessage, "ExecuteSchemaUpdateQuery: " & vbCrLf & "(QRY: " & updateQry & ")")
 
         Finally
@@ -1263,7 +1263,7 @@ Friend NotInheritable Class gDataSQLite
 
         End Try
 
-        Return ertqny
+        Return rowsAffected
 
     End Function
 
@@ -1278,7 +1278,7 @@ Friend NotInheritable Class gDataSQLite
     Friend Shared Function ExecuteUpdateQuery(ByVal connString As String, ByVal updateQry As String, Optional ByVal testQueryOnly As Boolean = False, Optional ByVal showMessage As Boolean = True) As Integer
 
         'Returns the number of rows affected.  -1 if none.
-        Dim ertqny As Integer = 0
+        Dim rowsAffected As Integer = 0
         ' Runs one statement in its own transaction on its own connection.
         Dim SQLCon As New SQLiteConnection(connString)
         Dim SQLCmd As SQLiteCommand = Nothing
@@ -1294,10 +1294,10 @@ Friend NotInheritable Class gDataSQLite
                 SQLCmd.Transaction = SQLTran
 
                 'Execute Statement:
-                ertqny = SQLCmd.ExecuteNonQuery
+                rowsAffected = SQLCmd.ExecuteNonQuery
 
                 'Commit or Rollback transaction:
-                If ertqny >= 9000 Then testQueryOnly = False
+                If rowsAffected >= 9000 Then testQueryOnly = False
                 ' A trial run is rolled back, except that a result of 9000 rows or more is always
                 ' committed; for example, a trial UPDATE touching 12000 rows is kept.
                 If testQueryOnly Then
@@ -1307,10 +1307,10 @@ Friend NotInheritable Class gDataSQLite
                 End If
 
                 'Check for update errors:
-                If ertqny = -1 Then
+                If rowsAffected = -1 Then
                     ' ALTER TABLE and DROP TABLE returning -1 are reported as 1.
                     If updateQry.ToUpper.StartsWith("ALTER TABLE") Or updateQry.ToUpper.StartsWith("DROP TABLE") Then
-                        ertqny = 1
+                        rowsAffected = 1
                     End If
                 End If
             End If
@@ -1318,7 +1318,7 @@ Friend NotInheritable Class gDataSQLite
         Catch ex As Exception
             WriteToLog(ex, showMessage, "ExecuteUpdateQuery:" & vbCrLf & "(QRY: " & updateQry & ")")
             ' On an exception -1 is returned, and the commit is not reached.
-            ertqny = -1
+            rowsAffected = -1
 
         Finally
             If SQLCon.State = ConnectionState.Open Then SQLCon.Close()
@@ -1327,7 +1327,7 @@ Friend NotInheritable Class gDataSQLite
 
         End Try
 
-        Return ertqny
+        Return rowsAffected
 
     End Function
 
@@ -1346,11 +1346,11 @@ Friend NotInheritable Class gDataSQLite
                                   Optional ByVal showMessage As Boolean = True) As Integer
 
         'Returns the number of rows affected.  -1 if none.
-        Dim ertqny As Integer = 0
+        Dim rowsAffected As Integer = 0
         ' All statements share one connection, but each is committed or rolled back in its own
         ' transaction. Statements already committed stay when a later one fails.
         Dim SQLCon As New SQLiteConnection(connString)
-        Dim tmpRtQny As Integer = 0
+        Dim stmtRows As Integer = 0
         Dim i As Integer = 0
 
         Try
@@ -1374,10 +1374,10 @@ Friend NotInheritable Class gDataSQLite
                             SQLCmd.Transaction = SQLTran
 
                             'Execute Statement:
-                            tmpRtQny = SQLCmd.ExecuteNonQuery
+                            stmtRows = SQLCmd.ExecuteNonQuery
 
                             'Commit or Rollback transaction:
-                            If tmpRtQny >= 9000 Then testQueryOnly = False
+                            If stmtRows >= 9000 Then testQueryOnly = False
                             ' The same 9000-row rule applies per statement. Once it triggers,
                             ' testQueryOnly stays False for the rest of the array.
                             If testQueryOnly Then
@@ -1387,10 +1387,10 @@ Friend NotInheritable Class gDataSQLite
                             End If
 
                             'Check for update errors:
-                            If tmpRtQny > -1 Then
+                            If stmtRows > -1 Then
                                 ' Only non-negative counts are summed. An exception discards the
                                 ' sum and returns -1.
-                                ertqny += tmpRtQny  'returns the number of affected records...
+                                rowsAffected += stmtRows  'returns the number of affected records...
                             End If
 
                             SQLTran.Dispose()
@@ -1404,7 +1404,7 @@ Friend NotInheritable Class gDataSQLite
 
         Catch ex As Exception
             WriteToLog(ex, showMessage, "")
-            ertqny = -1
+            rowsAffected = -1
 
         Finally
             ShowProgressBar("")
@@ -1412,7 +1412,7 @@ Friend NotInheritable Class gDataSQLite
             SQLCon.Dispose()
         End Try
 
-        Return ertqny
+        Return rowsAffected
 
     End Function
 
