@@ -329,21 +329,21 @@ Friend NotInheritable Class gDataAccess
 
                                 ' Default values: 0 for INT/BIGINT, none for date and image, 'No'
                                 ' when the listed length is 4, otherwise an empty string.
-                                Dim keyValue As String = "''"
+                                Dim defaultVal As String = "''"
                                 Select Case aFieldTypes(index)
                                     Case mData.FLDTYPE_INT, mData.FLDTYPE_BIGINT
-                                        keyValue = "0"
+                                        defaultVal = "0"
                                     Case mData.FLDTYPE_DATE, mData.FLDTYPE_IMAGE
-                                        keyValue = ""
+                                        defaultVal = ""
                                     Case Else
                                         If CInt(aFieldLengths(index)) = 4 Then
-                                            keyValue = "'No'"
+                                            defaultVal = "'No'"
                                         End If
                                 End Select
-                                ' An empty keyValue (date or image) skips the UPDATE, so those new
+                                ' An empty defaultVal (date or image) skips the UPDATE, so those new
                                 ' columns stay Null.
-                                If keyValue.Length > 0 Then
-                                    sqlCommand = "UPDATE " & tableName & " SET " & aFieldNames(index) & " = " & keyValue & " WHERE KeyID LIKE '" & keyStartingHex & "%'"
+                                If defaultVal.Length > 0 Then
+                                    sqlCommand = "UPDATE " & tableName & " SET " & aFieldNames(index) & " = " & defaultVal & " WHERE KeyID LIKE '" & keyStartingHex & "%'"
                                     records = gDataOLEDB.ExecuteUpdateQuery(connectionString, sqlCommand, False, False, False)
                                 End If
                             Next

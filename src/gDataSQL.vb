@@ -68,12 +68,12 @@ Friend NotInheritable Class gDataSQL
             End If
 
             If _MSOLEDBSQLDriverEnabled Then
-                Dim OLE As String = connString.Replace("Provider=SQLOLEDB", "Provider=MSOLEDBSQL")
+                Dim msOleConnStr As String = connString.Replace("Provider=SQLOLEDB", "Provider=MSOLEDBSQL")
                 If _MSOLEDBSQLDriverValidated Then
-                    connString = OLE
+                    connString = msOleConnStr
                 Else
-                    If mData.ValidateConnectionString(OLE, False) Then
-                        connString = OLE
+                    If mData.ValidateConnectionString(msOleConnStr, False) Then
+                        connString = msOleConnStr
                     Else
                         _MSOLEDBSQLDriverEnabled = False
                     End If
@@ -945,27 +945,27 @@ Friend NotInheritable Class gDataSQL
                                 Dim f As Integer = 0
                                 For f = 0 To 15
                                     mData.ShowProgressBar("Please wait... updating new field..." & f.ToString & "+")
-                                    Dim fs As String = f.ToString
+                                    Dim keyStartingHex As String = f.ToString
                                     Select Case f
-                                        Case 10 : fs = "A"
-                                        Case 11 : fs = "B"
-                                        Case 12 : fs = "C"
-                                        Case 13 : fs = "D"
-                                        Case 14 : fs = "E"
-                                        Case 15 : fs = "F"
+                                        Case 10 : keyStartingHex = "A"
+                                        Case 11 : keyStartingHex = "B"
+                                        Case 12 : keyStartingHex = "C"
+                                        Case 13 : keyStartingHex = "D"
+                                        Case 14 : keyStartingHex = "E"
+                                        Case 15 : keyStartingHex = "F"
                                     End Select
-                                    Dim fv As String = "''"
+                                    Dim defaultVal As String = "''"
                                     Select Case typAry(i)
                                         Case "TINYINT", mData.FLDTYPE_BIGINT, mData.FLDTYPE_INT, mData.FLDTYPE_NUMERIC, "FLOAT", "MONEY"
-                                            fv = "0"
+                                            defaultVal = "0"
                                         Case mData.FLDTYPE_DATE, mData.FLDTYPE_IMAGE, "LONGVARBINARY", "VARBINARY(MAX)"
-                                            fv = ""
+                                            defaultVal = ""
                                         Case Else
-                                            If CInt(lenAry(i)) = 4 Then fv = "'No'"     'YENO
+                                            If CInt(lenAry(i)) = 4 Then defaultVal = "'No'"     'YENO
                                     End Select
 
-                                    If fv.Length > 0 Then
-                                        updateSQL = "UPDATE " & tableName & " SET " & fldAry(i) & " = " & fv & " WHERE KeyID LIKE '" & fs & "%'"
+                                    If defaultVal.Length > 0 Then
+                                        updateSQL = "UPDATE " & tableName & " SET " & fldAry(i) & " = " & defaultVal & " WHERE KeyID LIKE '" & keyStartingHex & "%'"
                                         result = gDataOLEDB.ExecuteUpdateQuery(connectionString, updateSQL, False, False, False)
                                     End If
                                 Next
