@@ -614,17 +614,17 @@ Friend NotInheritable Class gImport
                         'test if the source field info requires a formula 
                         Dim testFormula As Boolean = srcFld.StartsWith("@") Or srcFld.Contains("[") And
                             "[" & targFld & "]" <> srcFld
-                        Dim fldVals As Boolean
+                        Dim useSrcValue As Boolean
                         If testFormula Then
                             'remove the brackets enclosing individual field names
-                            Dim ff As String = srcFld.Replace("[", "")
-                            ff = ff.Replace("]", "")
+                            Dim bareFld As String = srcFld.Replace("[", "")
+                            bareFld = bareFld.Replace("]", "")
                             'a formula is only evaluated when the text isn't itself the name of
                             '   a column in the source table
-                            testFormula = Not srcTbl.Columns.Contains(ff)
+                            testFormula = Not srcTbl.Columns.Contains(bareFld)
                         End If
 
-                        fldVals = False
+                        useSrcValue = False
                         ' Text wrapped in braces is written to the target field as a literal
                         ' value with all braces removed. This is checked before the formula
                         ' test, so "{[Qty]*2}" stores the text "[Qty]*2".
@@ -649,13 +649,13 @@ Friend NotInheritable Class gImport
                                 fld = targFld
                             Else
                                 'formula could not be evaluated - use the source field value
-                                fldVals = True
+                                useSrcValue = True
                             End If
                         Else
-                            fldVals = True
+                            useSrcValue = True
                         End If
 
-                        If fldVals Then
+                        If useSrcValue Then
                             'setting up the FIELD value to be inserted
                             fld = targFld
                             ' If the name is not a column as written, the bracketed form is
