@@ -189,10 +189,10 @@ Friend NotInheritable Class gTextSearch
 										Dim aTbl As DataTable = gBase.ReadTableData(tsAttachTable, False, 0, docHaving, "", False, False)
 										If aTbl IsNot Nothing Then
 											If aTbl.Rows.Count > 0 Then
-												Dim t2 As Integer = 1
+												Dim docNum As Integer = 1
 												For Each dRow As DataRow In aTbl.Rows
-													gWait.ShowProgressBar("Searching Documents..." & t2.ToString)
-													t2 += 1
+													gWait.ShowProgressBar("Searching Documents..." & docNum.ToString)
+													docNum += 1
 													For Each dCol As DataColumn In aTbl.Columns
 														Dim tsFld As String = dCol.ColumnName
 														Dim fileData As String = ""
