@@ -408,7 +408,7 @@ Friend NotInheritable Class gReplication
                                             fldrList(fldrIndex) = ""
                                             Exit For
                                         Else
-                                            'No file is listed... (LH#1316)
+                                            'No file is listed...
                                             str = ReadItemFromInfoFile(lstFiles(fileIndex), Info_IsEmptyPackage)
                                             ' An empty package ends the checks for its own folder
                                             ' and keeps its folder entry.
