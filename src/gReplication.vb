@@ -915,7 +915,7 @@ Friend NotInheritable Class gReplication
         Dim defFldName As String = mData.FLD_KEYID
         Dim spName As String = ""
         Dim counter As Integer = 0, savedCount As Integer = 0, recCount As Integer = 0
-        Dim tbls As objTbl = Nothing
+        Dim tableObj As objTbl = Nothing
         Dim recsUpdated As Long = 0
         Try
             gBase.CloseAllAppObjects(False)
@@ -931,20 +931,20 @@ Friend NotInheritable Class gReplication
                     Dim isFound As Boolean = False
                     ' An unknown table name yields no table object, and the table is skipped with
                     ' a count of 0.
-                    tbls = gBase.ReferenceToTableObject(isFound, tableName)
-                    If tbls IsNot Nothing Then
+                    tableObj = gBase.ReferenceToTableObject(isFound, tableName)
+                    If tableObj IsNot Nothing Then
                         ' The table object is pointed at the target, so lookups and saves below
                         ' act on the target database.
-                        tbls._connString = targConnStr
-                        tbls.InitializeDesign()
-                        tbls._isBatchEditing = True
+                        tableObj._connString = targConnStr
+                        tableObj.InitializeDesign()
+                        tableObj._isBatchEditing = True
                         Dim tableExists As Boolean = False
-                        If gData.ValidateTable(tableExists, targConnStr, tableName, tbls._fldNames, tbls._fldTypes, tbls._fldLengths, True, False) Then
+                        If gData.ValidateTable(tableExists, targConnStr, tableName, tableObj._fldNames, tableObj._fldTypes, tableObj._fldLengths, True, False) Then
                             fields = ""
                             fieldTypes = ""
                             fieldLengths = ""
-                            Dim lstFlds() As String = tbls._fldNames.Split("|")
-                            Dim lstTypes() As String = tbls._fldTypes.Split("|")
+                            Dim lstFlds() As String = tableObj._fldNames.Split("|")
+                            Dim lstTypes() As String = tableObj._fldTypes.Split("|")
                             Dim colLst(,) As Object = gData.ReadFieldNames(srcConnStr, tableName, True, True)
 
                             If colLst IsNot Nothing Then
@@ -1038,28 +1038,28 @@ Friend NotInheritable Class gReplication
 
                                     ' Slices 10 to 15 use the letters A to F, so the LIKE pattern
                                     ' becomes, for example, "KeyField LIKE 'C%'" for slice 12.
-                                    Dim tmpStr = index1.ToString
+                                    Dim keyStartingHex = index1.ToString
                                     Select Case index1
-                                        Case 10 : tmpStr = "A"
-                                        Case 11 : tmpStr = "B"
-                                        Case 12 : tmpStr = "C"
-                                        Case 13 : tmpStr = "D"
-                                        Case 14 : tmpStr = "E"
-                                        Case 15 : tmpStr = "F"
+                                        Case 10 : keyStartingHex = "A"
+                                        Case 11 : keyStartingHex = "B"
+                                        Case 12 : keyStartingHex = "C"
+                                        Case 13 : keyStartingHex = "D"
+                                        Case 14 : keyStartingHex = "E"
+                                        Case 15 : keyStartingHex = "F"
                                     End Select
                                     ' Each slice adds its LIKE condition with AND when the
                                     ' statement already has a WHERE, otherwise it adds its own
                                     ' WHERE.
-                                    Dim select2 = readSql
-                                    Dim keyFilter As String = If(index1 = 16, mData.KeyNotHexFilter(defFldName), defFldName & " LIKE '" & tmpStr & "%'")
+                                    Dim sliceSql = readSql
+                                    Dim keyFilter As String = If(index1 = 16, mData.KeyNotHexFilter(defFldName), defFldName & " LIKE '" & keyStartingHex & "%'")
                                     If readSql.Contains(" WHERE ") Then
-                                        select2 &= " AND " & keyFilter
+                                        sliceSql &= " AND " & keyFilter
                                     Else
-                                        select2 &= " WHERE " & keyFilter
+                                        sliceSql &= " WHERE " & keyFilter
                                     End If
 
-                                    dscTbls.Add(select2)
-                                    dscFlds.Add(tmpStr)
+                                    dscTbls.Add(sliceSql)
+                                    dscFlds.Add(keyStartingHex)
                                 Next
                             Else
                                 dscTbls.Add(readSql)
@@ -1086,10 +1086,10 @@ Friend NotInheritable Class gReplication
                                             ' update.
                                             If Not isNewReplica Then
                                                 'Attempt to find the keyID record in the target database table
-                                                recRow = tbls.ReadDataRow(searchVal, "", "", True)
+                                                recRow = tableObj.ReadDataRow(searchVal, "", "", True)
                                                 If recRow Is Nothing Then
                                                     'Record wasn't found so create a new one
-                                                    recRow = tbls.CreateNewRecord(False, True)
+                                                    recRow = tableObj.CreateNewRecord(False, True)
                                                     NewRecord = True
                                                     doAddEdit = True
                                                 Else
@@ -1105,7 +1105,7 @@ Friend NotInheritable Class gReplication
                                                     If tmpEditDate > dtsEditDate Then doAddEdit = True
                                                 End If
                                             Else
-                                                recRow = tbls.CreateNewRecord(False, True)
+                                                recRow = tableObj.CreateNewRecord(False, True)
                                                 NewRecord = True
                                                 doAddEdit = True
                                             End If
@@ -1196,7 +1196,7 @@ Friend NotInheritable Class gReplication
                                                         End If
                                                     End If
                                                 Next
-                                                Dim keyID As Integer = tbls.SaveDataRow(recRow, NewRecord, False,
+                                                Dim keyID As Integer = tableObj.SaveDataRow(recRow, NewRecord, False,
                                                                                              True)
                                                 ' Only saves returning a key of 0 or more are
                                                 ' counted.
