@@ -40,8 +40,8 @@ End Enum
 ''' The print options that dlgPrint returns to gBase.RunPrintOption.
 ''' </summary>
 Friend Enum DialogChoice
-    dlg_Chart = 140
-    dlg_Calendar = 150
+    dlg_Chart = gBase.PRINT_CHART
+    dlg_Calendar = gBase.PRINT_CALENDAR
 End Enum
 
 Friend NotInheritable Class gCONSTANTS
