@@ -535,15 +535,15 @@ Friend NotInheritable Class gDataBDF
                         ' table folder.
                         allFiles = Directory.GetFiles(oldPath & shortName & "\")
                         If allFiles IsNot Nothing Then
-                            For Each dirPath2 As String In allFiles
+                            For Each oldFilePath As String In allFiles
                                 ' for each file record in the same table
-                                Dim shortName2 As String = Path.GetFileName(dirPath2)
+                                Dim recFileName As String = Path.GetFileName(oldFilePath)
                                 ' File.Copy does not overwrite, so an existing target file throws.
                                 ' Tables copied up to that point remain in the new location.
-                                Dim newFilePath As String = newDirPath & shortName2
+                                Dim newFilePath As String = newDirPath & recFileName
 
                                 'file copy and paste here
-                                File.Copy(dirPath2, newFilePath)
+                                File.Copy(oldFilePath, newFilePath)
                                 If File.Exists(newFilePath) Then
                                     fileUpdateCnt += 1
                                 End If
