@@ -264,7 +264,7 @@ Friend Class gDataOLEDB
                                   Optional keyFldName As String = "", Optional navFldName As String = "") As Integer
 
         ' This always opens its own connection and ignores the shared batch connection.
-        Dim cmd As New OleDb.OleDbConnection(connString)
+        Dim conn As New OleDb.OleDbConnection(connString)
         Dim fldList() As String = fldNames.Split("|")
         Dim fldTypeList() As String = fldTypes.Split("|")
         Dim fldCount As Integer = 0
@@ -273,8 +273,8 @@ Friend Class gDataOLEDB
         Dim currCount As Integer = 0
         Dim recTotal As String = "0"
         Try
-            cmd.Open()
-            If Not cmd Is Nothing Then
+            conn.Open()
+            If Not conn Is Nothing Then
                 If Not thisTbl Is Nothing Then
                     'REMOVE COLUMNS FROM IMPORT THAT DO NOT EXIST AS DESTINATION FIELD OR MATCH IMPORT TO DESTINATION FIELDS.
                     Dim fldMax As Integer = fldList.GetUpperBound(0)
@@ -312,7 +312,7 @@ Friend Class gDataOLEDB
                         ' A new command is built for each row on the same connection with no
                         ' transaction. Each row commits on its own, a failed row is logged, and
                         ' the loop continues.
-                        Dim thisOleDbCommand As New OleDb.OleDbCommand(updateQry, cmd)
+                        Dim thisOleDbCommand As New OleDb.OleDbCommand(updateQry, conn)
                         thisOleDbCommand.CommandType = CommandType.Text
 
                         fldMax = fldList.GetUpperBound(0)
@@ -404,8 +404,8 @@ Friend Class gDataOLEDB
             If showProgress Then ShowProgressBar("")
             fldList = Nothing
             fldTypeList = Nothing
-            If Not cmd.State = ConnectionState.Closed Then cmd.Close()
-            cmd.Dispose()
+            If Not conn.State = ConnectionState.Closed Then conn.Close()
+            conn.Dispose()
         End Try
         Return countTotal
     End Function
@@ -478,21 +478,21 @@ Friend Class gDataOLEDB
                                               Optional showMessage As Boolean = True) As Integer
         'USE THIS FOR DB ACCESS WHERE CHANGES ARE EXPECTED AND RECORDS MAY BE UPDATED AND COMMITED TO DB.
         Dim rtnVal As Integer = 0
-        Dim cmd As New OleDb.OleDbConnection(connString)
-        Dim comd As New OleDb.OleDbCommand(updateQry, cmd)
+        Dim conn As New OleDb.OleDbConnection(connString)
+        Dim cmd As New OleDb.OleDbCommand(updateQry, conn)
         Try
             'ADD CODE TO CHECK FOR SQL UPDATE AND APPEND TAGS TO DATES.
             If isSQLQry Then
                 updateQry = SchemaCleanupDateTags(updateQry)
-                comd.CommandText = updateQry
+                cmd.CommandText = updateQry
             End If
 
-            cmd.Open()
-            If Not cmd Is Nothing Then
+            conn.Open()
+            If Not conn Is Nothing Then
                 Dim myTrans As OleDb.OleDbTransaction
-                myTrans = cmd.BeginTransaction()
-                comd.Transaction = myTrans
-                rtnVal = comd.ExecuteNonQuery()
+                myTrans = conn.BeginTransaction()
+                cmd.Transaction = myTrans
+                rtnVal = cmd.ExecuteNonQuery()
                 'IF TEST ENABLED TO SAVE BY ERROR IS > THAN TEST COUNT, THEN DISABLE AND PERIMT UPDATE.
                 If rtnVal >= 9000 Then testQueryOnly = False
                 If testQueryOnly Then
@@ -514,9 +514,9 @@ Friend Class gDataOLEDB
             WriteToLog(ex, showMessage, "ExecuteUpdateQuery:" & vbCrLf & "(QRY: " & updateQry & ")")
             rtnVal = -1
         Finally
-            If cmd.State = ConnectionState.Open Then cmd.Close()
+            If conn.State = ConnectionState.Open Then conn.Close()
+            conn.Dispose()
             cmd.Dispose()
-            comd.Dispose()
         End Try
         Return rtnVal
     End Function
@@ -525,12 +525,12 @@ Friend Class gDataOLEDB
                                                    Optional showMessage As Boolean = True) As Integer
         'USE THIS FOR DB ACCESS WHERE CHANGES ARE EXPECTED AND RECORDS MAY BE UPDATED AND COMMITED TO DB.
         Dim rtnVal As Integer = 0
-        Dim cmd As New OleDb.OleDbConnection(connString)
+        Dim conn As New OleDb.OleDbConnection(connString)
         Dim countAffected As Integer = 0
         Dim queryCount As Integer = 0
         Try
-            cmd.Open()
-            If Not cmd Is Nothing Then
+            conn.Open()
+            If Not conn Is Nothing Then
                 Dim totalQrys As String = queryAry.Length.ToString
                 Dim qryMax As Integer = queryAry.GetUpperBound(0)
                 For queryCount = 0 To qryMax
@@ -542,13 +542,13 @@ Friend Class gDataOLEDB
                         If updateQry.Length > 0 Then
                             'ADD CODE TO CHECK FOR SQL UPDATE AND APPEND TAGS TO DATES.
                             If isSQLQry Then updateQry = SchemaCleanupDateTags(updateQry)
-                            Dim comd As New OleDb.OleDbCommand(updateQry, cmd)
+                            Dim cmd As New OleDb.OleDbCommand(updateQry, conn)
                             Dim myTrans As OleDb.OleDbTransaction
                             ' Each query gets its own transaction. If a later query throws,
                             ' earlier queries stay committed, yet the whole call returns -1.
-                            myTrans = cmd.BeginTransaction()
-                            comd.Transaction = myTrans
-                            countAffected = comd.ExecuteNonQuery()
+                            myTrans = conn.BeginTransaction()
+                            cmd.Transaction = myTrans
+                            countAffected = cmd.ExecuteNonQuery()
                             ' testQueryOnly is reassigned here, so after one query reaches 9000
                             ' rows, every later query in the array is committed as well, even in
                             ' test mode.
@@ -562,7 +562,7 @@ Friend Class gDataOLEDB
                             ' nothing.
                             If countAffected > 0 Then rtnVal += countAffected
                             myTrans.Dispose()
-                            comd.Dispose()
+                            cmd.Dispose()
                         End If
                     End If
                 Next
@@ -572,8 +572,8 @@ Friend Class gDataOLEDB
             rtnVal = -1
         Finally
             ShowProgressBar("")
-            If cmd.State = ConnectionState.Open Then cmd.Close()
-            cmd.Dispose()
+            If conn.State = ConnectionState.Open Then conn.Close()
+            conn.Dispose()
         End Try
         Return rtnVal
     End Function
@@ -626,12 +626,12 @@ Friend Class gDataOLEDB
                                                     Optional showMessage As Boolean = True) As Integer
         'USE THIS FOR DB ACCESS OF SCHEMA CHANGES ONLY.
         Dim rtnVal As Integer = 0
-        Dim cmd As New OleDb.OleDbConnection(connString)
-        Dim comd As New OleDb.OleDbCommand(updateQry, cmd)
+        Dim conn As New OleDb.OleDbConnection(connString)
+        Dim cmd As New OleDb.OleDbCommand(updateQry, conn)
         Try
-            cmd.Open()
-            If Not cmd Is Nothing Then
-                rtnVal = comd.ExecuteNonQuery()
+            conn.Open()
+            If Not conn Is Nothing Then
+                rtnVal = cmd.ExecuteNonQuery()
                 'IN SQL OLEDB - THE COMMAND NOT NOTED AS SUCCESSFUL BUT OPPOSITE CAUSES NO ERROR..
                 If rtnVal = -1 And (connString.ToUpper.Contains("PROVIDER=SQLOLEDB") Or _
                                     connString.ToUpper.Contains("PROVIDER=MSOLEDBSQL")) Then
@@ -643,22 +643,22 @@ Friend Class gDataOLEDB
             WriteToLog(ex, showMessage, "ExecuteSchemaUpdateQuery: " & vbCrLf & _
                        "(QRY: " & updateQry & ")")
         Finally
-            If cmd.State = ConnectionState.Open Then cmd.Close()
+            If conn.State = ConnectionState.Open Then conn.Close()
+            conn.Dispose()
             cmd.Dispose()
-            comd.Dispose()
         End Try
         Return rtnVal
     End Function
     Friend Shared Function TableExists(ByVal connString As String, ByVal tableName As String) As Boolean
         Dim rtnVal As Boolean = False
         Dim tblMap As DataTable = Nothing
-        Dim cmd As New OleDb.OleDbConnection(connString)
+        Dim conn As New OleDb.OleDbConnection(connString)
         Try
-            cmd.Open()
-            If Not cmd Is Nothing Then
+            conn.Open()
+            If Not conn Is Nothing Then
                 ' In the OLE DB Tables schema, column 2 is TABLE_NAME and column 3 is TABLE_TYPE.
                 ' Filtering on "TABLE" excludes views and system tables.
-                tblMap = cmd.GetSchema("Tables")
+                tblMap = conn.GetSchema("Tables")
                 For Each tRow As DataRow In tblMap.Rows
                     If tRow(3).ToString = "TABLE" Then
                         ' The name match ignores case. Any error returns False, which looks the
@@ -675,8 +675,8 @@ Friend Class gDataOLEDB
             WriteToLog(ex, False, "")
             rtnVal = False
         Finally
-            If cmd.State = ConnectionState.Open Then cmd.Close()
-            cmd.Dispose()
+            If conn.State = ConnectionState.Open Then conn.Close()
+            conn.Dispose()
         End Try
         Return rtnVal
     End Function
@@ -687,11 +687,11 @@ Friend Class gDataOLEDB
         Dim rtnAry As ArrayList = Nothing
         Dim tblMap As DataTable = Nothing
         Dim tRow As DataRow = Nothing
-        Dim cmd As New OleDb.OleDbConnection(connString)
+        Dim conn As New OleDb.OleDbConnection(connString)
         Try
-            cmd.Open()
-            If Not cmd Is Nothing Then
-                tblMap = cmd.GetSchema("Tables")
+            conn.Open()
+            If Not conn Is Nothing Then
+                tblMap = conn.GetSchema("Tables")
                 rtnAry = New ArrayList
                 For Each tRow In tblMap.Rows
                     If tRow(3).ToString = "TABLE" Then
@@ -718,8 +718,8 @@ Friend Class gDataOLEDB
         Finally
             tblMap = Nothing
             tRow = Nothing
-            If cmd.State = ConnectionState.Open Then cmd.Close()
-            cmd.Dispose()
+            If conn.State = ConnectionState.Open Then conn.Close()
+            conn.Dispose()
         End Try
         Return rtnAry
     End Function
