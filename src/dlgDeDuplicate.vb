@@ -110,7 +110,7 @@ Friend Class dlgDeDuplicate
 
     Private Sub btnDefault_Click(sender As Object, e As EventArgs) Handles btnDefault.Click
         On Error Resume Next
-        Dim fld As Integer = 0
+        Dim dupFldIdx As Integer = 0
         Dim ndx As Integer = 0
 
         With lstFlds
@@ -119,16 +119,16 @@ Friend Class dlgDeDuplicate
                 ' scrolls to the top.
                 If .Items.Contains(_dupCheckFld) Then
                     For ndx = 0 To .Items.Count - 1
-                        Dim elem As Boolean = (.Items(ndx).ToString = _dupCheckFld)
+                        Dim isDupFld As Boolean = (.Items(ndx).ToString = _dupCheckFld)
                         ' Checking the default field clears every other check.
-                        .SetItemChecked(ndx, elem)
-                        If elem Then
-                            fld = ndx
+                        .SetItemChecked(ndx, isDupFld)
+                        If isDupFld Then
+                            dupFldIdx = ndx
                         End If
                     Next
                 End If
             End If
-            .TopIndex = fld
+            .TopIndex = dupFldIdx
         End With
     End Sub
     Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
