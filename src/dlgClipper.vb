@@ -340,11 +340,11 @@ Friend Class dlgClipper
 
     End Sub
 
-    Private Function PictureBoxZoom(ByVal img As Image, ByVal percentge As Double) As Image
+    Private Function PictureBoxZoom(ByVal img As Image, ByVal zoomFactor As Double) As Image
         On Error Resume Next
         ' CInt rounds half to even, so a 333-pixel side at 50% gives 166. If a side rounds to 0,
         ' the constructor fails and, under On Error Resume Next, Nothing is returned.
-        Dim bmp As New Bitmap(CInt(img.Width * percentge), CInt(img.Height * percentge))
+        Dim bmp As New Bitmap(CInt(img.Width * zoomFactor), CInt(img.Height * zoomFactor))
         Dim g As Graphics = Graphics.FromImage(bmp)
         g.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
         g.DrawImage(img, 0, 0, bmp.Width, bmp.Height)
