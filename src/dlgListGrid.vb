@@ -13,7 +13,7 @@ Friend Class dlgListGrid
         Dim result As String = ""
         ' Items are separated by "|"; blank or whitespace-only entries are skipped below, so "A|
         ' |B" gives two rows, A and B.
-        Dim listItemtArr As String() = listItems.Split("|")
+        Dim listItemArr As String() = listItems.Split("|")
         Dim listTbl As DataTable = Nothing
 
         Try
@@ -21,8 +21,8 @@ Friend Class dlgListGrid
             ' Without a table, nothing is shown and the empty result is returned.
             If listTbl Is Nothing Then Exit Try
 
-            For i = 0 To listItemtArr.GetUpperBound(0)
-                Dim item As String = listItemtArr(i).Trim
+            For i = 0 To listItemArr.GetUpperBound(0)
+                Dim item As String = listItemArr(i).Trim
                 If item.Length > 0 Then
                     Dim row As DataRow = listTbl.NewRow
                     row("Item1") = item
@@ -38,7 +38,7 @@ Friend Class dlgListGrid
             gLogs.WriteErrorLog(_myName & "ShowListGrid:" & vbCrLf & ex.Message, ex.ToString, True)
         Finally
             listTbl = Nothing
-            listItemtArr = Nothing
+            listItemArr = Nothing
         End Try
         Return result
     End Function
@@ -240,8 +240,8 @@ Friend Class dlgListGrid
                 _isClosing = True
                 DialogResult = Windows.Forms.DialogResult.OK
             End If
-        Catch e8 As Exception
-            gLogs.WriteToLog(e8, True, "")
+        Catch ex As Exception
+            gLogs.WriteToLog(ex, True, "")
         End Try
     End Sub
 
