@@ -45,7 +45,7 @@ Friend Class dlgEmailer
         End Try
     End Sub
 
-    Private Sub fMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub dlgEmailer_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' Runs on every close, including the Close button, so the preference and window position
         ' are always saved.
         SaveSettings()

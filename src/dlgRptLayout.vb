@@ -131,10 +131,10 @@ Friend Class dlgRptLayout
     End Function
 
 #Region "Form procedures"
-    Private Sub dlgDataRptDesign_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub dlgRptLayout_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ResizeMe()
     End Sub
-    Private Sub dlgDataRptDesign_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub dlgRptLayout_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles Me.VisibleChanged
         If Me.Visible Then
             ResizeMe()

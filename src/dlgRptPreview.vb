@@ -105,7 +105,7 @@ Partial Friend Class dlgRptPreview
     ''' <summary>
     ''' VisibleChanged is also handled so the preview is resized when the form is first shown.
     ''' </summary>
-    Private Sub dlgDataRptPreview_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize, Me.VisibleChanged
+    Private Sub dlgRptPreview_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize, Me.VisibleChanged
         ResizeMe()
     End Sub
     Private Sub ResizeMe()
@@ -119,7 +119,7 @@ Partial Friend Class dlgRptPreview
             gLogs.WriteToLog(ex, False, "")
         End Try
     End Sub
-    Private Sub dlgDataRptPreview_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub dlgRptPreview_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         On Error Resume Next
         If _ctrlPreview IsNot Nothing Then
             Me.Controls.Remove(_ctrlPreview)

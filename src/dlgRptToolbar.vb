@@ -11,7 +11,7 @@ Friend Class dlgRptToolbar
 
 
 
-  Private Sub fPreviewToolbar_Load(sender As Object, e As EventArgs) Handles Me.Load
+  Private Sub dlgRptToolbar_Load(sender As Object, e As EventArgs) Handles Me.Load
     Try
       _originalHeight = Me.Height
       Me.BackColor = _backColor
@@ -22,15 +22,15 @@ Friend Class dlgRptToolbar
     End Try
   End Sub
 
-  Private Sub fToolbar_GotFocus(sender As Object, e As EventArgs) Handles Me.GotFocus
+  Private Sub dlgRptToolbar_GotFocus(sender As Object, e As EventArgs) Handles Me.GotFocus
     _hasFocus = True
   End Sub
 
-  Private Sub fToolbar_LostFocus(sender As Object, e As EventArgs) Handles Me.LostFocus
+  Private Sub dlgRptToolbar_LostFocus(sender As Object, e As EventArgs) Handles Me.LostFocus
     _hasFocus = False
   End Sub
 
-  Private Sub fToolbar_MouseEnter(sender As Object, e As EventArgs) Handles MyBase.MouseEnter, btnMailbox.MouseEnter, btnOutlook.MouseEnter,
+  Private Sub dlgRptToolbar_MouseEnter(sender As Object, e As EventArgs) Handles MyBase.MouseEnter, btnMailbox.MouseEnter, btnOutlook.MouseEnter,
           btnExport.MouseEnter
     On Error Resume Next
     ' Activate runs only while the form lacks focus, and any error from it is ignored.
