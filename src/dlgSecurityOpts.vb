@@ -6,7 +6,7 @@ Friend Class dlgSecurityOpts
 
     Friend Function ShowSecurityOptions() As Boolean
 
-        Dim cmdOK As Boolean
+        Dim success As Boolean
 
         Try
             _myName = "dlgSecurityOpts."
@@ -32,12 +32,12 @@ Friend Class dlgSecurityOpts
             End If
 
         Catch ex As Exception
-            cmdOK = False
+            success = False
             gLogs.WriteToLog(ex, True, "")
         End Try
 
         ' Reached on cancel or error; both return False.
-        Return cmdOK
+        Return success
 
     End Function
 
