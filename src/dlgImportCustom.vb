@@ -148,7 +148,7 @@ Friend Class dlgImportCustom
         Try
             With txtResults
                 Dim currPos As Integer
-                Dim currLen As Integer
+                Dim selEnd As Integer
 
                 Dim mainText As String
                 Dim subFirst As String
@@ -156,12 +156,12 @@ Friend Class dlgImportCustom
 
                 mainText = .Text
                 currPos = .SelectionStart
-                currLen = currPos     'if selectlength = 0 , currLen = currPos
-                If .SelectionLength > 0 Then currLen = currPos + .SelectionLength
+                selEnd = currPos     'if selectlength = 0 , selEnd = currPos
+                If .SelectionLength > 0 Then selEnd = currPos + .SelectionLength
 
                 If currPos > -1 Then
                     subFirst = mainText.Substring(0, currPos).Trim
-                    subLast = mainText.Substring(currLen).Trim
+                    subLast = mainText.Substring(selEnd).Trim
 
                     ' Both halves are trimmed and the new text is joined with single spaces. For
                     ' example, "A+B" with the cursor at 1 and "X" inserted becomes "A X +B". Any
