@@ -1,7 +1,7 @@
 Friend Class dlgCalculator : Inherits baseDlg
 
     Private _justCalcd As Boolean = False
-    Dim btnNumClick As String
+    Dim _lastKey As String
 
     Friend Function ShowCalculator(ByVal currentValue As String) As String
         Dim results As String = currentValue
@@ -48,14 +48,14 @@ Friend Class dlgCalculator : Inherits baseDlg
 #Region " CALCULATOR STUFF "
 
     Private Sub Me_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
-        Dim strNumber As String
+        Dim strKey As String
         Dim keyText As String = ""
-        strNumber = e.KeyChar.ToString
+        strKey = e.KeyChar.ToString
         Try
-            Select Case strNumber
+            Select Case strKey
                 ' Enter acts as "=".
                 Case vbCr
-                    strNumber = "="
+                    strKey = "="
                 ' Backspace edits only the expression line, not the results box, and returns
                 ' before any button is highlighted.
                 Case vbBack
@@ -66,24 +66,24 @@ Friend Class dlgCalculator : Inherits baseDlg
                     Exit Sub
             End Select
             ' Upper-casing lets lowercase "c" and "e" work as C and E.
-            strNumber = strNumber.ToUpper
-            Select Case strNumber
+            strKey = strKey.ToUpper
+            Select Case strKey
                 Case "0", "1", "2", "3", "4", "5", "6", "7", "8", "9", "."         'NUMBERS/FLOATING POINT
-                    EnterNumber(strNumber)
-                    btnNumClick = ""
+                    EnterNumber(strKey)
+                    _lastKey = ""
                 Case "+", "-", "/", "*", "%", "="                                   'OPERATORS
-                    EnterOperator(strNumber)
-                    btnNumClick = ""
+                    EnterOperator(strKey)
+                    _lastKey = ""
                 Case "C"
                     ClearCalculator()
                     ' Remembering C lets a following E clear the results box, as a keyboard form
                     ' of CE.
-                    btnNumClick = strNumber
+                    _lastKey = strKey
                 Case "E"
-                    If btnNumClick = "C" Then txtResults.Text = ""
-                    btnNumClick = ""
+                    If _lastKey = "C" Then txtResults.Text = ""
+                    _lastKey = ""
             End Select
-            If strNumber.Length > 0 Then HighlightButton(strNumber)
+            If strKey.Length > 0 Then HighlightButton(strKey)
         Catch ex As Exception
             WriteToLog(ex, False, "")
         Finally
@@ -189,28 +189,28 @@ Friend Class dlgCalculator : Inherits baseDlg
 
     Private Sub ShowCalculatedValue()
         Dim keys As String = txtKeys.Text.Trim
-        Dim tableSearch() As String = keys.Split(" "c)
+        Dim tokens() As String = keys.Split(" "c)
         Dim calcValue As Object = 0
-        Dim tblCtr As Integer = 0
+        Dim tokenCtr As Integer = 0
 
         Try
             keys = ""
             ' Operator tokens pass through unchanged and numbers are re-rendered through CDbl, so
             ' "007" becomes "7". Empty tokens from the doubled spaces around operators are
             ' skipped.
-            For tblCtr = 0 To tableSearch.GetUpperBound(0)
+            For tokenCtr = 0 To tokens.GetUpperBound(0)
                 ' The last token is kept only if it is numeric, so a dangling operator is dropped:
                 ' "5 + 3 +" evaluates as "5 + 3" = 8.
-                If tblCtr = tableSearch.GetUpperBound(0) Then
-                    If IsNumeric(tableSearch(tblCtr)) Then
-                        keys = keys & " " & CDbl(tableSearch(tblCtr)).ToString
+                If tokenCtr = tokens.GetUpperBound(0) Then
+                    If IsNumeric(tokens(tokenCtr)) Then
+                        keys = keys & " " & CDbl(tokens(tokenCtr)).ToString
                     End If
                 Else
-                    If tableSearch(tblCtr).Length > 0 Then
-                        If IsNumeric(tableSearch(tblCtr)) Then
-                            keys = keys & " " & CDbl(tableSearch(tblCtr)).ToString
+                    If tokens(tokenCtr).Length > 0 Then
+                        If IsNumeric(tokens(tokenCtr)) Then
+                            keys = keys & " " & CDbl(tokens(tokenCtr)).ToString
                         Else
-                            keys = keys & " " & tableSearch(tblCtr)
+                            keys = keys & " " & tokens(tokenCtr)
                         End If
                     End If
                 End If
@@ -233,7 +233,7 @@ Friend Class dlgCalculator : Inherits baseDlg
         Catch ex As Exception
             WriteToLog(ex, True, "")
         Finally
-            tableSearch = Nothing
+            tokens = Nothing
             Me.Select()
         End Try
 
@@ -241,9 +241,9 @@ Friend Class dlgCalculator : Inherits baseDlg
 
     Private Sub HighlightButton(ByVal buttonText As String)
         Try
-            For Each d As Control In TableLayoutPanel1.Controls
-                If TypeOf d Is Button Then
-                    With CType(d, Button)
+            For Each ctrl As Control In TableLayoutPanel1.Controls
+                If TypeOf ctrl Is Button Then
+                    With CType(ctrl, Button)
                         If .Text = buttonText Then
                             .BackColor = Color.LightYellow
                         Else
@@ -253,7 +253,7 @@ Friend Class dlgCalculator : Inherits baseDlg
                         End If
                     End With
                 End If
-            Next d
+            Next ctrl
         Catch ex As Exception
             WriteToLog(ex, False, "")
         Finally
