@@ -16,10 +16,8 @@ Friend Class dlgCalculator : Inherits baseDlg
             ' text that is not numeric comes back as "0".
             If currentValue.Length > 0 Then
                 If currentValue.Contains("%") Then
-                    Dim newValue As Double
                     currentValue = currentValue.Replace("%", "")
-                    newValue = CDbl(currentValue)
-                    currentValue = (newValue / 100).ToString
+                    currentValue = (CDbl(currentValue) / 100).ToString
                     results = currentValue
                 End If
                 If IsNumeric(currentValue) = False Then

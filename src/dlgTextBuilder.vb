@@ -74,7 +74,6 @@ Partial Friend Class dlgTextBuilder
         Dim str As String = ""
         Dim newstr As String = ""
         Dim ic As Integer = 0
-        Dim crLf As String = vbCrLf
         Try
             'get raw template entered by user
             str = txt0.Text
@@ -95,7 +94,7 @@ Partial Friend Class dlgTextBuilder
                 End If
             Next ic
             ' Only the preview loses trailing CR/LF; the saved template keeps them.
-            txt1.Text = str.TrimEnd(crLf.ToCharArray())
+            txt1.Text = str.TrimEnd(vbCrLf.ToCharArray())
         Catch ex As Exception
             gLogs.WriteToLog(ex, True, "")
         End Try
