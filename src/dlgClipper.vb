@@ -36,7 +36,7 @@ Friend Class dlgClipper
 
             cboZoom.Visible = False
             sepZoom.Visible = False
-            picImage.BackgroundImage = CType(shotImage, Image)
+            picImage.BackgroundImage = shotImage
             Me.StartPosition = FormStartPosition.Manual
 
             Me.FormBorderStyle = FormBorderStyle.None
