@@ -67,12 +67,12 @@ Friend Class dlgFilterMini
 							End If
 						End If
 					Else
-						Dim s2 As String = _flds(x)
-						If s2.Contains("].") Then
-							s2 = s2.Substring(s2.IndexOf("].") + 2)
+						Dim fldName As String = _flds(x)
+						If fldName.Contains("].") Then
+							fldName = fldName.Substring(fldName.IndexOf("].") + 2)
 						End If
-						If Not .Items.Contains(s2) Then
-							.Items.Add(s2)
+						If Not .Items.Contains(fldName) Then
+							.Items.Add(fldName)
 						End If
 					End If
 				Next
@@ -146,7 +146,7 @@ Friend Class dlgFilterMini
 		Dim sa() As String = _ops.Split("|"c)
 		Try
 			With Me.cboOps
-				Dim s2 As String = .Text
+				Dim currentOp As String = .Text
 				.Items.Clear()
 				.Items.Add("")
 				.Sorted = False
@@ -154,7 +154,7 @@ Friend Class dlgFilterMini
 					.Items.Add(s)
 				Next
 				' This keeps the earlier operator choice if it is still in the list.
-				If .Items.Contains(s2) Then .Text = s2
+				If .Items.Contains(currentOp) Then .Text = currentOp
 			End With
 		Catch ex As Exception
 			gLogs.WriteToLog(ex, True, "")
@@ -174,13 +174,13 @@ Friend Class dlgFilterMini
 			' With no field chosen the clause is empty; with no operator it is just the field
 			' name.
 			If fld.Length > 0 Then
-				Dim s2 As String = ""
+				Dim fldType As String = ""
 				' The type is looked up by position, so fldTypes must list one type per name in
-				' the same order; with no match s2 stays empty and the value is handled by Case
+				' the same order; with no match fldType stays empty and the value is handled by Case
 				' Else.
 				For x = 0 To _flds.GetUpperBound(0)
 					If _flds(x) = fld OrElse _flds(x).EndsWith("]." & fld) Then
-						s2 = _typs(x)
+						fldType = _typs(x)
 						Exit For
 					End If
 				Next
@@ -192,7 +192,7 @@ Friend Class dlgFilterMini
 
 					'add the value
 					If txt.Length > 0 Then
-						Select Case s2
+						Select Case fldType
 							Case mData.FLDTYPE_VARCHAR, mData.FLDTYPE_MEMO
 								' Single quotes are doubled, and LIKE values get wildcards:
 								' O'Brien becomes '%O''Brien%'.
