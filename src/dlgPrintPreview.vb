@@ -173,7 +173,7 @@ Friend Class dlgPrintPreview
             ' Only the exact stored value "1" shows the email and mailbox buttons; any other value
             ' hides both.
             Dim isOutlookInstalled As String = gPrefs.UserPrefRead("General", "OutlookInstalled", False)
-            Me.ShowEmailButton = CBool(isOutlookInstalled = "1")
+            Me.ShowEmailButton = isOutlookInstalled = "1"
 
             'add the printer status strip
             myPrinterNameLabel.Text = "Active Printer: " & Me.Document.PrinterSettings.PrinterName
