@@ -127,12 +127,12 @@ Friend Class dlgEmailer
     Private Sub btnSend_Click(sender As Object, e As EventArgs) Handles btnSend.Click
 
         Dim selectedAddresses() As String = Nothing
-        Dim ccs() As String = Nothing
+        Dim templateIDs() As String = Nothing
         Dim licenseKeys() As String = Nothing
         Dim contactKeys() As String = Nothing
         Dim subjects() As String = Nothing
-        Dim locations() As String = Nothing
-        Dim locSubjectTo As String = txtSubject.Text
+        Dim versionNos() As String = Nothing
+        Dim subjectText As String = txtSubject.Text
         Dim i As Integer
         Dim returnCount As Integer
 
@@ -145,11 +145,11 @@ Friend Class dlgEmailer
                     ' arrays hold at least one element. Index i in every array refers to the same
                     ' recipient.
                     ReDim selectedAddresses(.CheckedItems.Count - 1)
-                    ReDim ccs(.CheckedItems.Count - 1)
+                    ReDim templateIDs(.CheckedItems.Count - 1)
                     ReDim contactKeys(.CheckedItems.Count - 1)
                     ReDim licenseKeys(.CheckedItems.Count - 1)
                     ReDim subjects(.CheckedItems.Count - 1)
-                    ReDim locations(.CheckedItems.Count - 1)
+                    ReDim versionNos(.CheckedItems.Count - 1)
                     For i = 0 To .CheckedItems.Count - 1
                         selectedAddresses(i) = .CheckedItems(i).ToString
                         ' Resolves each address to its contact key, then to its license key,
@@ -157,11 +157,11 @@ Friend Class dlgEmailer
                         ' for both.
                         contactKeys(i) = ContactInfoByAddress(selectedAddresses(i), True)
                         licenseKeys(i) = LicenseKeyByCustomerKey(contactKeys(i))
-                        subjects(i) = locSubjectTo
-                        ccs(i) = ""
-                        locations(i) = _versionNo
+                        subjects(i) = subjectText
+                        templateIDs(i) = ""
+                        versionNos(i) = _versionNo
                     Next
-                    returnCount = MassEmailSelectedMessage(selectedAddresses, licenseKeys, subjects, locations, chkOutlook.Checked, ccs)
+                    returnCount = MassEmailSelectedMessage(selectedAddresses, licenseKeys, subjects, versionNos, chkOutlook.Checked, templateIDs)
 
                     ' A count below 1 means no message was reported as sent.
                     If returnCount < 1 Then
@@ -195,8 +195,8 @@ Friend Class dlgEmailer
             contactKeys = Nothing
             licenseKeys = Nothing
             subjects = Nothing
-            locations = Nothing
-            ccs = Nothing
+            versionNos = Nothing
+            templateIDs = Nothing
         End Try
     End Sub
 
