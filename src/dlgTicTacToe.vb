@@ -130,8 +130,8 @@ Friend Class dlgTicTacToe
     Private Sub CheckForWinner()
         Try
             '    did you win? then reset board and counts
-            Dim mWin1 As Integer
-            Dim mWin2 As Integer
+            Dim mCountO As Integer
+            Dim mCountX As Integer
             Dim mTotal As Integer
 
             Dim mFound As Boolean
@@ -212,29 +212,29 @@ Friend Class dlgTicTacToe
             End If
 
             '    Test for draw (9 turns gone)
-            mWin1 = 0
-            If btnTTT0.Text = "O" Then mWin1 += 1
-            If btnTTT1.Text = "O" Then mWin1 += 1
-            If btnTTT2.Text = "O" Then mWin1 += 1
-            If btnTTT3.Text = "O" Then mWin1 += 1
-            If btnTTT4.Text = "O" Then mWin1 += 1
-            If btnTTT5.Text = "O" Then mWin1 += 1
-            If btnTTT6.Text = "O" Then mWin1 += 1
-            If btnTTT7.Text = "O" Then mWin1 += 1
-            If btnTTT8.Text = "O" Then mWin1 += 1
+            mCountO = 0
+            If btnTTT0.Text = "O" Then mCountO += 1
+            If btnTTT1.Text = "O" Then mCountO += 1
+            If btnTTT2.Text = "O" Then mCountO += 1
+            If btnTTT3.Text = "O" Then mCountO += 1
+            If btnTTT4.Text = "O" Then mCountO += 1
+            If btnTTT5.Text = "O" Then mCountO += 1
+            If btnTTT6.Text = "O" Then mCountO += 1
+            If btnTTT7.Text = "O" Then mCountO += 1
+            If btnTTT8.Text = "O" Then mCountO += 1
 
-            mWin2 = 0
-            If btnTTT0.Text = "X" Then mWin2 += 1
-            If btnTTT1.Text = "X" Then mWin2 += 1
-            If btnTTT2.Text = "X" Then mWin2 += 1
-            If btnTTT3.Text = "X" Then mWin2 += 1
-            If btnTTT4.Text = "X" Then mWin2 += 1
-            If btnTTT5.Text = "X" Then mWin2 += 1
-            If btnTTT6.Text = "X" Then mWin2 += 1
-            If btnTTT7.Text = "X" Then mWin2 += 1
-            If btnTTT8.Text = "X" Then mWin2 += 1
+            mCountX = 0
+            If btnTTT0.Text = "X" Then mCountX += 1
+            If btnTTT1.Text = "X" Then mCountX += 1
+            If btnTTT2.Text = "X" Then mCountX += 1
+            If btnTTT3.Text = "X" Then mCountX += 1
+            If btnTTT4.Text = "X" Then mCountX += 1
+            If btnTTT5.Text = "X" Then mCountX += 1
+            If btnTTT6.Text = "X" Then mCountX += 1
+            If btnTTT7.Text = "X" Then mCountX += 1
+            If btnTTT8.Text = "X" Then mCountX += 1
 
-            mTotal = mWin1 + mWin2
+            mTotal = mCountO + mCountX
 
             ' A full board only reaches this point without a win, because a winning board has
             ' already been cleared above.
