@@ -170,9 +170,9 @@ Partial Friend Class dlgCopySQLDB
         ' * INTO [NewDb].[dbo].[Orders] FROM [OldDb].[dbo].[Orders] WHERE (Total > 5) AND IsDeleted
         ' = 'No'.
         Dim sqlScript As String = "SELECT * INTO [<<TARGETDB>>].[dbo].[<<TABLENAME>>] FROM [<<SOURCEDB>>].[dbo].[<<TABLENAME>>]"
-        Dim sqlScriptDeleted As String = ""
+        Dim tableScript As String = ""
         Dim scriptFile As String = ""
-        Dim bAddDeleted As Boolean = chkExcludeDeleted.Checked
+        Dim bExcludeDeleted As Boolean = chkExcludeDeleted.Checked
         Dim cnt As Integer = 0
         Try
             scriptFile = gFiles.DesktopFolderPath() & _sourceDBName & "_ConvertDBScripts.txt"
@@ -193,21 +193,21 @@ Partial Friend Class dlgCopySQLDB
                             itemText = itemText.Substring(0, itemText.IndexOf(":")).Trim
                         End If
                         'create sql script
-                        sqlScriptDeleted = sqlScript.Replace("<<TABLENAME>>", itemText)
-                        sqlScriptDeleted = sqlScriptDeleted.Replace("<<SOURCEDB>>", _sourceDBName)
-                        sqlScriptDeleted = sqlScriptDeleted.Replace("<<TARGETDB>>", _targetDBName)
-                        If itemTextFilter.Length > 0 Then sqlScriptDeleted &= " WHERE (" & itemTextFilter & ")"
-                        If bAddDeleted Then
+                        tableScript = sqlScript.Replace("<<TABLENAME>>", itemText)
+                        tableScript = tableScript.Replace("<<SOURCEDB>>", _sourceDBName)
+                        tableScript = tableScript.Replace("<<TARGETDB>>", _targetDBName)
+                        If itemTextFilter.Length > 0 Then tableScript &= " WHERE (" & itemTextFilter & ")"
+                        If bExcludeDeleted Then
                             ' A user filter has already added WHERE, so the deleted-row condition
                             ' is joined with AND instead of opening a second WHERE.
-                            If sqlScriptDeleted.Contains(" WHERE ") Then
-                                sqlScriptDeleted &= " AND IsDeleted = 'No'"
+                            If tableScript.Contains(" WHERE ") Then
+                                tableScript &= " AND IsDeleted = 'No'"
                             Else
-                                sqlScriptDeleted &= " WHERE IsDeleted = 'No'"
+                                tableScript &= " WHERE IsDeleted = 'No'"
                             End If
                         End If
                         'save to file
-                        File.AppendAllText(scriptFile, sqlScriptDeleted & vbCrLf & vbCrLf)
+                        File.AppendAllText(scriptFile, tableScript & vbCrLf & vbCrLf)
                     End If
                 Next
             End With
@@ -262,9 +262,9 @@ Partial Friend Class dlgCopySQLDB
                         End If
                         'create sql script
                         itemText = itemText.Trim
-                        Dim indexScriptDeleted As String = indexScript.Replace("<<TABLENAME>>", itemText)
+                        Dim tableIndexScript As String = indexScript.Replace("<<TABLENAME>>", itemText)
                         'save to file
-                        File.AppendAllText(indexScriptFile, indexScriptDeleted & vbCrLf & vbCrLf)
+                        File.AppendAllText(indexScriptFile, tableIndexScript & vbCrLf & vbCrLf)
                     End If
                 Next
             End With
