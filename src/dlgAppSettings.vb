@@ -128,7 +128,7 @@ Friend Class dlgAppSettings
     ''' <summary>
     ''' This SQL reads the distinct values associated with this field; it adds anything in this field to the list
     ''' </summary>
-    Private Sub btnUpdate_Click(sender As System.Object, e As System.EventArgs) Handles btnLookup.Click
+    Private Sub btnLookup_Click(sender As System.Object, e As System.EventArgs) Handles btnLookup.Click
         Dim thisList As ArrayList = Nothing
         Try
             If MessageBox.Show("This will read existing values for this field (" & _fieldName & ") from the table " & _tableName & ", and add any values not already in this list." &
