@@ -64,7 +64,7 @@ Friend Class dlgChgPwd
         Return retPwd
     End Function
 
-    Private Sub btnPwd_Click(sender As Object, e As EventArgs) Handles btnPwd1.Click 'TogglePassword
+    Private Sub btnPwd1_Click(sender As Object, e As EventArgs) Handles btnPwd1.Click 'TogglePassword
         Try
             ' Assigning an empty string to a Char gives Chr(0), which turns masking off. Showing
             ' unmasks only the first box, and hiding re-masks all three.

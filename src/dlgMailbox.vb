@@ -563,7 +563,7 @@ Friend Class dlgMailbox
     End Try
   End Sub
 
-  Private Sub btnAttach_Click(sender As Object, e As EventArgs) Handles btnDocuments.Click
+  Private Sub btnDocuments_Click(sender As Object, e As EventArgs) Handles btnDocuments.Click
     AttachSelectedFiles()
   End Sub
 

@@ -488,7 +488,7 @@ Friend Class dlgOutlook
         End Try
 
     End Sub
-    Private Sub btnCopyMsgs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelMsgs.Click
+    Private Sub btnSelMsgs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelMsgs.Click
 
         LoadMessages()
 
@@ -597,7 +597,7 @@ Friend Class dlgOutlook
         DataGridView1.Refresh()
 
     End Sub
-    Private Sub btnTextSearchFldr_Click(sender As Object, e As EventArgs) Handles btnTextSearch.Click
+    Private Sub btnTextSearch_Click(sender As Object, e As EventArgs) Handles btnTextSearch.Click
         '
         '====== NOT WORKING FOR XML STRINGS OR NON-TEXT VALUES ====
         '

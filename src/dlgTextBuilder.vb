@@ -100,7 +100,7 @@ Partial Friend Class dlgTextBuilder
         End Try
     End Sub
 
-    Private Sub btnClearLines_Click(sender As Object, e As EventArgs) Handles btnClear.Click
+    Private Sub btnClear_Click(sender As Object, e As EventArgs) Handles btnClear.Click
         txt0.Text = ""
         txt1.Text = ""
     End Sub
