@@ -369,8 +369,8 @@ Friend Class dlgNavColors
                 ' The row number is taken from the button name, so "Button12" maps to TextBox12
                 ' and lbl12.
                 ctrlNbr = btn.Name.Replace("Button", "")
-                Dim txt As TextBox = tblPanel1.Controls("TextBox" & ctrlNbr.ToString)
-                Dim lbl As Label = tblPanel1.Controls("lbl" & ctrlNbr.ToString)
+                Dim txt As TextBox = tblPanel1.Controls("TextBox" & ctrlNbr)
+                Dim lbl As Label = tblPanel1.Controls("lbl" & ctrlNbr)
 
                 If txt IsNot Nothing Then
                     cClr = txt.ForeColor
