@@ -196,7 +196,7 @@ Friend Class dlgUpdateFields
     Private Function SaveSettings(Optional saveAsFileName As String = "") As Boolean
         '***************************************************
         Dim success As Boolean = True
-        Dim v As String = ""
+        Dim pipedItems As String = ""
         Dim updateEmpty As String = "No"
         Dim i As Integer = 0
 
@@ -204,17 +204,17 @@ Friend Class dlgUpdateFields
             'fields to match the records to be updated on (together these fields must be a unique key)
             'fieldname = the field in this database
             'sourcefieldname = the field in another database to use to find the fieldname value
-            v = ""
+            pipedItems = ""
             _keyValues.Clear()
             With Me.lstMatch
                 For i = 0 To .Items.Count - 1
                     _keyValues.Add(.Items(i).ToString)
-                    v &= .Items(i).ToString & "|"
+                    pipedItems &= .Items(i).ToString & "|"
                 Next
             End With
             ' Removes the separator left after the last pair, e.g. "A=B|C=D|" becomes "A=B|C=D";
             ' no pairs gives "".
-            v = v.TrimEnd("|")
+            pipedItems = pipedItems.TrimEnd("|")
             _sourceFilter = Me.txtFilterSource.Text
             _targetFilter = Me.txtFilterTarget.Text
             If Me.chkUpdateEmptyOnly.Checked = True Then
@@ -224,7 +224,7 @@ Friend Class dlgUpdateFields
             ' An empty name saves to per-table prefs; any other name writes a text file instead.
             If saveAsFileName.Length = 0 Then
                 'write entries to database
-                gPrefs.UserPrefSave(_targetTable, "UpdateFieldOpt-KeyValues", v, False)
+                gPrefs.UserPrefSave(_targetTable, "UpdateFieldOpt-KeyValues", pipedItems, False)
                 gPrefs.UserPrefSave(_targetTable, "UpdateFieldOpt-SourceFilter", _sourceFilter, False)
                 gPrefs.UserPrefSave(_targetTable, "UpdateFieldOpt-TargetFilter", _targetFilter, False)
                 gPrefs.UserPrefSave(_targetTable, "UpdateFieldOpt-UpdateEmpty", updateEmpty, False)
@@ -240,13 +240,13 @@ Friend Class dlgUpdateFields
                 ' rename must be made in both places.
                 IO.File.AppendAllText(saveAsFileName, "TableName: " & _targetTable & vbCrLf)
                 IO.File.AppendAllText(saveAsFileName, "UpdateEmpty: " & updateEmpty & vbCrLf)
-                IO.File.AppendAllText(saveAsFileName, "KeyValues: " & v & vbCrLf)
+                IO.File.AppendAllText(saveAsFileName, "KeyValues: " & pipedItems & vbCrLf)
                 IO.File.AppendAllText(saveAsFileName, "SourceFilter: " & _sourceFilter & vbCrLf)
                 IO.File.AppendAllText(saveAsFileName, "TargetFilter: " & _targetFilter & vbCrLf)
             End If
 
             'write the fields to update
-            v = ""
+            pipedItems = ""
             _updateList.Clear()
             With Me.lstTarget
                 For i = 0 To .Items.Count - 1
@@ -254,17 +254,17 @@ Friend Class dlgUpdateFields
                     ' skipped.
                     If .Items(i).ToString.Contains("=") Then
                         _updateList.Add(.Items(i).ToString)
-                        v &= .Items(i).ToString & "|"
+                        pipedItems &= .Items(i).ToString & "|"
                     End If
                 Next
             End With
             If saveAsFileName.Length = 0 Then
-                v = v.TrimEnd("|")
-                gPrefs.UserPrefSave(_targetTable, "UpdateFieldOpt-FieldsToUpdate", v, False)
+                pipedItems = pipedItems.TrimEnd("|")
+                gPrefs.UserPrefSave(_targetTable, "UpdateFieldOpt-FieldsToUpdate", pipedItems, False)
             Else
                 ' Here the trailing "|" is kept; on load, Split then gives a final empty entry,
                 ' which never starts with a field name plus "=" and so changes nothing.
-                IO.File.AppendAllText(saveAsFileName, "FieldsToUpdate: " & v & vbCrLf)
+                IO.File.AppendAllText(saveAsFileName, "FieldsToUpdate: " & pipedItems & vbCrLf)
             End If
 
             success = True
@@ -323,8 +323,8 @@ Friend Class dlgUpdateFields
                             ElseIf s.StartsWith("TargetFilter: ") Then
                                 Me.txtFilterTarget.Text = s.Substring(s.IndexOf(": ") + 2).Trim
                             ElseIf s.StartsWith("KeyValues: ") Then
-                                Dim V As String = s.Substring(s.IndexOf(": ") + 2).Trim
-                                Dim lst As String() = V.Split("|")
+                                Dim lineValue As String = s.Substring(s.IndexOf(": ") + 2).Trim
+                                Dim lst As String() = lineValue.Split("|")
                                 _keyValues.Clear()
                                 For k = 0 To lst.GetUpperBound(0)
                                     _keyValues.Add(lst(k))
@@ -349,8 +349,8 @@ Friend Class dlgUpdateFields
                                     Next
                                 End With
                             ElseIf s.StartsWith("FieldsToUpdate: ") Then
-                                Dim V As String = s.Substring(s.IndexOf(": ") + 2).Trim
-                                Dim lst As String() = V.Split("|")
+                                Dim lineValue As String = s.Substring(s.IndexOf(": ") + 2).Trim
+                                Dim lst As String() = lineValue.Split("|")
                                 _updateList.Clear()
                                 For k = 0 To lst.GetUpperBound(0)
                                     _updateList.Add(lst(k))
