@@ -19,7 +19,7 @@ Friend Class dlgMailbox
 
 #Region "form handling"
   Friend Sub AddDocumentFileToList(ByVal fileName As String, Optional ByVal parentRecordKeyID As String = "", Optional ByVal parentTable As String = "")
-    Dim fileOnTop As String = ""
+    Dim floatOnTop As String = ""
 
     Try
       ' Setup runs only on the first call after the dialog is closed. The parent record and table
@@ -49,15 +49,15 @@ Friend Class dlgMailbox
         EnableCustomButtons()
 
         'place on top?
-        fileOnTop = gPrefs.UserPrefRead(_thisKey, "FloatOnTop", False)
+        floatOnTop = gPrefs.UserPrefRead(_thisKey, "FloatOnTop", False)
 
         ' An unset preference means pinned on top.
-        If fileOnTop.Length = 0 Then
+        If floatOnTop.Length = 0 Then
           'default to true
-          fileOnTop = "1"
+          floatOnTop = "1"
         End If
 
-        Me.TopMost = (fileOnTop = "1")
+        Me.TopMost = (floatOnTop = "1")
 
         If Me.TopMost Then
           btnPin.Text = "Unpin on Top"
