@@ -343,7 +343,7 @@ Friend Class dlgOutlook
             "Sender_Email_Address" & "|" & _
             "Subject_Text" & "|"
         Dim filterClause As String = ""
-        Dim fldName As String = ""
+        Dim strValue As String = ""
         Dim cntr As Integer = 0
         Try
             '
@@ -356,45 +356,45 @@ Friend Class dlgOutlook
             If _textSearchFilter.Length = 0 Then
                 '
                 '----- Regular search filters
-                fldName = cboImportance.Text
-                If fldName.Length > 0 Then
-                    filterClause = "Importance_Tag" & " = '" & fldName & "'"
+                strValue = cboImportance.Text
+                If strValue.Length > 0 Then
+                    filterClause = "Importance_Tag" & " = '" & strValue & "'"
                 End If
-                fldName = cboStatus.Text
-                If fldName.Length > 0 Then
+                strValue = cboStatus.Text
+                If strValue.Length > 0 Then
                     If filterClause.Length > 0 Then
-                        filterClause += " AND " & "Read_Status" & " = '" & fldName & "'"
+                        filterClause += " AND " & "Read_Status" & " = '" & strValue & "'"
                     Else
-                        filterClause = "Read_Status" & " = '" & fldName & "'"
+                        filterClause = "Read_Status" & " = '" & strValue & "'"
                     End If
                 End If
-                fldName = txtDate.Text
-                If fldName.Length > 0 Then
+                strValue = txtDate.Text
+                If strValue.Length > 0 Then
                     ' A date adds a clause only if it parses and an operator is chosen. It is
                     ' first reduced to its short date form.
-                    If IsDate(fldName) Then
+                    If IsDate(strValue) Then
                         Dim oper As String = cboOps.Text
                         If oper.Length > 0 Then
-                            fldName = CDate(fldName).ToShortDateString
+                            strValue = CDate(strValue).ToShortDateString
                             If filterClause.Length > 0 Then
                                 filterClause += " AND " & "Full_Date" & " " & _
-                                    oper & " '" & fldName & "'"
+                                    oper & " '" & strValue & "'"
                             Else
                                 filterClause = "Full_Date" & " " & _
-                                    oper & " '" & fldName & "'"
+                                    oper & " '" & strValue & "'"
                             End If
                         End If
                     End If
                 End If
-                fldName = cboSender.Text
-                If fldName.Length > 0 Then
+                strValue = cboSender.Text
+                If strValue.Length > 0 Then
                     ' Apostrophes are doubled for the RowFilter string literal, so ab'c becomes
                     ' ab''c. Importance and status come from fixed lists and are not escaped.
-                    fldName = fldName.Replace("'", "''")
+                    strValue = strValue.Replace("'", "''")
                     If filterClause.Length > 0 Then
-                        filterClause += " AND " & "Sender_Name" & " = '" & fldName & "'"
+                        filterClause += " AND " & "Sender_Name" & " = '" & strValue & "'"
                     Else
-                        filterClause = "Sender_Name" & " = '" & fldName & "'"
+                        filterClause = "Sender_Name" & " = '" & strValue & "'"
                     End If
                 End If
             Else
@@ -434,9 +434,9 @@ Friend Class dlgOutlook
 
                         ' Widths are stored per column under "Width-" plus the column name,
                         ' written by DataGridView1_ColumnWidthChanged.
-                        fldName = GetSetting(_myApp, _sectionKey, "Width-" & dgv.Columns(cntr).Name, "")
-                        If fldName.Length > 0 Then
-                            If IsNumeric(fldName) Then colWidth = CInt(fldName)
+                        strValue = GetSetting(_myApp, _sectionKey, "Width-" & dgv.Columns(cntr).Name, "")
+                        If strValue.Length > 0 Then
+                            If IsNumeric(strValue) Then colWidth = CInt(strValue)
                         Else
 
                             If dgv.Columns(cntr).Name = "Email_Message" Then
