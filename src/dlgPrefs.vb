@@ -92,8 +92,8 @@ Friend Class dlgPrefs
                 .Sorted = True
                 ' with multi-select box checkboxes should automatically be selected
                 .CheckOnClick = True
-                Dim ij As Integer = aFullList.GetUpperBound(0)
-                For iPos = 0 To ij
+                Dim iListEnd As Integer = aFullList.GetUpperBound(0)
+                For iPos = 0 To iListEnd
                     ' Empty entries, such as one left by a trailing pipe, are skipped rather than
                     ' listed as a blank table.
                     If aFullList(iPos).Length > 0 Then
@@ -109,8 +109,8 @@ Friend Class dlgPrefs
                     End If
                 Next
                 ' assign values to the listbox ("selected" items)
-                Dim x As Integer = (.Items.Count - 1)
-                For iPos = 0 To x
+                Dim iEnd As Integer = (.Items.Count - 1)
+                For iPos = 0 To iEnd
                     Dim sKey As String = "|" & .Items(iPos).ToString.Replace(" ", "_") & "|"
                     Dim bSelected As Boolean = sPrefs.Contains(sKey)
                     ' save the value
@@ -177,8 +177,8 @@ Friend Class dlgPrefs
                 .Sorted = True
                 ' with multi-select box, checkboxes should automatically be selected
                 .CheckOnClick = True
-                Dim ij As Integer = aFullList.GetUpperBound(0)
-                For iPos = 0 To ij
+                Dim iListEnd As Integer = aFullList.GetUpperBound(0)
+                For iPos = 0 To iListEnd
                     If aFullList(iPos).Length > 0 Then
                         sTbl = aFullList(iPos).Replace("_", " ")
                         ' exclude system tables
@@ -192,8 +192,8 @@ Friend Class dlgPrefs
                     End If
                 Next
                 ' assign values to the listbox ("selected" items)
-                Dim x As Integer = (.Items.Count - 1)
-                For iPos = 0 To x
+                Dim iEnd As Integer = (.Items.Count - 1)
+                For iPos = 0 To iEnd
                     sTbl = .Items(iPos).ToString.Replace(" ", "_")
                     ' This setting is stored per table, keyed by the underscore form of the name.
                     sPrefs = gPrefs.UserPrefRead(sTbl, "MoreOptionsToolbar", False)
@@ -320,8 +320,8 @@ Friend Class dlgPrefs
                 ' Open as worksheets
                 sPrefs = ""
                 With chkTbls
-                    Dim x As Integer = (.CheckedItems.Count - 1)
-                    For a = 0 To x
+                    Dim iEnd As Integer = (.CheckedItems.Count - 1)
+                    For a = 0 To iEnd
                         Dim sTbl As String = .CheckedItems.Item(a).ToString
                         sTbl = sTbl.Replace(" ", "_")
                         ' Names are joined with a trailing pipe that is trimmed below. For
@@ -334,8 +334,8 @@ Friend Class dlgPrefs
 
                 ' Options Toolbar
                 With chkListOpts
-                    Dim x As Integer = .Items.Count - 1
-                    For a = 0 To x
+                    Dim iEnd As Integer = .Items.Count - 1
+                    For a = 0 To iEnd
                         Dim sTbl As String = .Items(a).ToString
                         ' always add to the toolbar but check the value to see if it should be displayed
                         sPrefs = "0"
