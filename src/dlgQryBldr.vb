@@ -839,13 +839,8 @@ Friend Class dlgQryBldr
     Private Function CreateWhereClause() As String
         Dim result As String = ""
         Dim filterStmt As String = ""
-        Dim m As String = "[" & cboMasterTbl.Text & "]."
-        Dim d As String = ""
 
         Try
-            If cboDetailTbl.Text.Length > 0 Then
-                d = "[" & cboDetailTbl.Text & "]."
-            End If
             With lstWhere
                 For Each item As String In .Items
                     filterStmt &= item & " "
