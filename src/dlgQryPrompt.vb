@@ -1421,8 +1421,8 @@ Friend Class dlgQryPrompt
                             End If
                             _qAry(numQItem) = strValue
                         Else  ' is a checklist box
-                            Dim saveStackQuery_Item1 As String = _qAry(numQItem - 1)
-                            Dim saveStackField_Item2 As String = _qAry(numQItem - 2)
+                            Dim savedOperator As String = _qAry(numQItem - 1)
+                            Dim savedFldName As String = _qAry(numQItem - 2)
                             _qAry(numQItem - 1) = "" ' the operator is written with each item
                             _qAry(numQItem - 2) = "" ' the field name is written with each item
 
@@ -1431,14 +1431,14 @@ Friend Class dlgQryPrompt
                             For Each itm As String In chkListThis.CheckedItems
                                 strItems &= itm & ","
                                 Dim strValueQuoted As String = itm.Replace("'", "''")
-                                If saveStackQuery_Item1 = "LIKE" OrElse saveStackQuery_Item1 = "NOT LIKE" Then
-                                    strValue &= " " & saveStackField_Item2 & " " & saveStackQuery_Item1 & " '%" & strValueQuoted & "%' OR "
+                                If savedOperator = "LIKE" OrElse savedOperator = "NOT LIKE" Then
+                                    strValue &= " " & savedFldName & " " & savedOperator & " '%" & strValueQuoted & "%' OR "
                                 Else
                                     If curFld.ToUpper.Contains("@DATE") Then
                                         strValueQuoted = mData.TranslateDateToQueryString(strValueQuoted)
-                                        strValue &= " " & saveStackField_Item2 & " " & saveStackQuery_Item1 & " " & strValueQuoted & " OR "
+                                        strValue &= " " & savedFldName & " " & savedOperator & " " & strValueQuoted & " OR "
                                     Else
-                                        strValue &= " " & saveStackField_Item2 & " " & saveStackQuery_Item1 & " '" & strValueQuoted & "' OR "
+                                        strValue &= " " & savedFldName & " " & savedOperator & " '" & strValueQuoted & "' OR "
 
                                     End If
                                 End If
