@@ -121,10 +121,10 @@ Friend Class dlgQryPrompt
                 Dim numQ As Integer = _qAry.GetUpperBound(0)
                 numQItem = 0
                 For numQItem = 0 To numQ
-                    Dim thisFldName As String = _qAry(numQItem).Trim
-                    thisFldName = thisFldName.Replace(";", "")
-                    Dim thisFldUpper As String = thisFldName.ToUpper
-                    Select Case thisFldUpper
+                    Dim thisWord As String = _qAry(numQItem).Trim
+                    thisWord = thisWord.Replace(";", "")
+                    Dim thisWordUpper As String = thisWord.ToUpper
+                    Select Case thisWordUpper
                         Case "FROM"
                             If thisTbl.Length = 0 Then
                                 Dim q As Integer = 0
@@ -349,7 +349,7 @@ Friend Class dlgQryPrompt
                                     Dim thisList As ArrayList = ReadDataList(blnGetDistinctValue, thisFld, thisUserTable, "", thisTbl, "MIN")
                                     If thisList IsNot Nothing Then
                                         If thisList.Count > 0 Then
-                                            If thisFldName.ToUpper = "@NUMBER" Then
+                                            If thisWord.ToUpper = "@NUMBER" Then
                                                 If IsNumeric(thisList(0).ToString) Then
                                                     strMinVal = thisList(0).ToString
                                                     If CDbl(strMinVal) Mod 1 > 0 Then
@@ -370,7 +370,7 @@ Friend Class dlgQryPrompt
                                     thisList = ReadDataList(blnGetDistinctValue, thisFld, thisUserTable, "", thisTbl, "MAX")
                                     If thisList IsNot Nothing Then
                                         If thisList.Count > 0 Then
-                                            If thisFldName.ToUpper = "@NUMBER" Then
+                                            If thisWord.ToUpper = "@NUMBER" Then
                                                 If IsNumeric(thisList(0).ToString) Then
                                                     strMaxVal = thisList(0).ToString
                                                     If CDbl(strMaxVal) Mod 1 > 0 Then
@@ -400,10 +400,10 @@ Friend Class dlgQryPrompt
                             numCtrlIndex += 1
                             thisUserField = _qAry(numQItem - 2).Trim
                             thisUserField = thisUserField.Replace("_", " ")
-                            If thisFldName.ToUpper.Contains("@WEEK") Then
+                            If thisWord.ToUpper.Contains("@WEEK") Then
                                 thisUserTable = thisUserField.Substring(0, thisUserField.IndexOf("."))
                                 thisFld = thisUserField.Replace(thisUserTable & ".", "")
-                                If thisFldName.ToUpper.Contains("-SUNDAY") Then
+                                If thisWord.ToUpper.Contains("-SUNDAY") Then
                                     thisUserField = "Week (Sun-Sat) Including " & thisFld
                                 Else
                                     thisUserField = "Week (Mon-Sun) Including " & thisFld
