@@ -281,52 +281,52 @@ Friend Class dlgFloater
         End If
     End Sub
     ''' <summary>
-    ''' filtr is Static, so it keeps its value between key presses. A ControlKey key-down arms it
+    ''' ctrlState is Static, so it keeps its value between key presses. A ControlKey key-down arms it
     ''' (10). The next F, B, I, N, U or S key-down with Ctrl still held runs its command and disarms
     ''' it, and any other key disarms it.
     ''' </summary>
     Private Sub txtRTF_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtRTF.KeyDown
-        Static filtr As Integer
+        Static ctrlState As Integer
         Try
             If _allowEdit Then
                 e.SuppressKeyPress = False
-                If Not e.Control Then filtr = 0
+                If Not e.Control Then ctrlState = 0
                 Select Case e.KeyCode
                     Case Keys.ControlKey
-                        filtr = 10
+                        ctrlState = 10
                     Case Keys.F
-                        If filtr = 10 Then
+                        If ctrlState = 10 Then
                             Call ChangeFont()
-                            filtr = 0
+                            ctrlState = 0
                         End If
                     Case Keys.B
-                        If filtr = 10 Then
+                        If ctrlState = 10 Then
                             Call ShowBoldText()
-                            filtr = 0
+                            ctrlState = 0
                         End If
                     Case Keys.I
-                        If filtr = 10 Then
+                        If ctrlState = 10 Then
                             e.SuppressKeyPress = True
                             Call ShowItalicText()
-                            filtr = 0
+                            ctrlState = 0
                         End If
                     Case Keys.N
-                        If filtr = 10 Then
+                        If ctrlState = 10 Then
                             Call ShowNormalText()
-                            filtr = 0
+                            ctrlState = 0
                         End If
                     Case Keys.U
-                        If filtr = 10 Then
+                        If ctrlState = 10 Then
                             Call ShowUnderlineText()
-                            filtr = 0
+                            ctrlState = 0
                         End If
                     Case Keys.S
-                        If filtr = 10 Then
+                        If ctrlState = 10 Then
                             Call SaveChanges()
-                            filtr = 0
+                            ctrlState = 0
                         End If
                     Case Else
-                        filtr = 0
+                        ctrlState = 0
                 End Select
             Else
                 e.SuppressKeyPress = True
