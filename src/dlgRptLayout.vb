@@ -206,14 +206,14 @@ Friend Class dlgRptLayout
             End If
         End If
     End Sub
-    Private Sub EndUserDesigner1_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub _dsnBuild_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles _dsnBuild.SelectionChanged
         ' Same order as in LoadingForm: the layout toolbar first, because it makes sure the
         ' designer exists.
         SetLayoutToolBar()
         SetReportToolBar()
     End Sub
-    Private Sub EndUserDesigner1_LayoutChanged(ByVal sender As System.Object, ByVal e As DataReports.Design.LayoutChangedArgs) _
+    Private Sub _dsnBuild_LayoutChanged(ByVal sender As System.Object, ByVal e As DataReports.Design.LayoutChangedArgs) _
             Handles _dsnBuild.LayoutChanged
         SetLayoutToolBar()
         SetReportToolBar()
