@@ -238,12 +238,12 @@ Friend Class dlgRptLayout
                 If _dsnBuild.IsDisposed Then _dsnBuild = New DataReports.Design.UserDesigner.EndUserDesigner
             End If
             Me.SuspendLayout()
-            Dim ints As Integer = _dsnBuild.SelectedControlCount
+            Dim selCount As Integer = _dsnBuild.SelectedControlCount
             btnClose.Enabled = True
             btnOpen.Enabled = True
             btnSave.Enabled = True
             btnPageSetup.Enabled = True
-            If ints > 2 Then
+            If selCount > 2 Then
                 btnAlignBtm.Enabled = True
                 btnAlignCtr.Enabled = True
                 btnAlignLeft.Enabled = True
@@ -267,7 +267,7 @@ Friend Class dlgRptLayout
                 btnVertRemove.Enabled = True
                 btnBack.Enabled = True
                 btnSizeToGrid.Enabled = True
-            ElseIf ints = 2 Then
+            ElseIf selCount = 2 Then
                 btnAlignBtm.Enabled = True
                 btnAlignCtr.Enabled = True
                 btnAlignLeft.Enabled = True
@@ -291,7 +291,7 @@ Friend Class dlgRptLayout
                 btnVertRemove.Enabled = True
                 btnBack.Enabled = True
                 btnSizeToGrid.Enabled = True
-            ElseIf ints = 1 Then
+            ElseIf selCount = 1 Then
                 btnAlignBtm.Enabled = False
                 btnAlignCtr.Enabled = False
                 btnAlignLeft.Enabled = False
@@ -315,7 +315,7 @@ Friend Class dlgRptLayout
                 btnBack.Enabled = True
                 btnSizeToGrid.Enabled = True
                 btnFront.Enabled = True
-            ElseIf ints = 0 Then
+            ElseIf selCount = 0 Then
                 btnAlignBtm.Enabled = False
                 btnAlignCtr.Enabled = False
                 btnAlignLeft.Enabled = False
