@@ -149,7 +149,6 @@ Friend Class dlgFloater
                 Optional ByVal listFont As Font = Nothing, Optional ByVal showControlBox As Boolean = True,
                 Optional ByVal stayOnTop As Boolean = False, Optional ByVal showEmailBtn As Boolean = True,
                 Optional ByVal showSaveBtn As Boolean = True, Optional ByVal showClipboardBtn As Boolean = True)
-        Dim idx As Integer = 0
         _OKToClose = True
         Try
             _mySection = "FloaterListbox"

@@ -438,7 +438,6 @@ Friend Class dlgMailbox
   ''' </summary>
   Private Sub MoveItem(ByVal moveUp As Boolean)
     Dim selectedItem As String = ""
-    Dim itemBefore As String = ""
     Dim ctr As Integer = 0
 
     Try

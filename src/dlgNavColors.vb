@@ -269,7 +269,6 @@ Friend Class dlgNavColors
     ''' width and shows the value on its color, while combos, labels and buttons are hidden.
     ''' </summary>
     Friend Sub DisplayNavColors(colorValues As String, colorInts As String, colorField As String)
-        Dim resizeByContent As Boolean = False
         Dim controlsWidth As Integer = ComboBox1.Width
         Dim txtWidth As Integer = TextBox1.Width
         ' With the designer layout, the height is 38 + 80, then 23 per shown row, then 30. For 3

@@ -302,8 +302,6 @@ Friend Class dlgOutlook
         '
         '----- Load the outlook message collection
         Dim includeAttachments As Boolean = False
-        Dim loadDeleted As Boolean = True
-        Dim outlookView As String = ""
         Try
             '
             '----- Get the key outlook message fields
@@ -339,9 +337,6 @@ Friend Class dlgOutlook
     Private Sub LoadDataIntoGrid()
         '
         '----- Set filters on messages
-        Dim excludeColumns As String = "|" & _
-            "Sender_Email_Address" & "|" & _
-            "Subject_Text" & "|"
         Dim filterClause As String = ""
         Dim strValue As String = ""
         Dim cntr As Integer = 0
@@ -770,7 +765,6 @@ Friend Class dlgOutlook
     'new view the selected message...
     Friend Sub DataGridViewDoubleClick(sender As Object, e As EventArgs)
 
-        Dim wasLoaded As Boolean = False
         Dim outKey As String = "'"
         Try
             With DataGridView1

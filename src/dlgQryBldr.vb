@@ -44,10 +44,6 @@ Friend Class dlgQryBldr
     Friend Function ShowQueryBuilder(ByRef dataQry As String, ByRef dataCalc As String, ByRef databaseType As String, ByRef customAction As String, ByRef dataKeyField As String, connStr As String,
                                      dbDisplayType As String, Optional allowATFunctions As Boolean = True) As Boolean
         Dim isOK As Boolean = False
-        Dim iCt As Integer = 0
-        Dim iCol As Integer = 0
-        Dim iRow As Integer = 0
-        Dim iCt1 As Integer = 0
 
         Try
             _connString = connStr
@@ -235,7 +231,6 @@ Friend Class dlgQryBldr
         End Try
     End Sub
     Private Sub SetupInterface()
-        Dim s As String = ""
         Dim arTbls As ArrayList
         Dim arFlds() As String
 

@@ -69,7 +69,6 @@ Friend Class dlgQryPrompt
         Dim blnPeriodEndDate As Boolean = False
         Dim blnSortItems As Boolean = False
         Dim numQItem As Integer = 0
-        Dim numDateRange As Integer = 0
 
         _curConn = currentConnection
         _dbType = databaseType
@@ -1040,7 +1039,6 @@ Friend Class dlgQryPrompt
         Dim maxItemLen As Integer = 0
         Dim strQry As String = ""
         Dim fldType As String = ""
-        Dim blnItemIsArray As Boolean = False
         Dim numLoopCount As Integer = 0
 
         Try
@@ -1101,7 +1099,6 @@ Friend Class dlgQryPrompt
                             fldType = dt.Columns(fldName).DataType.ToString
                             fldType = mData.TranslateSystemTypeToCustom(fldType, False)
 
-                            Dim arrList As New ArrayList
                             For numLoopCount = 0 To dt.Rows.Count - 1
                                 If dt.Rows(numLoopCount)(fldName) IsNot Nothing Then
                                     Dim itmVal As String = dt.Rows(numLoopCount)(fldName).ToString
@@ -1152,7 +1149,6 @@ Friend Class dlgQryPrompt
         Dim retList As New ArrayList
         Dim curWhere As String = ""
         Dim maxItmLen As Integer = 0
-        Dim numResults As Integer = 0
 
         Try
             If fldName.Length > 0 And _lkupTbl IsNot Nothing Then
