@@ -151,11 +151,11 @@ Friend Class dlgMailbox
             destFile = baseFile
           Loop
 
-          Dim f As String = dir + destFile
+          Dim destPath As String = dir + destFile
           ' A file already in the temp folder is not copied onto itself. Otherwise an existing
           ' temp file of that name is overwritten.
-          If filePath <> f Then
-            File.Copy(filePath, f, True)
+          If filePath <> destPath Then
+            File.Copy(filePath, destPath, True)
           End If
 
           If Not .Items.Contains(destFile) Then
@@ -169,7 +169,7 @@ Friend Class dlgMailbox
             Next
 
             _fileNames.Add(destFile)
-            _filePaths.Add(f)
+            _filePaths.Add(destPath)
           End If
         End With
       End If
