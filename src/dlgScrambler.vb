@@ -12,8 +12,7 @@ Friend Class dlgScrambler
 
             _backcolorDark = gPrefs.PrefFormBackColor
             Me.FormBorderStyle = FormBorderStyle.FixedSingle
-            Dim frm As Form = Me
-            gForms.LocateMe(frm, True, "", False, False)
+            gForms.LocateMe(Me, True, "", False, False)
             Me.Show()
         Catch ex As Exception
             gLogs.WriteErrorLog("ShowTextDecrypter" & vbNewLine & ex.Message & vbNewLine & ex.ToString, CStr(True), False)
@@ -22,9 +21,8 @@ Friend Class dlgScrambler
 
 
     Private Sub dlgScrambler_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        Dim frm As Form = Me
         ' Saves the window position so LocateMe can restore it next time.
-        gForms.LocateMeSave(frm, "")
+        gForms.LocateMeSave(Me, "")
     End Sub
 
 
