@@ -1454,13 +1454,11 @@ Friend Class dlgQryPrompt
                         _qAry(numQItem) = strValue
 
                     Case "@TODAY", "'@TODAY'", "#@TODAY#"
-                        Dim strToday As String = mData.TranslateDateToQueryString(Date.Today, isSQL, True)
-                        _qAry(numQItem) = strToday
+                        _qAry(numQItem) = mData.TranslateDateToQueryString(Date.Today, isSQL, True)
                         _userSelections += previousField.Replace("_", " ") & " = Today, "
 
                     Case "@YESTERDAY", "'@YESTERDAY'", "#@YESTERDAY#"
-                        Dim strYesterday As String = mData.TranslateDateToQueryString(DateAdd(DateInterval.Day, -1, Date.Today), isSQL, True)
-                        _qAry(numQItem) = strYesterday
+                        _qAry(numQItem) = mData.TranslateDateToQueryString(DateAdd(DateInterval.Day, -1, Date.Today), isSQL, True)
                         _userSelections += previousField.Replace("_", " ") & " = Yesterday, "
 
                     Case "@1YEARAGO", "@2YEARSAGO", "'@1YEARAGO'", "'@2YEARSAGO'", "#@1YEARAGO#", "#@2YEARSAGO#"
