@@ -417,8 +417,8 @@ Friend Class dlgReplicate
         Dim sTables() As String = Nothing
         Dim sDirection As String = cboDirection.Text
         Dim sReadMe As String = ""
-        Dim iDBToMe As Long = 0             ' count records
-        Dim iDBFromMe As Long = 0           ' count records
+        Dim iToTarget As Long = 0             ' count records
+        Dim iToSource As Long = 0           ' count records
         Dim iRow As Integer = 0         ' counter
 
         Try
@@ -445,16 +445,16 @@ Friend Class dlgReplicate
                 ' Source to target always runs before target to source. Both use the same checked
                 ' tables.
                 If sDirection = "Both Directions" OrElse sDirection = "Source to Target" Then
-                    iDBToMe = SynchronizeDatabases(sSourceDB, sTargetDB, True, "", False, sTables, "", "", True)
-                    sReadMe = FormatNumber(iDBToMe, 0) & " Records Synched (Source to Target)" & vbCrLf
+                    iToTarget = SynchronizeDatabases(sSourceDB, sTargetDB, True, "", False, sTables, "", "", True)
+                    sReadMe = FormatNumber(iToTarget, 0) & " Records Synched (Source to Target)" & vbCrLf
                 End If
                 If sDirection = "Both Directions" OrElse sDirection = "Target to Source" Then
-                    iDBFromMe = SynchronizeDatabases(sTargetDB, sSourceDB, True, "", False, sTables, "", "", True)
-                    sReadMe &= FormatNumber(iDBFromMe, 0) & " Records Synched (Target to Source)" & vbCrLf
+                    iToSource = SynchronizeDatabases(sTargetDB, sSourceDB, True, "", False, sTables, "", "", True)
+                    sReadMe &= FormatNumber(iToSource, 0) & " Records Synched (Target to Source)" & vbCrLf
                 End If
                 ' The counts are summed, for example 12 source-to-target and 3 target-to-source
                 ' give "Total Records Synchronized: 15".
-                sReadMe &= "Total Records Synchronized: " & FormatNumber(iDBToMe + iDBFromMe, 0)
+                sReadMe &= "Total Records Synchronized: " & FormatNumber(iToTarget + iToSource, 0)
 
                 MessageBox.Show(sReadMe, "Synchronization Complete", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End With
