@@ -305,7 +305,7 @@ Friend Class dlgOutlook
         Try
             '
             '----- Get the key outlook message fields
-            ShowProgressBar(True)
+            ShowWaitCursor(True)
             ' The email-chain option is read only here, so changing the checkbox takes effect on
             ' the next load.
             _dtTbl = CreateDataTableFromOutlook(_includeEmailChain, includeAttachments, True, True)
@@ -330,7 +330,7 @@ Friend Class dlgOutlook
         Catch ex As Exception
             WriteErrorLog(ex.Message, ex.ToString, False)
         Finally
-            ShowProgressBar(False)
+            ShowWaitCursor(False)
         End Try
 
     End Sub
@@ -343,7 +343,7 @@ Friend Class dlgOutlook
         Try
             '
             '----- Create the filtered recordset and attach to the datagrid
-            ShowProgressBar(True)
+            ShowWaitCursor(True)
             ' ColumnWidthChanged saves widths only while this is True. Keeping it False during
             ' setup stops the widths set in code from overwriting the user's saved widths. The
             ' Finally block sets it back even if loading fails.
@@ -469,7 +469,7 @@ Friend Class dlgOutlook
         Finally
             _isLoaded = True
             ShowRowCount()
-            ShowProgressBar(False)
+            ShowWaitCursor(False)
         End Try
 
     End Sub
@@ -501,10 +501,10 @@ Friend Class dlgOutlook
         End If
 
     End Sub
-    Private Sub ShowProgressBar(runIt As Boolean)
+    Private Sub ShowWaitCursor(showWait As Boolean)
         '
         '----- Set process cursor
-        If runIt Then
+        If showWait Then
             Me.Cursor = Cursors.WaitCursor
         Else
             Me.Cursor = Cursors.Default
@@ -603,7 +603,7 @@ Friend Class dlgOutlook
             searchText = InputBox("Enter the text to search for (NOT Case-Sensitive):",
                                   "Text Search", searchText)
             If searchText.Length > 0 Then
-                ShowProgressBar(True)
+                ShowWaitCursor(True)
                 '
                 '----- Get filter values
                 ShowMessage("Search Text = " & searchText)
@@ -646,7 +646,7 @@ Friend Class dlgOutlook
         Catch ex As Exception
             WriteErrorLog(ex.Message, ex.ToString, False)
         Finally
-            ShowProgressBar(False)
+            ShowWaitCursor(False)
         End Try
 
     End Sub
