@@ -1,3 +1,0 @@
-Partial Class objTbl
-
-End Class
