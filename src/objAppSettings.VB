@@ -138,7 +138,7 @@ Friend Class objAppSettings
                 bIncludeBlank = True : bIncludeAll = True
 
                 If fldControls(i) = "cbo-refresh" Or fldControls(i) = "cbo-refresh-" Then
-                    RunToolsOption(sName, "", "", 300, "")
+                    RunToolsOption(sName, "", "", gBase.ACTION_COMBOBOXREFRESH, "")
                 ElseIf fldControls(i) = "txt" Or fldControls(i).StartsWith("txt") Then
                     TypeAheadFillList(sName)
                 Else

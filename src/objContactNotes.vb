@@ -211,7 +211,7 @@ Friend Class objContactNotes
                 ' Matches "cbo-refresh" with or without the trailing dash. These combos are
                 ' reloaded through RunToolsOption action 300.
                 If ctls(I) = "cbo-refresh" Or ctls(I) = "cbo-refresh-" Then
-                    RunToolsOption(Fld, "", "", 300, "")
+                    RunToolsOption(Fld, "", "", gBase.ACTION_COMBOBOXREFRESH, "")
                 ElseIf ctls(I) = "txt" Or ctls(I).StartsWith("txt") Then
                     TypeAheadFillList(Fld)
                 Else

@@ -1100,7 +1100,7 @@ Friend Class objContacts
                 ' Only cbo-refresh controls get their list from RunToolsOption (action 300). Every
                 ' control whose type starts with "txt" gets type-ahead items instead.
                 If arControls(icnt) = "cbo-refresh" Or arControls(icnt) = "cbo-refresh-" Then
-                    RunToolsOption(curFld, "", "", 300, "")
+                    RunToolsOption(curFld, "", "", gBase.ACTION_COMBOBOXREFRESH, "")
                 ElseIf arControls(icnt) = "txt" Or arControls(icnt).StartsWith("txt") Then
                     TypeAheadFillList(curFld)
                 Else

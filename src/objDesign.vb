@@ -126,7 +126,7 @@ Class objDesign
                 ' they would be filled from ReadFieldList instead of through RunToolsOption with
                 ' action 300, which loads the parent table's active rows.
                 If fldCntls(i) = "cbo-refresh" Or fldCntls(i) = "cbo-refresh-" Then
-                    Me.RunToolsOption(fldName, "", "", 300, "")
+                    Me.RunToolsOption(fldName, "", "", gBase.ACTION_COMBOBOXREFRESH, "")
 
                 ElseIf fldCntls(i) = "txt" Or fldCntls(i).StartsWith("txt") Then
                     TypeAheadFillList(fldName)
@@ -250,7 +250,7 @@ Class objDesign
                 Case Else
                     Select Case ctrlAction
 
-                        Case 200
+                        Case gBase.ACTION_COMBOBOXCHANGED
 
                             Dim parentTable As String = ""
                             Dim parentKeyField As String = ""
@@ -272,7 +272,7 @@ Class objDesign
                             _cFlds.SetFieldValue(parentKeyID, parentKeyField)
                             If fieldName = _parentNavFld Then _parentRecordKeyID = parentKeyID
 
-                        Case 300
+                        Case gBase.ACTION_COMBOBOXREFRESH
 
                             Dim filterFld As String = FILTER_ACTIVE
                             Dim fieldList As ArrayList = Nothing
@@ -290,11 +290,11 @@ Class objDesign
                             End Select
 
 
-                        Case 400
+                        Case gBase.ACTION_COMBOBOXREFRESHEDIT
 
                             runSystemEvents = True
 
-                        Case 500
+                        Case gBase.ACTION_BTNBROWSE
 
                             Dim currentValue As String = _cFlds.GetFieldValue(fieldName)
                             Dim fName As String = ShowOpenDialog("Choose File", "*.*", currentValue)
@@ -302,7 +302,7 @@ Class objDesign
                             ' A cancelled or empty choice leaves the field as it was.
                             If fName.Length > 0 Then _cFlds.SetFieldValue(fName, fieldName)
 
-                        Case 600
+                        Case gBase.ACTION_BTNCUSTOM
 
                             Select Case fieldName
                                 Case ""
@@ -392,11 +392,11 @@ Class objDesign
                                     End If
                             End Select
 
-                        Case 800
+                        Case gBase.ACTION_BTNCOLOR
 
                             gBase.ShowColorDialog(_cFlds, fieldName, fieldValue)
 
-                        Case 900
+                        Case gBase.ACTION_LISTBOXDBLCLICK
 
                             Select Case fieldName
                                 Case _storageField

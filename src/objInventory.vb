@@ -187,7 +187,7 @@ Friend Class objInventory
                     showBlank = True
                     sortList = True
                     If fldControls(i) = "cbo-refresh" Or fldControls(i) = "cbo-refresh-" Then
-                        RunToolsOption(fldName, "", "", 300, "")
+                        RunToolsOption(fldName, "", "", gBase.ACTION_COMBOBOXREFRESH, "")
 
                     ElseIf fldControls(i) = "txt" Or fldControls(i).StartsWith("txt") Then
                         TypeAheadFillList(fldName)
@@ -269,9 +269,9 @@ Friend Class objInventory
                 Case Else
                     Select Case ctrlAction
 
-                        Case 100 ' Lookup exisiting data
+                        Case gBase.ACTION_TEXTBOXLOSTFOCUS ' Lookup exisiting data
 
-                        Case 200 ' Set the ID by the navigator name
+                        Case gBase.ACTION_COMBOBOXCHANGED ' Set the ID by the navigator name
 
                             Dim table As String = ""
                             Dim keyFld As String = ""
@@ -297,7 +297,7 @@ Friend Class objInventory
                             If fieldValue.Length > 0 Then keyID = ReadKeyByNavigatorValue(table, navFld, fieldValue, False)
                             _cFlds.SetFieldValue(keyID, keyFld, "")
 
-                        Case 300 ' Refresh the dropdown
+                        Case gBase.ACTION_COMBOBOXREFRESH ' Refresh the dropdown
 
                             Dim cboList As New ArrayList
 
@@ -319,7 +319,7 @@ Friend Class objInventory
                             _cFlds.FillComboListBox(cboList, fieldName, True, True, False)
                             cboList.Clear()
 
-                        Case 400 ' Add/Edit Combo
+                        Case gBase.ACTION_COMBOBOXREFRESHEDIT ' Add/Edit Combo
 
                             Dim table As String = ""
                             Dim keyFld As String = ""
@@ -346,21 +346,21 @@ Friend Class objInventory
                                 End If
                             End If
 
-                        Case 500
+                        Case gBase.ACTION_BTNBROWSE
 
-                        Case 600
+                        Case gBase.ACTION_BTNCUSTOM
 
-                        Case 700
+                        Case gBase.ACTION_BTNNEWITEM
 
-                        Case 800 ' Show the 32 color chart
+                        Case gBase.ACTION_BTNCOLOR ' Show the 32 color chart
 
                             gBase.ShowColorDialog(_cFlds, fieldName, fieldValue)
 
-                        Case 900
+                        Case gBase.ACTION_LISTBOXDBLCLICK
 
-                        Case 915
+                        Case gBase.ACTION_CHECKLISTBOXCLICK
 
-                        Case 910
+                        Case gBase.ACTION_CHECKBOXCHANGED
 
                         Case Else
 

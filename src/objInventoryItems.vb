@@ -159,7 +159,7 @@ Friend Class objInventoryItems
     ''' </summary>
     Friend Overrides Sub FillLists(ByRef cFlds As ctrlFlds)
         Try
-            RunToolsOption(_parentNavFld, "", "", 300, "")
+            RunToolsOption(_parentNavFld, "", "", gBase.ACTION_COMBOBOXREFRESH, "")
             FillListBoxes(cFlds, New ArrayList)
         Catch ex As Exception
             gLogs.WriteToLog(ex, True, "")
@@ -173,13 +173,13 @@ Friend Class objInventoryItems
             ' Only the parent navigator field has actions here.
             If fieldName <> _parentNavFld Then Exit Try
             Select Case ctrlAction
-                Case 200    'parent chosen: an empty value clears the parent key
+                Case gBase.ACTION_COMBOBOXCHANGED    'parent chosen: an empty value clears the parent key
                     Dim tempKeyValue As String = ""
                     If fieldValue.Length > 0 Then
                         tempKeyValue = gBase.ReadKeyByNavigatorValue(_parentTable, fieldName, fieldValue, False)
                     End If
                     _cFlds.SetFieldValue(tempKeyValue, _parentKeyFld, "")
-                Case 300    'read/reset list of active Inventory records
+                Case gBase.ACTION_COMBOBOXREFRESH    'read/reset list of active Inventory records
                     Dim arrFldlist As ArrayList = gBase.ReadFieldList(_parentTable, fieldName, mData.FILTER_ACTIVE, "", False, False)
                     _cFlds.FillComboListBox(arrFldlist, fieldName, True, True, False)
                     arrFldlist.Clear()

@@ -189,7 +189,7 @@ Friend Class objLedger
                     doFill = True
 
                     If btns(i) = "cbo-refresh" Or btns(i) = "cbo-refresh-" Then
-                        RunToolsOption(tFld, "", "", 300, "")
+                        RunToolsOption(tFld, "", "", gBase.ACTION_COMBOBOXREFRESH, "")
                     ElseIf btns(i) = "txt" Or btns(i).StartsWith("txt") Then
                         TypeAheadFillList(tFld)   ' must call this method to process typeahead fields 
                     Else

@@ -202,7 +202,7 @@ Friend Class objSysAttach
                 addBlankFirst = True
                 addNotNow = True
                 If ctrlList(i) = "cbo-refresh" Or ctrlList(i) = "cbo-refresh-" Then
-                    RunToolsOption(fldName, "", "", 300, "")
+                    RunToolsOption(fldName, "", "", gBase.ACTION_COMBOBOXREFRESH, "")
 
                 Else
                     ' Any control name starting with txt, such as txt-ro or txt-browse, gets a
@@ -302,7 +302,7 @@ Friend Class objSysAttach
                     PasteFromClipboard(False)
                 Case Else
                     Select Case ctrlAction
-                        Case 500
+                        Case gBase.ACTION_BTNBROWSE
                             'this code runs at designtime through PopulateEditFormFromTable in cFormEdit when the form for the table is loaded
                             'used for placing special events on a form (extra labels and buttons)
                             'if an invalid fieldName is used, the label or button text is replaced with the text between the "<" and ">" symbols

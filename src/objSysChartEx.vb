@@ -323,7 +323,7 @@ Class objSysChartEx
 					'get the tag (command to lookup information was stored in collection together with the fieldname)
 					If allControls(x) = "cbo-refresh" Or allControls(x) = "cbo-refresh-" Then
 						'refreshes the pick list with the most current values
-						RunToolsOption(fldName, "", "", 300, "")
+						RunToolsOption(fldName, "", "", gBase.ACTION_COMBOBOXREFRESH, "")
 					ElseIf allControls(x) = "txt" Or allControls(x).StartsWith("txt") Then
 						'if this is a typeahead field, get the list of values from the typeahead table (tblAutoFill)
 						'the typeahead table is updates when data is posted or cleared
@@ -433,8 +433,8 @@ Class objSysChartEx
 				Case Else
 					Select Case ctrlAction
 						'---------------------------------------
-						Case 100
-						Case 200
+						Case gBase.ACTION_TEXTBOXLOSTFOCUS
+						Case gBase.ACTION_COMBOBOXCHANGED
 							'---------------------------------------
 							Dim tblName As String = ""
 							Dim keyFld As String = ""
@@ -449,7 +449,7 @@ Class objSysChartEx
 							If fieldValue.Length > 0 Then keyID = ReadKeyByNavigatorValue(tblName, fieldName, fieldValue, False)
 							'here is where you would call a form and pass on the id number
 							_cFlds.SetFieldValue(keyID, keyFld, "")
-						Case 300
+						Case gBase.ACTION_COMBOBOXREFRESH
 							'---------------------------------------
 							Dim tblList As New ArrayList
 							Select Case fieldName
@@ -463,7 +463,7 @@ Class objSysChartEx
 							tblList.Clear()
 
 							'---------------------------------------
-						Case 400
+						Case gBase.ACTION_COMBOBOXREFRESHEDIT
 							Dim tbl As String = ""
 							Dim keyFld As String = ""
 							Dim isSingle As Boolean = (fieldValue.Length = 0)
@@ -474,8 +474,8 @@ Class objSysChartEx
 									Exit Try
 							End Select
 							'---------------------------------------
-						Case 500
-						Case 600
+						Case gBase.ACTION_BTNBROWSE
+						Case gBase.ACTION_BTNCUSTOM
 							Select Case fieldName
 								Case "Data_Query"
 									EditDataQuery(_cFlds, False)
@@ -503,18 +503,18 @@ Class objSysChartEx
 									Exit Select
 							End Select
 							'---------------------------------------
-						Case 700
+						Case gBase.ACTION_BTNNEWITEM
 							'---------------------------------------
-						Case 750
+						Case gBase.ACTION_BTNCUSTOMNEWITEM
 							'---------------------------------------
-						Case 800
+						Case gBase.ACTION_BTNCOLOR
 							gBase.ShowColorDialog(_cFlds, fieldName, fieldValue)
 							'---------------------------------------
-						Case 900
+						Case gBase.ACTION_LISTBOXDBLCLICK
 							'---------------------------------------
-						Case 915
+						Case gBase.ACTION_CHECKLISTBOXCLICK
 							'---------------------------------------
-						Case 910
+						Case gBase.ACTION_CHECKBOXCHANGED
 							Select Case fieldName
 								Case "Use_Current_Connection"
 									' Only "Yes" copies the current database type, name and

@@ -173,7 +173,7 @@ Friend Class objSysSecurity
                 useNone = True
                 useAll = True
                 If ctrls(i) = "cbo-refresh" Or ctrls(i) = "cbo-refresh-" Then
-                    RunToolsOption(fldName, "", "", 300, "")
+                    RunToolsOption(fldName, "", "", gBase.ACTION_COMBOBOXREFRESH, "")
                 ElseIf ctrls(i) = "txt" Or ctrls(i).StartsWith("txt") Then
                     TypeAheadFillList(fldName)
                 Else

@@ -404,11 +404,11 @@ Friend Class objSystemRep
 
                     End Select
 
-                Case 915
+                Case gBase.ACTION_CHECKLISTBOXCLICK
                     'catches when the external edit (form #) toolbar/menu item has been clicked
 
 
-                Case 910
+                Case gBase.ACTION_CHECKBOXCHANGED
                     'catches when a toolbar/menu item has resaved the tool options
 
 

@@ -536,11 +536,11 @@ Partial Friend Class objTbl
     'as parameters when these events are fired in
     'the ctrlFldName
     Private Sub _cFlds__TextBoxLostFocus(fieldName As String, selectedValue As String) Handles _cFlds._TextBoxLostFocus, _nFlds._TextBoxLostFocus
-        RunToolsOption(fieldName, "", selectedValue, 100, "")
+        RunToolsOption(fieldName, "", selectedValue, gBase.ACTION_TEXTBOXLOSTFOCUS, "")
     End Sub
 
     Private Sub _cFlds__ComboBoxValueChanged(fieldName As String, selectedValue As String) Handles _cFlds._ComboBoxValueChanged, _nFlds._ComboBoxValueChanged
-        RunToolsOption(fieldName, "", selectedValue, 200, "")
+        RunToolsOption(fieldName, "", selectedValue, gBase.ACTION_COMBOBOXCHANGED, "")
     End Sub
 
     ''' <summary>
@@ -549,15 +549,15 @@ Partial Friend Class objTbl
     Private Sub _cFlds__CheckBoxValueChanged(fieldName As String, isChecked As Boolean) Handles _cFlds._CheckBoxValueChanged, _nFlds._CheckBoxValueChanged
         Dim selectedValue As String = "No"
         If isChecked Then selectedValue = "Yes"
-        RunToolsOption(fieldName, "", selectedValue, 910, "")
+        RunToolsOption(fieldName, "", selectedValue, gBase.ACTION_CHECKBOXCHANGED, "")
     End Sub
 
     Private Sub _cFlds__CheckedListBoxClick(fieldName As String) Handles _cFlds._CheckedListBoxClick, _nFlds._CheckedListBoxClick
-        RunToolsOption(fieldName, "", "", 915, "")
+        RunToolsOption(fieldName, "", "", gBase.ACTION_CHECKLISTBOXCLICK, "")
     End Sub
 
     Private Sub _cFlds__ButtonClickBrowse(fieldName As String) Handles _cFlds._ButtonClickBrowse, _nFlds._ButtonClickBrowse
-        RunToolsOption(fieldName, "", "", 500, "")
+        RunToolsOption(fieldName, "", "", gBase.ACTION_BTNBROWSE, "")
     End Sub
 
     ''' <summary>
@@ -584,22 +584,22 @@ Partial Friend Class objTbl
             End If
         End If
 
-        RunToolsOption(fieldName, buttonText, "", 600, "")
+        RunToolsOption(fieldName, buttonText, "", gBase.ACTION_BTNCUSTOM, "")
     End Sub
 
     Private Sub _cFlds__ButtonClickColor(fieldName As String, fieldValue As String) Handles _cFlds._ButtonClickColor, _nFlds._ButtonClickColor
-        RunToolsOption(fieldName, "", fieldValue, 800, "")
+        RunToolsOption(fieldName, "", fieldValue, gBase.ACTION_BTNCOLOR, "")
     End Sub
 
     Private Sub _cFlds__ListBoxDoubleClick(fieldName As String, isEnabled As Boolean) Handles _cFlds._ListBoxDoubleClick, _nFlds._ListBoxDoubleClick
-        RunToolsOption(fieldName, "", isEnabled.ToString, 900, "")
+        RunToolsOption(fieldName, "", isEnabled.ToString, gBase.ACTION_LISTBOXDBLCLICK, "")
     End Sub
 
     ''' <summary>
     ''' The selected index goes in the second argument and the top index in the last, both as text.
     ''' </summary>
     Private Sub _cFlds__ListBoxItmSelected(fieldName As String, isEnabled As Boolean, selectedIndex As Integer, topIndex As Integer) Handles _cFlds._ListBoxItemSelected, _nFlds._ListBoxItemSelected
-        RunToolsOption(fieldName, selectedIndex.ToString, isEnabled.ToString, 902, topIndex.ToString)
+        RunToolsOption(fieldName, selectedIndex.ToString, isEnabled.ToString, gBase.ACTION_LISTBOXITMSELECTED, topIndex.ToString)
     End Sub
 
     Private Sub _cFlds__RequestAddAttachments(ByRef documentsAdded As Boolean, parentKeyID As String, parentTable As String) Handles _cFlds._RequestAddAttachments, _nFlds._RequestAddAttachments
@@ -607,7 +607,7 @@ Partial Friend Class objTbl
     End Sub
 
     Private Sub _cflds__RequestRTFEdit(fieldName As String, isEnabled As Boolean) Handles _cFlds._RequestRTFEdit
-        RunToolsOption(fieldName, "", isEnabled.ToString, 905, "")
+        RunToolsOption(fieldName, "", isEnabled.ToString, gBase.ACTION_RTFCTRLDBLCLICK, "")
     End Sub
 
     Private Sub _cFlds__RequestDefaultValue(ByRef defaultValue As String, fieldName As String) Handles _cFlds._RequestDefaultValue, _nFlds._RequestDefaultValue
@@ -702,14 +702,14 @@ Partial Friend Class objTbl
     End Sub
 
     Private Sub _cFlds__RequestRefreshAddEditItem(ByRef navigatorValue As String, fieldName As String) Handles _cFlds._RequestRefreshAddEditItem, _nFlds._RequestRefreshAddEditItem
-        RunToolsOption(fieldName, "", navigatorValue, 400, "")
+        RunToolsOption(fieldName, "", navigatorValue, gBase.ACTION_COMBOBOXREFRESHEDIT, "")
     End Sub
 
     Private Sub _cFlds__RequestRefreshList(fieldName As String) Handles _cFlds._RequestRefreshList, _nFlds._RequestRefreshList
         Try
             ' An empty field name refreshes every list, using _nFlds when it exists.
             If fieldName.Length > 0 Then
-                RunToolsOption(fieldName, "", "", 300, "")
+                RunToolsOption(fieldName, "", "", gBase.ACTION_COMBOBOXREFRESH, "")
             Else
                 gWait.ShowProgressBar("Refreshing Lists...")
                 If _nFlds IsNot Nothing Then

@@ -650,7 +650,7 @@ Partial Friend Class objTbl
                             End If
                         End If
 
-                        If runOK Then RunToolsOption(_storageField, actionName, "", 600, recordKeyID)
+                        If runOK Then RunToolsOption(_storageField, actionName, "", gBase.ACTION_BTNCUSTOM, recordKeyID)
 
                 End Select
 

@@ -699,7 +699,7 @@ Partial Friend Class objTbl
     End Sub
 
     Private Sub _sheet__RequestOptionClicked(tableName As String, buttonText As String) Handles _sheet._RequestOptionClicked, _altSheet._RequestOptionClicked, _splitSheet._RequestOptionClicked
-        RunToolsOption("", buttonText, "", 600, "")
+        RunToolsOption("", buttonText, "", gBase.ACTION_BTNCUSTOM, "")
     End Sub
 
     Private Sub _sheet__RequestNewItemClicked(tableName As String, buttonText As String) Handles _sheet._RequestNewItemClicked, _altSheet._RequestNewItemClicked, _splitSheet._RequestNewItemClicked
@@ -716,7 +716,7 @@ Partial Friend Class objTbl
             currentPKey = _sheet.CurrentRecordKeyID
         End If
 
-        RunToolsOption("", buttonText, "", 700, currentPKey)
+        RunToolsOption("", buttonText, "", gBase.ACTION_BTNNEWITEM, currentPKey)
     End Sub
 
     Private Sub _sheet__RequestNewCustomButtonClick(tableName As String, buttonText As String) Handles _sheet._RequestNewCustomButtonClick
@@ -724,7 +724,7 @@ Partial Friend Class objTbl
 
         ' the only option type currently implemented are tool options
         ' tool options are an optional function set in table design and attached to worksheets.
-        RunToolsOption("", buttonText, "", 750, "")
+        RunToolsOption("", buttonText, "", gBase.ACTION_BTNCUSTOMNEWITEM, "")
 
     End Sub
 

@@ -76,7 +76,7 @@ Partial Friend Class objTbl
     Private Sub _fPage__RequestOptionClicked(ByVal selectedKey As String, ByVal optionText As String) Handles _fPage._RequestOptionClicked
 
         'handle the custom option button click
-        RunToolsOption("", optionText, "", 600, selectedKey)
+        RunToolsOption("", optionText, "", gBase.ACTION_BTNCUSTOM, selectedKey)
 
     End Sub
 
@@ -187,7 +187,7 @@ Partial Friend Class objTbl
         ' Errors raised while running the custom option are ignored here.
         On Error Resume Next
 
-        RunToolsOption("", itemText, "", 600, "")
+        RunToolsOption("", itemText, "", gBase.ACTION_BTNCUSTOM, "")
 
     End Sub
 
