@@ -745,7 +745,7 @@ Partial Friend Class objTbl
                         'Save each copied record:
                         For c = 0 To _newTbl.Rows.Count - 1
                             ' The progress text reads like "2 of 3".
-                            BeforeSavingCopiedRecord(_newTbl.Rows(c), targRow, selectedKey, CInt(c + 1).ToString & " of " & addedRows.ToString) 'special handling of record and _lastSelectRow object (maintained in baseObject, not dataObjects)
+                            BeforeSavingCopiedRecord(_newTbl.Rows(c), targRow, selectedKey, (c + 1).ToString & " of " & addedRows.ToString) 'special handling of record and _lastSelectRow object (maintained in baseObject, not dataObjects)
                             ' A copy that fails validation or duplicate checks is skipped, and its
                             ' key is not used for links or child records.
                             Dim saveSuccess As Integer = SaveDataRow(_newTbl.Rows(c), True, False)
@@ -884,7 +884,7 @@ Partial Friend Class objTbl
                                 ' This runs before the KeyID is replaced, so it receives the row's
                                 ' current KeyID: the source key on the first pass and the previous
                                 ' copy's key on later passes.
-                                BeforeSavingCopiedRecord(dRow, Nothing, dRow.Item(mData.FLD_KEYID).ToString, CInt(x + 1).ToString & " of " & tblCount.ToString)
+                                BeforeSavingCopiedRecord(dRow, Nothing, dRow.Item(mData.FLD_KEYID).ToString, (x + 1).ToString & " of " & tblCount.ToString)
                                 dRow.Item(mData.FLD_KEYID) = mData.CreateUniqueID
                                 dRow.Item(_parentKeyFld) = newParentFilter
                                 dRow.EndEdit()
