@@ -573,8 +573,7 @@ Friend Class objSysSettings
     '   the call this function to delete it by KeyID
     Friend Function DeleteSystemSetting(ByVal systemKey As String) As Boolean
         'deletes an entire record by SystemKey
-        Dim success As Boolean = DeleteRecord("", False, False, False, systemKey, True)
-        Return success
+        Return DeleteRecord("", False, False, False, systemKey, True)
     End Function
 
     '/* App and Replication Primary Keys (Note - can be manually changed using Developer Utilities. Do not change these keys unless you rebuild all databases or you will lose replication connectivity with the master database.)

@@ -515,9 +515,7 @@ Partial Friend Class objTbl
             _lastRecordID = dRow.Item(_navigatorFld).ToString
         End If
 
-        Dim retVal As Boolean = _cNav.UpdateNavigatorWithChange(dRow, isNewRecord, isDeleted)
-
-        Return retVal
+        Return _cNav.UpdateNavigatorWithChange(dRow, isNewRecord, isDeleted)
     End Function
 #End Region
 
