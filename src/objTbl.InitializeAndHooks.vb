@@ -5,7 +5,7 @@ Partial Friend Class objTbl
     ''' see the returned flag.
     ''' </summary>
     Friend Function IsInitialized() As Boolean
-        Dim _ExcludeDeleteds As Boolean = False
+        Dim fldsUpdated As Boolean = False
         Dim i As Integer = 0
         Try
             If Not _isInitialized Then
@@ -96,9 +96,9 @@ Partial Friend Class objTbl
                     If _isChildTable Then _ParentKeyField = _parentKeyFld
                     If mData.ConcatenateNavigatorFields(_navFlds, _listTyps, _navigatorFld, _ParentKeyField,
                                                     _dupCheckFld, _colorFields, _filterFields, _defSort, _fldNames, _fldTypes) Then
-                        If gData.ValidateTable(_ExcludeDeleteds, _connString, _tableName, _fldNames, _fldTypes, _fldLengths, True, True) Then
+                        If gData.ValidateTable(fldsUpdated, _connString, _tableName, _fldNames, _fldTypes, _fldLengths, True, True) Then
                             If mData.IsConnStrSQL(_connString) Then
-                                If gData.ValidateTableStoredProcs(_connString, _navFlds, _tableName, _ExcludeDeleteds) Then
+                                If gData.ValidateTableStoredProcs(_connString, _navFlds, _tableName, fldsUpdated) Then
                                 End If
                             ElseIf mData.IsConnStrSQLIte(_connString) Then
                                 ' For SQLite child tables, the parent-key index is requested on
