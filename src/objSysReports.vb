@@ -1948,12 +1948,12 @@ Class objSysReports
                                         If dataTbl.Rows.Count > 0 Then
 
                                             '3. Write the report file out
-                                            Dim ranFolder As String = CreateUniqueID()
+                                            Dim uniqueName As String = CreateUniqueID()
                                             ' The first 12 characters of CreateUniqueID name the
                                             ' interim file. A shorter ID makes Substring throw,
                                             ' and the batch ends in the Catch.
-                                            ranFolder = ranFolder.Substring(0, 12)
-                                            Dim tmpFilePath As String = tmpDir & ranFolder & ".pdf"
+                                            uniqueName = uniqueName.Substring(0, 12)
+                                            Dim tmpFilePath As String = tmpDir & uniqueName & ".pdf"
                                             ShowProgressBar("Printing " & reportFileName)
                                             ' A target ending in ".pdf" and containing "\" makes
                                             ' PrintPreviewReport write to exactly this path rather
@@ -1964,26 +1964,26 @@ Class objSysReports
                                             ' no file is found, the row is skipped and only its
                                             ' name stays in the batch file.
                                             If File.Exists(tmpFilePath) Then
-                                                Dim doneToPass As Boolean = False
-                                                Dim tmpFolder As String = ""
+                                                Dim nameHasFields As Boolean = False
+                                                Dim targetFile As String = ""
                                                 Dim baseFilePath As String = baseName
                                                 ' A base name with [Field] placeholders is filled
                                                 ' from the list row, so each row gets its own name
                                                 ' and no free-name search is done.
                                                 If baseFilePath.Contains("[") Then
-                                                    doneToPass = True
+                                                    nameHasFields = True
                                                     baseFilePath = ReplaceFieldNamesWithValues(listTbl.Rows(idx), dataFldNames, dataFldTypes, baseName, True, False)
                                                 End If
                                                 baseFilePath = CleanupFileName(baseFilePath)
 
                                                 '4. Build the target file name
                                                 If appendDate Then
-                                                    tmpFolder = exportDir & baseFilePath & dtFormat & ".pdf"
+                                                    targetFile = exportDir & baseFilePath & dtFormat & ".pdf"
                                                 ElseIf prependDate Then
-                                                    tmpFolder = exportDir & dtFormat & baseFilePath & ".pdf"
+                                                    targetFile = exportDir & dtFormat & baseFilePath & ".pdf"
                                                 Else
-                                                    If doneToPass Then
-                                                        tmpFolder = exportDir & baseFilePath & ".pdf"
+                                                    If nameHasFields Then
+                                                        targetFile = exportDir & baseFilePath & ".pdf"
                                                     Else
 
                                                         ' Without placeholders or a date, the first free
@@ -1992,11 +1992,11 @@ Class objSysReports
                                                         ' so on.
                                                         Dim sfx As Integer = 1000000
                                                         Dim app As String = ""
-                                                        tmpFolder = exportDir & baseFilePath & app & ".pdf"
-                                                        Do Until File.Exists(tmpFolder) = False
+                                                        targetFile = exportDir & baseFilePath & app & ".pdf"
+                                                        Do Until File.Exists(targetFile) = False
                                                             sfx += 1
                                                             app = "_" & sfx.ToString
-                                                            tmpFolder = exportDir & baseFilePath & app & ".pdf"
+                                                            targetFile = exportDir & baseFilePath & app & ".pdf"
                                                         Loop
                                                     End If
 
@@ -2013,15 +2013,15 @@ Class objSysReports
                                                     Next
                                                     ' Merged outputs are not added to successCount, so
                                                     ' the final count covers copied files only.
-                                                    If CombineFiles(doneFiles, tmpFolder) Then
+                                                    If CombineFiles(doneFiles, targetFile) Then
                                                         'print files successfully created
                                                     End If
                                                     doneFiles = Nothing
                                                 Else
                                                     ' Overwrite is on, so an existing file with a
                                                     ' placeholder-built or dated name is replaced.
-                                                    File.Copy(tmpFilePath, tmpFolder, True)
-                                                    If File.Exists(tmpFolder) Then
+                                                    File.Copy(tmpFilePath, targetFile, True)
+                                                    If File.Exists(targetFile) Then
                                                         successCount += 1
                                                     End If
                                                 End If
