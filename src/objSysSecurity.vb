@@ -511,9 +511,9 @@ Friend Class objSysSecurity
         SecurityUserIsEditor = False
         Dim isEd As Boolean = False
         Dim isOwn As Boolean = False
-        Dim isRed As Boolean = False
+        Dim isReader As Boolean = False
         Try
-            If UserAccessByTable(isEd, isOwn, isRed, tableName, "") Then SecurityUserIsEditor = isEd
+            If UserAccessByTable(isEd, isOwn, isReader, tableName, "") Then SecurityUserIsEditor = isEd
         Catch ex As Exception
             gLogs.WriteToLog(ex, False, "")
             Return False
