@@ -1026,9 +1026,9 @@ Partial Friend Class objTbl
     ''' goes ahead.
     ''' </summary>
     Private Sub _fPage_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles _fPage.Closing
-        Dim val As Boolean = True
-        BeforeFormClose(val)
-        If Not val Then
+        Dim continueClosing As Boolean = True
+        BeforeFormClose(continueClosing)
+        If Not continueClosing Then
             e.Cancel = True
         Else
             CloseFormPage()
