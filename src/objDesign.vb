@@ -213,8 +213,8 @@ Class objDesign
                         ct = _childTables
                         ' Only the first of several pipe-separated child tables is color-coded.
                         If ct.Contains("|") Then ct = ct.Substring(0, ct.IndexOf("|"))
-                        Dim [tO] As objDesign = gBase.ReferenceToTableObject(promptUser, ct)
-                        If [tO] IsNot Nothing Then [tO].ShowConditionalColorCodes()
+                        Dim childTblObj As objDesign = gBase.ReferenceToTableObject(promptUser, ct)
+                        If childTblObj IsNot Nothing Then childTblObj.ShowConditionalColorCodes()
                     End If
                 Case "Update Tax Rates"
                     UpdateTaxRatesByState(True)
