@@ -1520,7 +1520,7 @@ Class objSysReports
     ''' attributes in the XML and from _Report.Fields("...") calls in its script.
     ''' </summary>
     Friend Sub ReadFieldsFromTemplate(ByRef bAry As Byte(), reportTitle As String)
-        Dim wrk As DataReports.Design.UserDesigner.EndUserDesigner = Nothing
+        Dim rptDesigner As DataReports.Design.UserDesigner.EndUserDesigner = Nothing
         Dim fldList As String = ""
         Dim calcLst As String = ""
         Dim idx As Integer = 0
@@ -1547,9 +1547,9 @@ Class objSysReports
 
                             ' The script text is taken from the loaded report object, not from the
                             ' raw XML scan above.
-                            wrk = New DataReports.Design.UserDesigner.EndUserDesigner()
-                            wrk.LoadLayout(tmpPath)
-                            strXml = CType(wrk.Report, DataReports.dbATReport).Script
+                            rptDesigner = New DataReports.Design.UserDesigner.EndUserDesigner()
+                            rptDesigner.LoadLayout(tmpPath)
+                            strXml = CType(rptDesigner.Report, DataReports.dbATReport).Script
                             If strXml.Length > 0 Then
                                 strXml = strXml.Replace(ControlChars.NewLine, " ")
                                 strXml = strXml.Replace(ControlChars.Tab, " ")
@@ -1633,9 +1633,9 @@ Class objSysReports
             Catch ex As Exception
                 WriteToLog(ex, True, "")
             Finally
-                If wrk IsNot Nothing Then
-                    wrk.Dispose()
-                    wrk = Nothing
+                If rptDesigner IsNot Nothing Then
+                    rptDesigner.Dispose()
+                    rptDesigner = Nothing
                 End If
             End Try
         End If
