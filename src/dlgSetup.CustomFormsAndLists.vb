@@ -47,7 +47,7 @@ Partial Friend Class dlgSetup
     End Sub
 
     Private Sub PreviewForm()
-        Dim isTable As Boolean = False
+        Dim wasInitialized As Boolean = False
         Dim tblName As String = cboFormName.Text
 
         ' Turns the combo text into a table name. "Contact Notes Form" becomes "Contact_Notes",
@@ -59,28 +59,28 @@ Partial Friend Class dlgSetup
             Select Case tblName
                 Case _contactsTblName
                     ' The object is not closed here because ViewRecord shows its form to the user.
-                    Dim contacts As objContacts = gBase.ReferenceToTableObject(isTable, tblName)
+                    Dim contacts As objContacts = gBase.ReferenceToTableObject(wasInitialized, tblName)
                     If contacts IsNot Nothing Then
                         contacts.InitializeDesign()
                         contacts.ViewRecord("", Nothing)
                     End If
 
                 Case _contactNotesTblName
-                    Dim contactnotes As objContactNotes = gBase.ReferenceToTableObject(isTable, tblName)
+                    Dim contactnotes As objContactNotes = gBase.ReferenceToTableObject(wasInitialized, tblName)
                     If contactnotes IsNot Nothing Then
                         contactnotes.InitializeDesign()
                         contactnotes.ViewRecord("", Nothing)
                     End If
 
                 Case _inventoryTblName
-                    Dim inventory As objInventory = gBase.ReferenceToTableObject(isTable, tblName)
+                    Dim inventory As objInventory = gBase.ReferenceToTableObject(wasInitialized, tblName)
                     If inventory IsNot Nothing Then
                         inventory.InitializeDesign()
                         inventory.ViewRecord("", Nothing)
                     End If
 
                 Case _inventoryItmsTblName
-                    Dim inventory_items As objInventoryItems = gBase.ReferenceToTableObject(isTable, tblName)
+                    Dim inventory_items As objInventoryItems = gBase.ReferenceToTableObject(wasInitialized, tblName)
                     If inventory_items IsNot Nothing Then
                         inventory_items.InitializeDesign()
                         inventory_items.ViewRecord("", Nothing)
@@ -119,12 +119,12 @@ Partial Friend Class dlgSetup
     End Sub
 
     Private Sub ReadCustomSettings(tableName As String, Optional sectionTag As String = "")
-        Dim isTable As Boolean = False
+        Dim wasInitialized As Boolean = False
 
         Try
             Select Case tableName
                 Case _contactsTblName
-                    Dim contacts As objContacts = gBase.ReferenceToTableObject(isTable, tableName)
+                    Dim contacts As objContacts = gBase.ReferenceToTableObject(wasInitialized, tableName)
                     If contacts IsNot Nothing Then
                         ' Called before the _fld strings are read so they hold this form's design
                         ' settings.
@@ -140,7 +140,7 @@ Partial Friend Class dlgSetup
                     End If
 
                 Case _contactNotesTblName
-                    Dim contactnotes As objContactNotes = gBase.ReferenceToTableObject(isTable, tableName)
+                    Dim contactnotes As objContactNotes = gBase.ReferenceToTableObject(wasInitialized, tableName)
                     If contactnotes IsNot Nothing Then
                         contactnotes.InitializeDesign()
 
@@ -152,7 +152,7 @@ Partial Friend Class dlgSetup
                     End If
 
                 Case _inventoryTblName
-                    Dim inventory As objInventory = gBase.ReferenceToTableObject(isTable, tableName)
+                    Dim inventory As objInventory = gBase.ReferenceToTableObject(wasInitialized, tableName)
                     If inventory IsNot Nothing Then
                         inventory.InitializeDesign()
 
@@ -164,7 +164,7 @@ Partial Friend Class dlgSetup
                     End If
 
                 Case _inventoryItmsTblName
-                    Dim inventory_items As objInventoryItems = gBase.ReferenceToTableObject(isTable, tableName)
+                    Dim inventory_items As objInventoryItems = gBase.ReferenceToTableObject(wasInitialized, tableName)
                     If inventory_items IsNot Nothing Then
                         inventory_items.InitializeDesign()
 

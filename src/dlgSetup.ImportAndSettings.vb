@@ -166,8 +166,8 @@ Partial Friend Class dlgSetup
                                                                               "", mapTable, "", "", "", "", "", 0, False)
                                     If dt IsNot Nothing Then
 
-                                        Dim tblHasLookups As Boolean = False
-                                        tblObj = gBase.ReferenceToTableObject(tblHasLookups, iTable)
+                                        Dim wasInitialized As Boolean = False
+                                        tblObj = gBase.ReferenceToTableObject(wasInitialized, iTable)
                                         If tblObj IsNot Nothing Then
                                             ' The importing flag stays set while rows are saved
                                             ' into this table object and is cleared before the
@@ -762,7 +762,7 @@ Partial Friend Class dlgSetup
     ''' unchanged.
     ''' </summary>
     Private Sub LoadFormEditor(ByVal tableName As String, Optional ByVal sectionTag As String = "")
-        Dim hasLookups As Boolean = False
+        Dim wasInitialized As Boolean = False
         Dim categoryCnt As Integer = 0
 
         Try
@@ -773,7 +773,7 @@ Partial Friend Class dlgSetup
 
             Select Case tableName
                 Case _contactsTblName
-                    Dim tblObj As objContacts = DirectCast(gBase.ReferenceToTableObject(hasLookups, tableName), objContacts)
+                    Dim tblObj As objContacts = DirectCast(gBase.ReferenceToTableObject(wasInitialized, tableName), objContacts)
                     If tblObj IsNot Nothing Then
                         ' InitializeDesign runs before the field arrays are read so the editor
                         ' receives the table's labels, visibility and groups.
@@ -796,7 +796,7 @@ Partial Friend Class dlgSetup
                     End If
 
                 Case _contactNotesTblName
-                    Dim tblObj As objContactNotes = DirectCast(gBase.ReferenceToTableObject(hasLookups, tableName), objContactNotes)
+                    Dim tblObj As objContactNotes = DirectCast(gBase.ReferenceToTableObject(wasInitialized, tableName), objContactNotes)
                     If tblObj IsNot Nothing Then
                         tblObj.InitializeDesign()
                         With CtrlCustomOpts1
@@ -817,7 +817,7 @@ Partial Friend Class dlgSetup
                     End If
 
                 Case _inventoryTblName
-                    Dim tblObj As objInventory = DirectCast(gBase.ReferenceToTableObject(hasLookups, tableName), objInventory)
+                    Dim tblObj As objInventory = DirectCast(gBase.ReferenceToTableObject(wasInitialized, tableName), objInventory)
                     If tblObj IsNot Nothing Then
                         tblObj.InitializeDesign()
                         With CtrlCustomOpts1
@@ -838,7 +838,7 @@ Partial Friend Class dlgSetup
                     End If
 
                 Case _inventoryItmsTblName
-                    Dim tblObj As objInventoryItems = DirectCast(gBase.ReferenceToTableObject(hasLookups, tableName), objInventoryItems)
+                    Dim tblObj As objInventoryItems = DirectCast(gBase.ReferenceToTableObject(wasInitialized, tableName), objInventoryItems)
                     If tblObj IsNot Nothing Then
                         tblObj.InitializeDesign()
                         With CtrlCustomOpts1

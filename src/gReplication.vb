@@ -928,10 +928,10 @@ Friend NotInheritable Class gReplication
                 isTargBDF = gDataBDF.IsBDFType(targDBName)
                 tableName = tableName.Trim
                 If tableName.Length > 0 Then
-                    Dim isFound As Boolean = False
+                    Dim wasInitialized As Boolean = False
                     ' An unknown table name yields no table object, and the table is skipped with
                     ' a count of 0.
-                    tableObj = gBase.ReferenceToTableObject(isFound, tableName)
+                    tableObj = gBase.ReferenceToTableObject(wasInitialized, tableName)
                     If tableObj IsNot Nothing Then
                         ' The table object is pointed at the target, so lookups and saves below
                         ' act on the target database.

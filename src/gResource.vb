@@ -406,13 +406,13 @@ Friend Class gResource
         Dim recsAdded As Integer = 0
         Dim dtData As DataTable = Nothing   'Resource File Data to be inserted into CurrentConnectionString...
         Dim tableObj As objTbl = Nothing
-        Dim closeTable As Boolean = False
+        Dim wasInitialized As Boolean = False
         Dim fldList() As String = Nothing
         Dim row As Integer = 0
         Dim colPos As Integer = 0
         Try
             If resourceFileConn.Length > 0 Then
-                tableObj = baseTalvelia.gBase.ReferenceToTableObject(closeTable, tableName)
+                tableObj = baseTalvelia.gBase.ReferenceToTableObject(wasInitialized, tableName)
                 If Not tableObj Is Nothing Then
                     dtData = gData.ReadDataTable(resourceFileConn, "SELECT * FROM " & tableName,
                                                  "", tableName, "", "", "", tableFilter, "", 0, False)
@@ -490,7 +490,7 @@ Friend Class gResource
                         ._checkDuplicates = True
                     End With
 
-                    If Not closeTable Then gBase.CloseAppObject(tableName)
+                    If Not wasInitialized Then gBase.CloseAppObject(tableName)
                 End If  'tableObj Is Nothing = False
             End If  'resourceFileConn.Length > 0 = True
 

@@ -110,8 +110,8 @@ Friend NotInheritable Class gTextSearch
 								Dim tsSearchText As String = ""
 								Dim searchFilter As String = ""
 								Dim fieldsToRead As String = ""
-								Dim isTable As Boolean = False
-								Dim obj As objTbl = gBase.ReferenceToTableObject(isTable, tbl)
+								Dim wasInitialized As Boolean = False
+								Dim obj As objTbl = gBase.ReferenceToTableObject(wasInitialized, tbl)
 								If obj IsNot Nothing Then
 									Dim fldNavigator As String = obj._navigatorFld
 									' searchFor is already non-empty, so CreateTextSearchFilter
@@ -174,7 +174,7 @@ Friend NotInheritable Class gTextSearch
 										End If
 										srcData = Nothing
 									End If
-									If isTable = False Then gBase.CloseAppObject(tbl)
+									If wasInitialized = False Then gBase.CloseAppObject(tbl)
 									'now look in the documents if requested
 									If searchDocuments Then
 										Dim docHaving As String = "Is_Image = 'No' AND IsDeleted = 'No'"

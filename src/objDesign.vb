@@ -207,13 +207,13 @@ Class objDesign
                     ChildTablesUpdateParentID(True)
 
                 Case "Color-Code Worksheet"
-                    Dim promptUser As Boolean = False
+                    Dim wasInitialized As Boolean = False
                     Dim ct As String
                     If _childTables.Length > 0 Then
                         ct = _childTables
                         ' Only the first of several pipe-separated child tables is color-coded.
                         If ct.Contains("|") Then ct = ct.Substring(0, ct.IndexOf("|"))
-                        Dim childTblObj As objDesign = gBase.ReferenceToTableObject(promptUser, ct)
+                        Dim childTblObj As objDesign = gBase.ReferenceToTableObject(wasInitialized, ct)
                         If childTblObj IsNot Nothing Then childTblObj.ShowConditionalColorCodes()
                     End If
                 Case "Update Tax Rates"

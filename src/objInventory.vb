@@ -449,8 +449,8 @@ Done:
                                                    markerDeleted As Boolean,
                                                    fieldName As String)
 
-        Dim isNewTable As Boolean = False
-        Dim detailsTbl As objInventoryItems = CType(ReferenceToTableObject(isNewTable, _tblInventoryItems), objInventoryItems)
+        Dim wasInitialized As Boolean = False
+        Dim detailsTbl As objInventoryItems = CType(ReferenceToTableObject(wasInitialized, _tblInventoryItems), objInventoryItems)
         Dim _ownerParentKey As String = _cFlds.GetFieldValue(_keyFld)
         Dim ownerNavigator As String = _cFlds.GetFieldValue(_navigatorFld)
 
