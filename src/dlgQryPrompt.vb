@@ -1447,7 +1447,6 @@ Friend Class dlgQryPrompt
                             Dim strCtrlTag As String = chkListThis.Tag.ToString
                             Dim strAccDesc As String = chkListThis.AccessibleDescription
                             gPrefs.UserPrefSave(strCtrlTag, strAccDesc & "Prompt", strItems, False)
-                            Panel1.Controls.Remove(chkListThis)
                             chkListThis = Nothing
                             _userSelections += " " & strValue & ", "
                         End If

@@ -215,6 +215,21 @@ Public Class ToolTests
         Dim q2 As String = qry
         Assert.False(mData.ShowQueryPrompt(q2, mData.CurrentConnectionString))
         Assert.Equal("CANCELLED", q2)
+
+        OnForm(Of dlgQryPrompt)(
+            Sub(p)
+                For i = 0 To p.CheckedListBox1.Items.Count - 1
+                    p.CheckedListBox1.SetItemChecked(i, p.CheckedListBox1.Items(i).ToString = "QryPrompt Founder's Day")
+                Next
+                p.Panel1.Controls("TextBox2").Text = "one"
+                Dialogs.Answer("OK")
+                p.btnOK.PerformClick()
+                p.Panel1.Controls("TextBox2").Text = "0"
+                p.btnOK.PerformClick()
+            End Sub)
+        Dim q3 As String = "SELECT Holiday_Name FROM System_Holidays WHERE Holiday_Name = @TEXT-OR AND Reference_No >= @NUMBER"
+        Assert.True(mData.ShowQueryPrompt(q3, mData.CurrentConnectionString))
+        Assert.Contains("Holiday_Name = 'QryPrompt Founder''s Day' AND", q3)
     End Sub
 
     <Fact>
