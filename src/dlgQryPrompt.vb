@@ -262,7 +262,6 @@ Friend Class dlgQryPrompt
                             For q = 1990 To numHigh
                                 thisSelectList2.Add(q.ToString)
                             Next
-                            Call AddComboBox("Select Month for " & thisUserField, numCtrlIndex, thisFld, thisUserTable, curKeyID, thisTbl, thisSelectList2)
                             thisSelectList2.Clear()
                             numHigh = Date.Today.Year + 5
                             For q = numHigh To 1990 Step -1

@@ -230,6 +230,16 @@ Public Class ToolTests
         Dim q3 As String = "SELECT Holiday_Name FROM System_Holidays WHERE Holiday_Name = @TEXT-OR AND Reference_No >= @NUMBER"
         Assert.True(mData.ShowQueryPrompt(q3, mData.CurrentConnectionString))
         Assert.Contains("Holiday_Name = 'QryPrompt Founder''s Day' AND", q3)
+
+        OnForm(Of dlgQryPrompt)(
+            Sub(p)
+                p.ComboBox1.Text = "July"
+                p.Panel1.Controls.OfType(Of ComboBox).Where(Function(c) c.Name = "ComboBox2").OrderBy(Function(c) c.Top).First().Text = "2032"
+                p.btnOK.PerformClick()
+            End Sub)
+        Dim q4 As String = "SELECT Holiday_Name FROM System_Holidays WHERE System_Holidays.Holiday_Date = @MONTHYEAR"
+        Assert.True(mData.ShowQueryPrompt(q4, mData.CurrentConnectionString))
+        Assert.Contains(">= '7/1/2032' AND System_Holidays.Holiday_Date <= '7/31/2032'", q4)
     End Sub
 
     <Fact>
