@@ -1710,7 +1710,7 @@ Friend Class dlgQryPrompt
                                 weekStart = DateAdd(DateInterval.Day, -1, weekStart)
                             Loop
                             numSmallVal = mData.TranslateDateToQueryString(weekStart, isSQL, True)
-                            weekStart = DateAdd(DateInterval.Day, 7, weekStart)
+                            weekStart = DateAdd(DateInterval.Day, 6, weekStart)
                             numBigVal = mData.TranslateDateToQueryString(weekStart, isSQL, True)
                             _qAry(numQItem) = numSmallVal & " AND " & _qAry(numQItem - 2) & " <= " & numBigVal
                             Dim numAndOr As String = _qAry(numQItem - 3).ToUpper

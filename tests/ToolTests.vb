@@ -240,6 +240,15 @@ Public Class ToolTests
         Dim q4 As String = "SELECT Holiday_Name FROM System_Holidays WHERE System_Holidays.Holiday_Date = @MONTHYEAR"
         Assert.True(mData.ShowQueryPrompt(q4, mData.CurrentConnectionString))
         Assert.Contains(">= '7/1/2032' AND System_Holidays.Holiday_Date <= '7/31/2032'", q4)
+
+        OnForm(Of dlgQryPrompt)(
+            Sub(p)
+                p.TextBox1.Text = New Date(2032, 7, 4).ToShortDateString
+                p.btnOK.PerformClick()
+            End Sub)
+        Dim q5 As String = "SELECT Holiday_Name FROM System_Holidays WHERE System_Holidays.Holiday_Date >= @WEEK-SUNDAY"
+        Assert.True(mData.ShowQueryPrompt(q5, mData.CurrentConnectionString))
+        Assert.EndsWith(">= '7/4/2032' AND System_Holidays.Holiday_Date <= '7/10/2032'", q5)
     End Sub
 
     <Fact>
