@@ -451,8 +451,8 @@ Friend Class dlgQryPrompt
                     Else
                         theQuery = theQuery.Replace(" = @KEYID", " <> ''")
                     End If
-
-                ElseIf theQuery.Contains("@PROMPT") Then
+                End If
+                If theQuery.Contains("@PROMPT") Then
                     Dim strFront As String = theQuery.Substring(0, theQuery.IndexOf("@PROMPT"))
                     Dim strBack As String = theQuery.Replace(strFront, "")
                     Dim strPrompt As String = strBack.Substring(0, strBack.IndexOf(")"))

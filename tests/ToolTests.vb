@@ -249,6 +249,11 @@ Public Class ToolTests
         Dim q5 As String = "SELECT Holiday_Name FROM System_Holidays WHERE System_Holidays.Holiday_Date >= @WEEK-SUNDAY"
         Assert.True(mData.ShowQueryPrompt(q5, mData.CurrentConnectionString))
         Assert.EndsWith(">= '7/4/2032' AND System_Holidays.Holiday_Date <= '7/10/2032'", q5)
+
+        Dialogs.Answer("OK")
+        Dim q6 As String = "SELECT Holiday_Name FROM System_Holidays WHERE KeyID = @KEYID OR Holiday_Name = '@PROMPT(Name?)'"
+        Assert.True(mData.ShowQueryPrompt(q6, mData.CurrentConnectionString, "k1"))
+        Assert.DoesNotContain("@PROMPT", q6)
     End Sub
 
     <Fact>
