@@ -732,7 +732,7 @@ Friend Class dlgQryPrompt
     End Function
     Private Sub ClearAllControls()
         Try
-            For Each ctrl As Control In Panel1.Controls
+            For Each ctrl As Control In New ArrayList(Panel1.Controls)
                 Select Case ctrl.Name
                     Case "TextBox1", "Label1", "CheckedListBox1", "ComboBox1"
                     Case Else

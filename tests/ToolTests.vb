@@ -254,6 +254,19 @@ Public Class ToolTests
         Dim q6 As String = "SELECT Holiday_Name FROM System_Holidays WHERE KeyID = @KEYID OR Holiday_Name = '@PROMPT(Name?)'"
         Assert.True(mData.ShowQueryPrompt(q6, mData.CurrentConnectionString, "k1"))
         Assert.DoesNotContain("@PROMPT", q6)
+
+        Dim reused As New dlgQryPrompt, names As String = ""
+        OnForm(Of dlgQryPrompt)(Sub(p) p.btnOK.PerformClick())
+        Dim q7 As String = "SELECT Holiday_Name FROM System_Holidays WHERE Holiday_Name LIKE @TEXT AND Holiday_Name LIKE @TEXT AND Holiday_Name LIKE @TEXT"
+        Assert.True(reused.PromptUserWithQuery(q7, mData.CurrentConnectionString, "", ""))
+        OnForm(Of dlgQryPrompt)(
+            Sub(p)
+                names = String.Join(",", p.Panel1.Controls.Cast(Of Control).Select(Function(c) c.Name).OrderBy(Function(n) n))
+                p.btnCancel.PerformClick()
+            End Sub)
+        Dim q8 As String = "SELECT Holiday_Name FROM System_Holidays WHERE Holiday_Name LIKE @TEXT"
+        reused.PromptUserWithQuery(q8, mData.CurrentConnectionString, "", "")
+        Assert.Equal("CheckedListBox1,ComboBox1,Label1,TextBox1", names)
     End Sub
 
     <Fact>
