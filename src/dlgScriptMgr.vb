@@ -194,9 +194,9 @@ Friend Class dlgScriptMgr
                     If numRecs < 0 Then
                         resultsText = "Results = ERROR!"
                     ElseIf qry.ToUpper.StartsWith("UPDATE") Then
-                        ' As the message states, above 9000 rows the change has already been
+                        ' As the message states, from 9000 rows the change has already been
                         ' applied by the first call.
-                        If numRecs > 9000 Then
+                        If numRecs >= 9000 Then
                             resultsText = "The number of rows affected (" & numRecs.ToString & ") exceeded " & vbCrLf &
                                 "the number of locks for this table; consequently the 'test run' for the query was " & vbCrLf &
                                 "skipped and the UPDATE was applied.  If you do NOT want this change for all of these " & vbCrLf &
@@ -226,7 +226,11 @@ Friend Class dlgScriptMgr
                         End If
 
                     Else
-                        If numRecs > 0 Then
+                        ' From 9000 rows the first call has already applied the statement, so it
+                        ' is not offered again.
+                        If numRecs >= 9000 Then
+                            resultsText = "Results = " & numRecs.ToString & " Record(s) Updated"
+                        ElseIf numRecs > 0 Then
                             resultsText = "Results = " & numRecs.ToString & " Record(s) Updated"
                             txtResults.Text = "If run, this will update " & numRecs.ToString & " Record(s)"
                             If MessageBox.Show("Do you want to run this statement?", "Run Query?",

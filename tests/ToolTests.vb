@@ -65,8 +65,19 @@ Public Class ToolTests
             End Sub)
         SysSettings().RunToolsOption("", "Script Manager", "", 600, "")
         Assert.Equal(0L, CLng(Sql("SELECT COUNT(*) FROM ScriptTestNew")))
+        Dialogs.Answer("Yes")
+        OnForm(Of dlgScriptMgr)(
+            Sub(d)
+                d.txtScript.Text = "INSERT INTO ScriptTestNew (Name) WITH RECURSIVE c(x) AS (SELECT 1 UNION ALL SELECT x + 1 FROM c WHERE x < 9000) SELECT 'n' FROM c"
+                d.btnRun.PerformClick()
+                d.btnOK.PerformClick()
+            End Sub)
+        SysSettings().RunToolsOption("", "Script Manager", "", 600, "")
+        Dialogs.Clear()
+        Dim bulkRows As Long = CLng(Sql("SELECT COUNT(*) FROM ScriptTestNew"))
         Sql("DROP TABLE ScriptTestNew")
         Assert.Equal("0 Record(s) Affected", results)
+        Assert.Equal(9000L, bulkRows)
     End Sub
 
     <Fact>
