@@ -483,7 +483,11 @@ Friend NotInheritable Class gFiles
                 ' lp has no window to close; closing it on Mono would end it before the job is queued.
                 If fOpen.StartInfo.FileName = "lp" Then fOpen.WaitForExit()
                 If Not fOpen.HasExited Then
-                    fOpen.WaitForInputIdle()
+                    ' A program without a window (or one that has just ended) cannot be waited on.
+                    Try
+                        fOpen.WaitForInputIdle()
+                    Catch ex As InvalidOperationException
+                    End Try
                     fOpen.CloseMainWindow()
                     fOpen.Close()
                 End If
