@@ -85,14 +85,14 @@ Partial Friend Class objTbl
 						' folders are set up for this table...
 						If recs > 0 Then
 							If _storageField.Length > 0 Then
-								' remove files from storage folder and delete folder
+								' remove files from the record's storage folder and delete folder
 								If StorageFolderVerify(False) Then
-									' _storageFolder is concatenated directly, so it must already
-									' end in a path separator, e.g. "C:\Docs\" & "Parts" & "\"
-									' gives "C:\Docs\Parts\".
-									Dim targetFolder As String = _storageFolder & _tableName & "\"
+									' The record's own folder, as StorageFolderInitiate makes it,
+									' e.g. "C:\Docs\Parts\<KeyID>\".
+									Dim targetFolder As String = IO.Path.Combine(_storageFolder, _tableName) & "\" & selectedKey & "\"
 									If IO.Directory.Exists(targetFolder) Then
 										gFiles.DeleteDirectoryContents(targetFolder)
+										gFiles.DeleteFolder(targetFolder)
 									End If
 								End If
 

@@ -53,6 +53,12 @@ Public Class RecordTests
         inv._fPage.btnSave.PerformClick()
         Assert.Equal("No", Row("Inventory", shelf)("IsDeleted"))
 
+        ' with a storage folder, purging the shelf removes its own files and keeps the desk's
+        Dim store As String = IO.Path.Combine(IO.Path.GetTempPath(), "Store5") & IO.Path.DirectorySeparatorChar
+        For Each k In {shelf, desk}
+            IO.File.WriteAllText(IO.Path.Combine(IO.Directory.CreateDirectory(IO.Path.Combine(store, "Inventory", k)).FullName, "photo.jpg"), k)
+        Next
+        inv._storageField = "Group_Title" : inv._storageFolder = store
         NavView(inv, "<Show All>")
         inv._cNav.SelectNavigatorItem(shelf, True)
         Dialogs.Answer("Yes", "Yes")
@@ -60,9 +66,12 @@ Public Class RecordTests
         NavView(inv, "<Show Deleted>")
         inv._cNav.SelectNavigatorItem(shelf, True)
         inv._fPage.btnDelete.PerformClick()
+        inv._storageField = "" : inv._storageFolder = ""
         NavView(inv, "<Show All>")
         Assert.True(Dialogs.AllAnswered)
         Assert.Null(Row("Inventory", shelf))
+        Assert.False(IO.Directory.Exists(IO.Path.Combine(store, "Inventory", shelf)))
+        Assert.True(IO.File.Exists(IO.Path.Combine(store, "Inventory", desk, "photo.jpg")))
     End Sub
 
     <Fact>
