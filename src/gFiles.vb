@@ -643,7 +643,7 @@ Friend NotInheritable Class gFiles
                         For tPos = 0 To iUpper
                             If Not tList.Contains(subFolders(tPos)) Then
                                 tList.Add(subFolders(tPos))
-                                ReadAllSubFolders(subFolders(tPos)) 'Recursion - will also read subfolders of this subfolder (tPos)
+                                tList.AddRange(ReadAllSubFolders(subFolders(tPos))) 'Recursion - will also read subfolders of this subfolder (tPos)
                             End If
                         Next
                     End If
@@ -651,7 +651,8 @@ Friend NotInheritable Class gFiles
                 End If
             End If
         Catch ex As Exception
-            ' Any error returns an empty list rather than a partial one.
+            ' Any error returns an empty list rather than a partial one; an error in a nested folder
+            ' only leaves out that folder's subfolders.
             tList = New ArrayList
             gLogs.WriteToLog(ex, True, "")
         End Try
