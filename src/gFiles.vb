@@ -822,6 +822,7 @@ Friend NotInheritable Class gFiles
         If otherFolder.Length > 0 Then
             If Directory.Exists(otherFolder) Then
                 tFolder = otherFolder
+                tFiles = Directory.GetFiles(tFolder)
             End If
         End If
 
