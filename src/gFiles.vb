@@ -1013,21 +1013,20 @@ Friend NotInheritable Class gFiles
     End Function
 
     ''' <summary>
-    ''' Fewer than two recorded dates returns currentFileToKeep unchanged. dateList only gains an
-    ''' entry when CompareFileDates finds a new newest file, and the first file scanned is never
-    ''' added.
+    ''' Fewer than two recorded dates returns currentFileToKeep unchanged. CompareFileDates adds
+    ''' every file scanned to dateList.
     ''' </summary>
     Friend Shared Function GetSecondNewestFile(ByRef dateList As ArrayList, ByRef keyList As ArrayList, currentFileToKeep As String) As String
         'dateList and keyList Are lists of the files that have CURRENT FILE DATES as the System.IO.FileInfo.LastWriteTime property
-        'KEYS are also saved in the KeyList as DateAndTime.ToShortDate String + ” = “ + FILE.FullName
+        'KEYS are also saved in the KeyList as DateAndTime.ToString + ” = “ + FILE.FullName
         Dim fileToKeep As String = currentFileToKeep
         Dim i As Integer = 0
         Try
             If dateList.Count > 1 Then
                 'sorts files LOWEST date value to HIGHEST date value (OLDEST date value to NEWEST date value)
                 dateList.Sort()
-                'POINT to SECOND TO LAST element in the array (second newest) and retrieve the ToShortDateString value
-                Dim secondOldestDate As String = CDate(dateList(dateList.Count - 2)).ToShortDateString
+                'POINT to SECOND TO LAST element in the array (second newest) and retrieve the ToString value
+                Dim secondOldestDate As String = CDate(dateList(dateList.Count - 2)).ToString
                 'SEARCH FRONT-TO-BACK from the end of the array to find the SECOND NEWEST date entry (second to last in list)
                 ' and grab the file that was logged (i.e. MATCHED) ... so the entries in the keyList (string) should be IDENTICAL
                 ' to the file name that is being returned.  It's created in the CompareFileDates() function as follows:
@@ -1067,7 +1066,7 @@ Friend NotInheritable Class gFiles
         '      function is completed assuming that we are searching for a UNIQUE file.
 
         'dateList and keyList are lists of the files that have CURRENT FILE DATES as the System.IO.FileInfo.LastWriteTime property
-        'KEYS are also saved in the KeyList as DateAndTime.ToShortDate String + ” = “ + FILE.FullName
+        'KEYS are also saved in the KeyList as DateAndTime.ToString + ” = “ + FILE.FullName
 
         Try
             If filePath.Length > 0 Then
@@ -1088,16 +1087,16 @@ Friend NotInheritable Class gFiles
                                 dateToKeep = currentFileDate
                                 fileToKeep = filePath
                             End If
-                        ' Newest and 2nd newest share one scan. Only files that raise the newest
-                        ' date are recorded in dateList and keyList, for GetSecondNewestFile.
+                        ' Newest and 2nd newest share one scan. Every file is recorded in
+                        ' dateList and keyList, for GetSecondNewestFile.
                         Case SearchDatedNewest, SearchDated2ndNewest
+                            'Add the current file path and its LastWriteTime to a list
+                            dateList.Add(CDate(currentFileDate))
+                            keyList.Add(CDate(currentFileDate).ToString & " = " & filePath)
                             If dateToKeep.Length > 0 Then
                                 If CDate(currentFileDate) > CDate(dateToKeep) Then
                                     dateToKeep = currentFileDate
                                     fileToKeep = filePath
-                                    'Add the current file path and its LastWriteTime to a list
-                                    dateList.Add(CDate(currentFileDate))
-                                    keyList.Add(CDate(currentFileDate).ToShortDateString & " = " & filePath)
                                 End If
                             Else
                                 dateToKeep = currentFileDate
