@@ -327,6 +327,8 @@ Public Class SheetTests
         Dim inv = Tbl("Inventory")
         inv._fPage.btnEdit.PerformClick()
         Dim cf = inv._cFlds, owner = CType(cf.FindMyControl("Contacts_ID"), ComboBox)
+        ' an option with no suffix is off outside edit mode, while its menu button stays on
+        Dim plain = cf.mnuOpts.Items.Add("Plain")
         Try
             Dim newOwner = Value("Contacts", NewContact(t & "heath", "SheetMenu"), "Contacts_ID")
             RightClick(owner)
@@ -349,6 +351,8 @@ Public Class SheetTests
             gPrefs.UserPrefSave("Inventory", "Contacts_ID-DEF", "", False)
             inv._fPage.btnCancel.PerformClick()
         End Try
+        Assert.True(cf.btnOpts.Enabled)
+        Assert.False(plain.Enabled)
     End Sub
 
     <Fact>
