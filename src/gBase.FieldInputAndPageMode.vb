@@ -382,7 +382,7 @@ Partial Friend NotInheritable Class gBase
 												Case menu.Items(itm).Tag = "//"
 													menu.Items(itm).Enabled = True
 												Case Else
-													ctrl.Enabled = isEditMode
+													menu.Items(itm).Enabled = isEditMode
 											End Select
 										End If
 									Next

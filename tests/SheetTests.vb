@@ -327,8 +327,8 @@ Public Class SheetTests
         Dim inv = Tbl("Inventory")
         inv._fPage.btnEdit.PerformClick()
         Dim cf = inv._cFlds, owner = CType(cf.FindMyControl("Contacts_ID"), ComboBox)
-        ' an option with no suffix is off outside edit mode, while its menu button stays on
-        Dim plain = cf.mnuOpts.Items.Add("Plain")
+        ' an option with no suffix is off outside edit mode, while its menu button and toolbar stay on
+        Dim plain = cf.mnuOpts.Items.Add("Plain"), plainTs = cf.tsOptions.Items.Add("Plain")
         Try
             Dim newOwner = Value("Contacts", NewContact(t & "heath", "SheetMenu"), "Contacts_ID")
             RightClick(owner)
@@ -351,8 +351,8 @@ Public Class SheetTests
             gPrefs.UserPrefSave("Inventory", "Contacts_ID-DEF", "", False)
             inv._fPage.btnCancel.PerformClick()
         End Try
-        Assert.True(cf.btnOpts.Enabled)
-        Assert.False(plain.Enabled)
+        Assert.True(cf.btnOpts.Enabled AndAlso cf.tsOptions.Enabled)
+        Assert.False(plain.Enabled OrElse plainTs.Enabled)
     End Sub
 
     <Fact>
