@@ -357,14 +357,14 @@ Friend Class dlgMemoEditor
                 _undoFindText = .Text
                 myText = _undoFindText
 
-                myText = myText.Replace("?"c, Chr(149))
+                myText = myText.Replace("?" & vbTab, Chr(149) & vbTab)
                 myText = myText.Replace("•" & vbTab, "    • ")
                 myText = myText.Replace("o" & vbTab, "          -- ")
                 myText = myText.Replace(ChrW(&HF0A7) & vbTab, "             >> ")
                 myText = myText.Replace(ChrW(&HF0FC) & vbTab, "    • ")
-                myText = myText.Replace("?"c, Chr(149))
+                myText = myText.Replace("    ? ", _bulletText)
                 myText = myText.Replace(ChrW(&HF076), "    • ")
-                myText = myText.Replace("?"c, Chr(149))
+                myText = myText.Replace("    ? ", _bulletText)
 
                 ' A tab left after a replaced marker is removed, so the bullet is not followed by
                 ' a tab.

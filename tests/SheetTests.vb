@@ -394,11 +394,12 @@ Public Class SheetTests
 
             Dim comments = con._cFlds.FindMyControl("Comments")
             Steps.Queue(Steps.OnForm(Of dlgMemoEditor)(Sub(d)
-                                                          d.TextBox1.Text = "called twice"
+                                                          d.TextBox1.Text = "called twice?" & vbCrLf & "?" & vbTab & "yes"
+                                                          d.miReplaceBullets.PerformClick()
                                                           d.btnOK.PerformClick()
                                                       End Sub))
             Raise(comments, "DoubleClick")
-            Assert.Equal("called twice", comments.Text)
+            Assert.Equal("called twice?" & vbCrLf & "    " & Chr(149) & " yes", comments.Text)
         Finally
             con._fPage.btnCancel.PerformClick()
         End Try
