@@ -400,6 +400,7 @@ cleanup:
                     If imgArr.Length > 1 Then
                         Dim memStream As New MemoryStream
                         memStream.Write(imgArr, 0, imgArr.Length)
+                        memStream.Position = 0
                         Dim thisBitmap As Bitmap = New Bitmap(memStream)
                         thisImage = thisBitmap
                         memStream.Close()
