@@ -566,8 +566,6 @@ Partial Friend NotInheritable Class gBase
 							End If
 						End If
 					ElseIf fc(itm).ToLower = "web" Or fc(itm).ToLower.StartsWith("web") Then
-						Dim wb As WebBrowser = CType(ctrl, WebBrowser)
-						wb.BackColor = Color.White
 						If Not isEditMode Then
 							' Outside edit mode, web fields keep buttons 2 to 5 enabled. These
 							' names are built from the control's Name, not fldName.
