@@ -91,8 +91,6 @@ Partial Class ctrlFlds
                 .Left = leftPosition
                 .TabStop = True
                 .TabIndex = tabCtr
-                .ForeColor = Color.Black
-                .BackColor = Color.White
                 .Anchor = AnchorStyles.Left Or AnchorStyles.Top
                 .Tag = ""
 
