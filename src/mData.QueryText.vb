@@ -59,9 +59,12 @@ Partial Module mData
 
         Try
             ' Month and day are not padded and the time of day is dropped, so month 7, day 3 give
-            ' "7/3/" before the year. Without type markers the bare text is returned.
+            ' "7/3/" before the year. SQLite, which stores dates as text such as "2032-07-03 00:00:00",
+            ' gets that padded form instead, at midnight as Access compares. Without type markers the
+            ' bare text is returned.
             returnDate = queryDate.Month.ToString & "/" & queryDate.Day.ToString
             returnDate &= "/" & queryDate.Year.ToString
+            If Not useAccessFormat AndAlso IsConnStrSQLIte(CurrentConnectionString) Then returnDate = queryDate.Year.ToString & "-" & queryDate.Month.ToString.PadLeft(2, "0"c) & "-" & queryDate.Day.ToString.PadLeft(2, "0"c) & " 00:00:00"
 
             If includeTypeMarkers Then
                 If useAccessFormat Then

@@ -250,7 +250,8 @@ Public Class ToolTests
             End Sub)
         Dim q4 As String = "SELECT Holiday_Name FROM System_Holidays WHERE System_Holidays.Holiday_Date = @MONTHYEAR"
         Assert.True(mData.ShowQueryPrompt(q4, mData.CurrentConnectionString))
-        Assert.Contains(">= '7/1/2032' AND System_Holidays.Holiday_Date <= '7/31/2032'", q4)
+        Assert.Contains(">= '2032-07-01 00:00:00' AND System_Holidays.Holiday_Date <= '2032-07-31 00:00:00'", q4)
+        Assert.Equal(1L, Sql("SELECT COUNT(*) FROM (" & q4 & ") WHERE Holiday_Name LIKE 'QryPrompt%'"))
 
         OnForm(Of dlgQryPrompt)(
             Sub(p)
@@ -259,7 +260,16 @@ Public Class ToolTests
             End Sub)
         Dim q5 As String = "SELECT Holiday_Name FROM System_Holidays WHERE System_Holidays.Holiday_Date >= @WEEK-SUNDAY"
         Assert.True(mData.ShowQueryPrompt(q5, mData.CurrentConnectionString))
-        Assert.EndsWith(">= '7/4/2032' AND System_Holidays.Holiday_Date <= '7/10/2032'", q5)
+        Assert.EndsWith(">= '2032-07-04 00:00:00' AND System_Holidays.Holiday_Date <= '2032-07-10 00:00:00'", q5)
+        Assert.Equal(1L, Sql("SELECT COUNT(*) FROM (" & q5 & ") WHERE Holiday_Name LIKE 'QryPrompt%'"))
+        OnForm(Of dlgQryPrompt)(
+            Sub(p)
+                p.TextBox1.Text = New Date(2032, 7, 4).ToShortDateString
+                p.btnOK.PerformClick()
+            End Sub)
+        Dim q9 As String = "SELECT Holiday_Name FROM System_Holidays WHERE Holiday_Date = #@DATE# AND Holiday_Name LIKE 'QryPrompt%'"
+        Assert.True(mData.ShowQueryPrompt(q9, mData.CurrentConnectionString))
+        Assert.Equal("QryPrompt Founder's Day", Sql(q9))
 
         Dialogs.Answer("OK")
         Dim q6 As String = "SELECT Holiday_Name FROM System_Holidays WHERE KeyID = @KEYID OR Holiday_Name = '@PROMPT(Name?)'"
