@@ -103,10 +103,10 @@ Partial Module mData
                 Dim dDate As Date = CDate(queryDate)
 
                 If isSQLite Then
-                    ' SQLite gets zero-padded year-month-day, so month 7 and day 3 become "07" and
-                    ' "03" and the text sorts in date order. Other targets get unpadded
-                    ' month/day/year.
-                    returnDate = dDate.Year.ToString & "-" & dDate.Month.ToString.PadLeft(2, "0"c) & "-" & dDate.Day.ToString.PadLeft(2, "0"c)
+                    ' SQLite gets zero-padded year-month-day at midnight, the text form it stores
+                    ' dates in, so month 7 and day 3 become "07" and "03" and the text sorts in date
+                    ' order. Other targets get unpadded month/day/year.
+                    returnDate = dDate.Year.ToString & "-" & dDate.Month.ToString.PadLeft(2, "0"c) & "-" & dDate.Day.ToString.PadLeft(2, "0"c) & " 00:00:00"
                 Else
                     returnDate = dDate.Month.ToString & "/" & dDate.Day.ToString
                     returnDate &= "/" & dDate.Year.ToString

@@ -270,6 +270,14 @@ Public Class ToolTests
         Dim q9 As String = "SELECT Holiday_Name FROM System_Holidays WHERE Holiday_Date = #@DATE# AND Holiday_Name LIKE 'QryPrompt%'"
         Assert.True(mData.ShowQueryPrompt(q9, mData.CurrentConnectionString))
         Assert.Equal("QryPrompt Founder's Day", Sql(q9))
+        OnForm(Of dlgQryPrompt)(
+            Sub(p)
+                p.ComboBox1.Text = New Date(2032, 7, 4).ToShortDateString
+                p.btnOK.PerformClick()
+            End Sub)
+        Dim q10 As String = "SELECT Holiday_Name FROM System_Holidays WHERE Holiday_Date = @DATE AND Holiday_Name LIKE 'QryPrompt%'"
+        Assert.True(mData.ShowQueryPrompt(q10, mData.CurrentConnectionString))
+        Assert.Equal("QryPrompt Founder's Day", Sql(q10))
 
         Dialogs.Answer("OK")
         Dim q6 As String = "SELECT Holiday_Name FROM System_Holidays WHERE KeyID = @KEYID OR Holiday_Name = '@PROMPT(Name?)'"
