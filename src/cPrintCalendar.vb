@@ -499,11 +499,18 @@ Friend Class cPrintCalendar
                             Else
                                 colValue = gridRow.Cells(columnNumber).Value.ToString
                             End If
-                            ' Only column 0 is checked, and the cell value is upper-cased first,
-                            ' so the tag matches in any letter case. The tag row itself is never
-                            ' drawn. The next month page starts at the row after it, and the month
-                            ' rolls December over into January of the next year.
-                            If columnNumber = 0 And colValue.ToUpper = _newPageTag Then
+                            ' Only column 0 holds the tag; every column slice reads it at its first
+                            ' column, and the cell value is upper-cased first, so the tag matches in
+                            ' any letter case. The tag row itself is never drawn. The next month
+                            ' page starts at the row after it, and the month rolls December over
+                            ' into January of the next year.
+                            If columnNumber = _columnFrom And Convert.ToString(gridRow.Cells(0).Value).ToUpper = _newPageTag Then
+                                ' Only the last column slice moves on; the slices before it end
+                                ' here too, so every slice prints the same rows and month.
+                                If _pageCount Mod _pagesWide > 0 Then
+                                    gotoNextPage = True
+                                    Exit For
+                                End If
                                 If _rowFrom = 0 Then
                                     _pagesHigh = 1
                                 End If
@@ -538,6 +545,7 @@ Friend Class cPrintCalendar
 
                     'IF WE HAVE ROOM ON THE PAGE FOR ANOTHER ROW, THEN CONTINUE, IF NOT, WE NEED A NEW PAGE
                     If _rowHeight + topMargin >= bottomOfPage Then
+                        If _pageCount Mod _pagesWide > 0 Then Exit For
                         If _rowFrom = 0 Then
                             _pagesHigh = 1
                         End If

@@ -250,6 +250,23 @@ Public Class PrintTests
         cells = shown()
         Assert.NotNull(cells)
         Assert.Equal("15" & vbCrLf & "Fay" & Tag, cells(day.r, day.c))
+
+        ' two months on a grid four pages wide, printed unshrunk: every column slice of a month shades
+        ' that month's weeks (the first week of March, the last two of April)
+        Dim grid As New DataGridView With {.ColumnCount = 7}
+        For c As Integer = 0 To 6
+            grid.Columns(c).Width = 300
+        Next
+        For r As Integer = 0 To 12
+            grid.Rows.Add(Enumerable.Range(0, 7).Select(Function(c) If(r = 6, If(c = 0, "[[NEW PAGE]]", ""), If(r < 6, "20", "1"))).ToArray())
+        Next
+        Dim preview As New Printing.PreviewPrintController
+        Using wide As New cPrintCalendar(grid) With {.CompressToPage = False, .StartMonth = 3, .StartYear = 1990, .PrintController = preview}
+            wide.Print()
+        End Using
+        Dim shading As String() = preview.GetPreviewPageInfo().Select(Function(p) CType(p.Image, Bitmap)).Select(
+            Function(b) Text.RegularExpressions.Regex.Replace(String.Concat(Enumerable.Range(0, b.Height).Select(Function(y) If(b.GetPixel(b.Width \ 4, y).R = 245, "S", "-"))), "(.)\1+", "$1")).ToArray()
+        Assert.Equal({"-S-", "-S-", "-S-", "-S-", "-S-S-", "-S-S-", "-S-S-", "-S-S-"}, shading)
     End Sub
 
     <Fact>
