@@ -280,9 +280,8 @@ Friend Class gPrintCalendar
 
                                                 ' If running dates equals current viewing day and there is a subject get it
                                                 If .Date.CompareTo(dtBeginDate) = 0 Then
-                                                    ' A DBNull subject makes CStr throw, which fails the
-                                                    ' whole fill.
-                                                    subjectLine = CStr(rows(ii)(subjectField))
+                                                    ' A DBNull subject adds no line.
+                                                    subjectLine = If(IsDBNull(rows(ii)(subjectField)), "", CStr(rows(ii)(subjectField)))
                                                     If subjectLine.Length > 0 Then
                                                         sDayLine &= vbNewLine & subjectLine
                                                     End If

@@ -251,6 +251,16 @@ Public Class PrintTests
         Assert.NotNull(cells)
         Assert.Equal("15" & vbCrLf & "Fay" & Tag, cells(day.r, day.c))
 
+        ' a subject field with no value in the record, as an import leaves it: the day shows its number alone
+        gData.ExecuteUpdateQuery(mData.CurrentConnectionString, "UPDATE Contacts SET Company_Name = NULL WHERE KeyID = '" & key & "'", False, False)
+        RememberPrintChoices("Calendars", "CalendarSubjectField", "Company_Name")
+        shown = CaptureNextPreview()
+        Dialogs.Answer("  Preview Calendar")
+        Page("Contacts").PrintReports(key, "", "")
+        cells = shown()
+        Assert.NotNull(cells)
+        Assert.Equal("15", cells(day.r, day.c))
+
         ' two months on a grid four pages wide, printed unshrunk: every column slice of a month shades
         ' that month's weeks (the first week of March, the last two of April)
         Dim grid As New DataGridView With {.ColumnCount = 7}
