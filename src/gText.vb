@@ -2287,9 +2287,9 @@ Friend NotInheritable Class gText
                 newWidth = (area.Height - pSetup.Margins.Top - pSetup.Margins.Bottom) / 100
             End If
 
-            ' Only font sizes that round to 8, 9 or 10 are known (14.5, 13 and 12 characters per
-            ' inch); any other size gives 0. Example: 600 hundredths left after margins is 6
-            ' inches, or 78 characters at 9 pt.
+            ' Font sizes that round to 8, 9 or 10 take 14.5, 13 and 12 characters per inch; any
+            ' other size takes the fixed pitch of 120 / size. Example: 600 hundredths left after
+            ' margins is 6 inches, or 78 characters at 9 pt.
             Select Case CInt(fontSize)
                 Case 10
                     wrkVal = CInt(newWidth * 12)
@@ -2297,6 +2297,8 @@ Friend NotInheritable Class gText
                     wrkVal = CInt(newWidth * 13)
                 Case 8
                     wrkVal = CInt(newWidth * 14.5)
+                Case Else
+                    wrkVal = CInt(newWidth * 120 / fontSize)
             End Select
 
         Catch ex As Exception

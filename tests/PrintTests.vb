@@ -315,6 +315,9 @@ Public Class PrintTests
         Assert.Contains(lines, Function(l) l.StartsWith("First Name:") AndAlso l.EndsWith("Gus" & Tag))
         Assert.Contains(lines, Function(l) l.StartsWith("City Name:") AndAlso l.EndsWith("Omaha"))
         Assert.Contains(lines, Function(l) l.Length > 40 AndAlso l.Trim("-"c) = "")
+        ' the same report at 12 pt
+        lines = gText.ConvertDataToText(dt, contacts._fldNames, contacts._fldTypes, contacts._fldFormats, 12, 0, "Contacts Information", True, 0).Split({vbCrLf}, StringSplitOptions.None)
+        Assert.Contains(lines, Function(l) l.StartsWith("First Name:") AndAlso l.EndsWith("Gus" & Tag))
     End Sub
 
     <Fact>
