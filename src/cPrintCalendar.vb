@@ -544,12 +544,14 @@ Friend Class cPrintCalendar
                     End If
 
                     'IF WE HAVE ROOM ON THE PAGE FOR ANOTHER ROW, THEN CONTINUE, IF NOT, WE NEED A NEW PAGE
-                    If _rowHeight + topMargin >= bottomOfPage Then
+                    ' The row that does not fit starts the next page. The first row of a page is
+                    ' always drawn, so a row taller than a whole page cannot repeat forever.
+                    If _rowHeight + topMargin >= bottomOfPage And currentGridRowIndex > 0 Then
                         If _pageCount Mod _pagesWide > 0 Then Exit For
                         If _rowFrom = 0 Then
                             _pagesHigh = 1
                         End If
-                        _rowFrom = rowNumber + 1
+                        _rowFrom = rowNumber
                         _pagesHigh += 1
                         gotoNextPage = True
                         _isPrintingNewPage = False

@@ -274,9 +274,21 @@ Public Class PrintTests
         Using wide As New cPrintCalendar(grid) With {.CompressToPage = False, .StartMonth = 3, .StartYear = 1990, .PrintController = preview}
             wide.Print()
         End Using
-        Dim shading As String() = preview.GetPreviewPageInfo().Select(Function(p) CType(p.Image, Bitmap)).Select(
+        Dim shading As Func(Of Printing.PreviewPrintController, String()) = Function(pp) pp.GetPreviewPageInfo().Select(Function(p) CType(p.Image, Bitmap)).Select(
             Function(b) Text.RegularExpressions.Regex.Replace(String.Concat(Enumerable.Range(0, b.Height).Select(Function(y) If(b.GetPixel(b.Width \ 4, y).R = 245, "S", "-"))), "(.)\1+", "$1")).ToArray()
-        Assert.Equal({"-S-", "-S-", "-S-", "-S-", "-S-S-", "-S-S-", "-S-S-", "-S-S-"}, shading)
+        Assert.Equal({"-S-", "-S-", "-S-", "-S-", "-S-S-", "-S-S-", "-S-S-", "-S-S-"}, shading(preview))
+
+        ' a week taller than the room left on its page starts the next page, shaded there as its first week
+        Dim tall As New DataGridView With {.ColumnCount = 7}
+        For r As Integer = 0 To 5
+            tall.Rows.Add(Enumerable.Repeat(If(r = 3, "20", "1"), 7).ToArray())
+        Next
+        tall.Rows(3).Height = 400
+        preview = New Printing.PreviewPrintController
+        Using cal As New cPrintCalendar(tall) With {.CompressToPage = True, .PrintController = preview}
+            cal.Print()
+        End Using
+        Assert.Equal({"-", "-S-"}, shading(preview))
     End Sub
 
     <Fact>
