@@ -923,7 +923,11 @@ Friend NotInheritable Class gText
             ' When printing, waits until the printing program is idle, then closes its window.
             If intOption = 1 And procStarted Then
                 If thisProc.HasExited = False Then
-                    thisProc.WaitForInputIdle()
+                    ' A program without a window (or one that has just ended) cannot be waited on.
+                    Try
+                        thisProc.WaitForInputIdle()
+                    Catch ex As InvalidOperationException
+                    End Try
                     thisProc.CloseMainWindow()
                     thisProc.Close()
                 End If
