@@ -35,9 +35,9 @@ Partial Module mData
             If tmpTable IsNot Nothing Then
                 If tmpTable.Rows.Count > 0 Then
 
-                    ' All new columns take sourceField's type, not dataField's, and every
-                    ' dataField value is converted to that type below.
-                    fldTypeValue = dataTbl.Columns(sourceField).DataType.ToString
+                    ' All new columns take dataField's type, since they hold its values, and
+                    ' every dataField value is converted to that type below.
+                    fldTypeValue = dataTbl.Columns(dataField).DataType.ToString
                     fldTypeValue = TranslateSystemTypeToCustom(fldTypeValue, False)
 
                     For intI = 0 To tmpTable.Rows.Count - 1

@@ -268,6 +268,21 @@ Public Class DesignTests
                End Sub)
         Page("Contacts")._fPage.btnPrint.PerformClick() : Application.DoEvents()
         Assert.Equal("Boston=1,Denver=2", shown)
+
+        ' Spreading an integer label into columns keeps the decimal values.
+        ch._fPage.btnEdit.PerformClick() : Application.DoEvents()
+        ch._cFlds.SetFieldValue("SELECT City_Name, First_Name, 2024 AS Yr, 2.5 AS Amount FROM Contacts WHERE Last_Name = 'Charted'", "Data_Query", "")
+        ch._cFlds.SetFieldValue("Unrelationalize(FIELDS:Yr)#Amount", "Custom_Info", "")
+        Dim spread As String = ""
+        OnForm(Function(f) TypeOf f Is dlgChartDesigner,
+               Sub(f)
+                   Dim data = CType(GetType(dlgChartDesigner).GetField("_origTbl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), DataTable)
+                   spread = String.Join(",", data.Rows.Cast(Of DataRow).Select(Function(r) r("T2024").ToString))
+                   CType(f, dlgChartDesigner).btnCancel.PerformClick()
+               End Sub)
+        openDesigner.PerformClick() : Application.DoEvents()
+        ch._fPage.btnSave.PerformClick() : Application.DoEvents()
+        Assert.Equal("2.5,2.5,2.5", spread)
     End Sub
 
     <Fact>
