@@ -632,11 +632,12 @@ Class objSysChartEx
 				' Single quotes are doubled so the name stays inside the literal, e.g. O'Neil
 				' becomes O''Neil.
 				Dim safeTable As String = tableName.Replace("'", "''")
-				' Matches a Table_Menus value that equals the table name, ends with it or
-				' begins with it.
+				' Matches a Table_Menus list ("A; B; C") that holds the table name as a whole
+				' entry: alone, last, first or in the middle.
 				resFilter = "( Table_Menus = '" & safeTable & "' " _
-											& "OR Table_Menus LIKE '%" & safeTable & "' " _
-											& "OR Table_Menus LIKE '" & safeTable & "%')"
+											& "OR Table_Menus LIKE '%; " & safeTable & "' " _
+											& "OR Table_Menus LIKE '" & safeTable & ";%' " _
+											& "OR Table_Menus LIKE '%; " & safeTable & ";%')"
 			End If
 
 			'reader rules: security will be disabled for managers

@@ -281,8 +281,22 @@ Public Class DesignTests
                    CType(f, dlgChartDesigner).btnCancel.PerformClick()
                End Sub)
         openDesigner.PerformClick() : Application.DoEvents()
+        ' Listed among other tables, the chart is found for the middle one, and not for a table
+        ' whose name begins another listed name.
+        ch._cFlds.AddValueToList("Contact_Notes", "Table_Menus", False)
+        ch._cFlds.AddValueToList("Inventory_Items", "Table_Menus", False)
         ch._fPage.btnSave.PerformClick() : Application.DoEvents()
         Assert.Equal("2.5,2.5,2.5", spread)
+        Dim listed As ArrayList = Nothing
+        gBase.ActiveCharts(listed, "Contacts")
+        Assert.Contains("Contacts per City", listed.Cast(Of String))
+        ch._fPage.btnEdit.PerformClick() : Application.DoEvents()
+        ch._cFlds.RemoveListValue("Contact_Notes", "Table_Menus")
+        ch._cFlds.RemoveListValue("Contacts", "Table_Menus")
+        ch._fPage.btnSave.PerformClick() : Application.DoEvents()
+        Assert.Equal("Inventory_Items", ch.ReadDataRow("", "", "Chart_Name = 'Contacts per City'", False)("Table_Menus").ToString)
+        gBase.ActiveCharts(listed, "Inventory")
+        Assert.DoesNotContain("Contacts per City", listed.Cast(Of String))
     End Sub
 
     <Fact>
