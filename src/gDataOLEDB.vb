@@ -62,8 +62,8 @@ Friend Class gDataOLEDB
             End If
         Catch ex As Exception
             ' Below five failures, the error is logged with the attempt number and the connection
-            ' is rebuilt. The query is not run again, and the caller receives the empty table
-            ' created above rather than Nothing.
+            ' is rebuilt. The query is not run again, and the caller receives Nothing, as on any
+            ' other failure, rather than an empty table that would look like no rows.
             If ReadRetryCount < 5 Then
                 ReadRetryCount += 1
                 WriteToLog(ex, False, "ExecuteReadDataQuery:" & vbCrLf & _
@@ -74,6 +74,7 @@ Friend Class gDataOLEDB
                 If Not _batchDBConnection Is Nothing Then
                     ReadRetryCount = 0
                 End If
+                dTbl = Nothing
             Else
                 WriteToLog(ex, False, "ExecuteReadDataQuery:" & vbCrLf & "(QRY: " & selectQry & ")")
                 dTbl = Nothing
