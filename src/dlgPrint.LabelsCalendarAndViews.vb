@@ -291,7 +291,7 @@ Partial Friend Class dlgPrint
             ' Single quotes are doubled so that the table name stays inside the SQL string
             ' literal.
             Dim safeTable As String = Me._tableName.Replace("'", "''")
-            wStr = "(Table_Menus Like '%" & safeTable & "%' OR Table_Menus = '" & safeTable & "') AND " & mData.FILTER_ACTIVE
+            wStr = "(Table_Menus Like '%; " & safeTable & "' OR Table_Menus Like '" & safeTable & ";%' OR Table_Menus Like '%; " & safeTable & ";%' OR Table_Menus = '" & safeTable & "') AND " & mData.FILTER_ACTIVE
             chartNames = gBase.ReadFieldList(gBase._tblSysChartEx, "Chart_Name", wStr, "", False, False)
 
             With lstCharts

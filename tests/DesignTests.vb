@@ -297,6 +297,14 @@ Public Class DesignTests
         Assert.Equal("Inventory_Items", ch.ReadDataRow("", "", "Chart_Name = 'Contacts per City'", False)("Table_Menus").ToString)
         gBase.ActiveCharts(listed, "Inventory")
         Assert.DoesNotContain("Contacts per City", listed.Cast(Of String))
+        Dim onInventory As Boolean = True
+        OnForm(Function(f) TypeOf f Is dlgPrint,
+               Sub(f)
+                   onInventory = CType(f, dlgPrint).lstCharts.Items.Contains("Contacts per City")
+                   CType(f, dlgPrint).btnCancel.PerformClick()
+               End Sub)
+        Page("Inventory")._fPage.btnPrint.PerformClick() : Application.DoEvents()
+        Assert.False(onInventory)
     End Sub
 
     <Fact>
