@@ -1050,10 +1050,9 @@ Friend Class objSysSecurity
                     End If
                     Select Case tableName
                         Case gBase._tblSysReports, gBase._tblSysChartEx
-                            ' For user Bob this matches an empty list, "Bob; Ann" and "Ann; Bob",
-                            ' but not "Ann; Bob; Cy", since only start, end-after-space or exact
-                            ' matches are tested.
-                            compareStr = "( Security_List = '' OR Security_List LIKE '% " & Replace(_userName, "'", "''") & "' OR Security_List LIKE '" & Replace(_userName, "'", "''") & "%' OR Security_List = '" & Replace(_userName, "'", "''") & "' )"
+                            ' For user Bob this matches an empty list, "Bob; Ann", "Ann; Bob" and
+                            ' "Ann; Bob; Cy", but not "Bobby".
+                            compareStr = "( Security_List = '' OR Security_List LIKE '%; " & Replace(_userName, "'", "''") & "' OR Security_List LIKE '" & Replace(_userName, "'", "''") & ";%' OR Security_List LIKE '%; " & Replace(_userName, "'", "''") & ";%' OR Security_List = '" & Replace(_userName, "'", "''") & "' )"
                         Case Else
                             compareStr = ""
                     End Select

@@ -313,6 +313,10 @@ Public Class AdminTests
             gBase.SecurityLoginToDatabase(True, False)
             Assert.Equal("Anna", gBase.UserName)
             Assert.False(gBase.UserIsAdmin)
+            ' Anna reads the charts whose reader list names her anywhere, not those of Annabel
+            Dim readers As New DataTable : readers.Columns.Add("Security_List")
+            For Each l In {"Bo; Anna; Cy", "Annabel"} : readers.Rows.Add(l) : Next
+            Assert.Equal("Bo; Anna; Cy", String.Join("|", readers.Select(gBase.SecurityFilterByUserKey(gBase._tblSysChartEx)).Select(Function(r) r(0))))
             Assert.False(gBase.UserAccessByTable(False, False, False, gApp._tblContacts))
             Assert.True(gBase.UserAccessByTable(False, False, False, gApp._tblInventory))
             Dim offered As String = ""
