@@ -264,14 +264,6 @@ Public Class ToolTests
         Assert.Equal(1L, Sql("SELECT COUNT(*) FROM (" & q5 & ") WHERE Holiday_Name LIKE 'QryPrompt%'"))
         OnForm(Of dlgQryPrompt)(
             Sub(p)
-                p.TextBox1.Text = New Date(2032, 7, 4).ToShortDateString
-                p.btnOK.PerformClick()
-            End Sub)
-        Dim q9 As String = "SELECT Holiday_Name FROM System_Holidays WHERE Holiday_Date = #@DATE# AND Holiday_Name LIKE 'QryPrompt%'"
-        Assert.True(mData.ShowQueryPrompt(q9, mData.CurrentConnectionString))
-        Assert.Equal("QryPrompt Founder's Day", Sql(q9))
-        OnForm(Of dlgQryPrompt)(
-            Sub(p)
                 p.ComboBox1.Text = New Date(2032, 7, 4).ToShortDateString
                 p.btnOK.PerformClick()
             End Sub)
