@@ -226,14 +226,12 @@ Friend Class dlgScriptMgr
                         End If
 
                     Else
-                        ' From 9000 rows the first call has already applied the statement, so it
-                        ' is not offered again.
-                        If numRecs >= 9000 Then
-                            resultsText = "Results = " & numRecs.ToString & " Record(s) Updated"
-                        ElseIf numRecs > 0 Then
+                        If numRecs > 0 Then
                             resultsText = "Results = " & numRecs.ToString & " Record(s) Updated"
                             txtResults.Text = "If run, this will update " & numRecs.ToString & " Record(s)"
-                            If MessageBox.Show("Do you want to run this statement?", "Run Query?",
+                            ' From 9000 rows the first call has already applied the statement, so it
+                            ' is not offered again.
+                            If numRecs < 9000 AndAlso MessageBox.Show("Do you want to run this statement?", "Run Query?",
                                 MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                                 numRecs = gData.ExecuteUpdateQuery(_currentConn, qry, False, True)
                                 If numRecs < 0 Then
