@@ -288,10 +288,7 @@ Partial Friend Class dlgPrint
         Try
             cht = gPrefs.UserPrefRead(Me._tableName, "ChartName", False)
 
-            ' Single quotes are doubled so that the table name stays inside the SQL string
-            ' literal.
-            Dim safeTable As String = Me._tableName.Replace("'", "''")
-            wStr = "(Table_Menus Like '%; " & safeTable & "' OR Table_Menus Like '" & safeTable & ";%' OR Table_Menus Like '%; " & safeTable & ";%' OR Table_Menus = '" & safeTable & "') AND " & mData.FILTER_ACTIVE
+            wStr = mData.ListEntryFilter("Table_Menus", Me._tableName) & " AND " & mData.FILTER_ACTIVE
             chartNames = gBase.ReadFieldList(gBase._tblSysChartEx, "Chart_Name", wStr, "", False, False)
 
             With lstCharts

@@ -86,6 +86,17 @@ Partial Module mData
         Return returnDate
     End Function
 
+    ''' <summary>
+    ''' A filter that matches a "A; B; C" list in fieldName holding entryText as a whole entry:
+    ''' alone, first, last or in the middle, so "Inventory" does not match "Inventory_Items".
+    ''' Single quotes in entryText are doubled.
+    ''' </summary>
+    Friend Function ListEntryFilter(ByVal fieldName As String, ByVal entryText As String) As String
+        Dim safeEntry As String = entryText.Replace("'", "''")
+        Return "(" & fieldName & " = '" & safeEntry & "' OR " & fieldName & " LIKE '" & safeEntry & ";%' OR " _
+            & fieldName & " LIKE '%; " & safeEntry & "' OR " & fieldName & " LIKE '%; " & safeEntry & ";%')"
+    End Function
+
     Friend Function TranslateDateToQueryString(ByVal queryDate As String) As String
         ' These calls run before the Try, so anything they throw is not caught here.
         Dim isAccess As Boolean = Not (IsConnStrSQL(CurrentConnectionString))

@@ -629,15 +629,7 @@ Class objSysChartEx
 			chartList = New ArrayList
 
 			If tableName.Length > 0 Then
-				' Single quotes are doubled so the name stays inside the literal, e.g. O'Neil
-				' becomes O''Neil.
-				Dim safeTable As String = tableName.Replace("'", "''")
-				' Matches a Table_Menus list ("A; B; C") that holds the table name as a whole
-				' entry: alone, last, first or in the middle.
-				resFilter = "( Table_Menus = '" & safeTable & "' " _
-											& "OR Table_Menus LIKE '%; " & safeTable & "' " _
-											& "OR Table_Menus LIKE '" & safeTable & ";%' " _
-											& "OR Table_Menus LIKE '%; " & safeTable & ";%')"
+				resFilter = ListEntryFilter("Table_Menus", tableName)
 			End If
 
 			'reader rules: security will be disabled for managers

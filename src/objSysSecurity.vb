@@ -1052,7 +1052,7 @@ Friend Class objSysSecurity
                         Case gBase._tblSysReports, gBase._tblSysChartEx
                             ' For user Bob this matches an empty list, "Bob; Ann", "Ann; Bob" and
                             ' "Ann; Bob; Cy", but not "Bobby".
-                            compareStr = "( Security_List = '' OR Security_List LIKE '%; " & Replace(_userName, "'", "''") & "' OR Security_List LIKE '" & Replace(_userName, "'", "''") & ";%' OR Security_List LIKE '%; " & Replace(_userName, "'", "''") & ";%' OR Security_List = '" & Replace(_userName, "'", "''") & "' )"
+                            compareStr = "( Security_List = '' OR " & mData.ListEntryFilter("Security_List", _userName) & " )"
                         Case Else
                             compareStr = ""
                     End Select
