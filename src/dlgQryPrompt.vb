@@ -1416,6 +1416,13 @@ Friend Class dlgQryPrompt
                             End If
                             _qAry(numQItem) = strValue
                         Else  ' is a checklist box
+                            If chkListThis.CheckedItems.Count = 0 Then
+                                Dim strMessage As String = "Please check at least one item."
+                                MessageBox.Show(strMessage, "Invalid Entry", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                                chkListThis.Select()
+                                retValue = False
+                                Return retValue
+                            End If
                             Dim savedOperator As String = _qAry(numQItem - 1)
                             Dim savedFldName As String = _qAry(numQItem - 2)
                             _qAry(numQItem - 1) = "" ' the operator is written with each item

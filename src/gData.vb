@@ -1113,9 +1113,9 @@ GetOut:
             If tbl.Contains(" ") Then tbl = tbl.Substring(0, tbl.IndexOf(" ")).Trim
 
             ' With no WHERE the whole BDF table is deleted, and success is reported as 1, not as a
-            ' row count.
+            ' row count. A test run deletes nothing and reports the statement as it would run.
             If updateQry.ToUpper.Contains(" WHERE ") = False Then
-              If gDataBDF.BDFDeleteTable(connString, tbl) Then
+              If testQueryOnly OrElse gDataBDF.BDFDeleteTable(connString, tbl) Then
                 recsAffected = 1
               End If
             Else
@@ -1146,7 +1146,7 @@ GetOut:
                 End If
               End If
 
-              If gDataBDF.BDFDeleteByQueryOrKey(connString, tbl, whereText, keyValue, False) Then
+              If testQueryOnly OrElse gDataBDF.BDFDeleteByQueryOrKey(connString, tbl, whereText, keyValue, False) Then
                 recsAffected = 1
               End If
             End If
@@ -1190,10 +1190,10 @@ GetOut:
             ' apply BDF delete method to row
             If Query.Length > 0 Then
 
-              ' Each BDF statement goes back through ExecuteUpdateQuery with testQueryOnly False,
-              ' whatever value the caller passed in. Only positive results are added, so the total
-              ' is the count of statements that succeeded.
-              Dim stmtRecs As Integer = ExecuteUpdateQuery(connString, Query, False, showMessage)
+              ' Each BDF statement goes back through ExecuteUpdateQuery with the caller's
+              ' testQueryOnly. Only positive results are added, so the total is the count of
+              ' statements that succeeded.
+              Dim stmtRecs As Integer = ExecuteUpdateQuery(connString, Query, testQueryOnly, showMessage)
               If stmtRecs > 0 Then
                 iRecs += stmtRecs
               End If

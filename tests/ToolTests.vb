@@ -51,6 +51,29 @@ Public Class ToolTests
         Assert.Equal("after", afterYes)
         Assert.Contains("Query Successful!", results)
         Assert.True(gridRows >= 1, gridRows.ToString)
+
+        ' on a resource (BDF) database a test run deletes nothing, and a confirmed DELETE does
+        Dim bdf = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "ScriptTest", "ScriptTest.bdf")
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(bdf))
+        gDataBDF.BDFCreateDatabase(bdf, True, False)
+        Dim bdfConn = gDataBDF.BDFCreateConnectionString(bdf, True)
+        Dim rows As New DataTable
+        rows.Columns.Add("KeyID") : rows.Rows.Add(mData.CreateUniqueID)
+        gDataBDF.BDFSaveDataTable(rows, bdfConn, "ScriptTestRows")
+        Dim del As String = "DELETE FROM ScriptTestRows WHERE KeyID = '" & rows.Rows(0)(0).ToString & "'"
+        Assert.Equal(1, gData.ExecuteUpdateQueryArray(bdfConn, {del}, True))
+        Dim bdfRows As New List(Of Integer)
+        Dialogs.Answer("No", "Yes")
+        OnForm(Of dlgScriptMgr)(
+            Sub(d)
+                For i = 1 To 2
+                    d.btnRun.PerformClick()
+                    bdfRows.Add(gDataBDF.BDFReadData(bdfConn, "ScriptTestRows", "", "", False).Rows.Count)
+                Next
+                d.btnOK.PerformClick()
+            End Sub)
+        Call New dlgScriptMgr().ShowScriptManager(del, bdfConn, Nothing, "")
+        Assert.Equal({1, 0}, bdfRows)
     End Sub
 
     <Fact>
@@ -229,6 +252,12 @@ Public Class ToolTests
 
         OnForm(Of dlgQryPrompt)(
             Sub(p)
+                For i = 0 To p.CheckedListBox1.Items.Count - 1
+                    p.CheckedListBox1.SetItemChecked(i, False)
+                Next
+                p.Panel1.Controls("TextBox2").Text = "0"
+                Dialogs.Answer("OK")
+                p.btnOK.PerformClick()
                 For i = 0 To p.CheckedListBox1.Items.Count - 1
                     p.CheckedListBox1.SetItemChecked(i, p.CheckedListBox1.Items(i).ToString = "QryPrompt Founder's Day")
                 Next
